@@ -183,7 +183,7 @@ Public Partial Class CustomGuiView
     ''' Keeps the caret and selection inside the word, so the text before and after it can be
     ''' neither selected nor typed over.
     ''' </summary>
-    Private Sub queryWordPane_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles queryWordPane.SelectionChanged
+    Private Sub queryWordPane_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles queryWordPane.SelectionChanged
         'move start
         If queryWordPane.SelectionStart < editableStart Then
             ' Example: with editableStart 6, a click at position 2 puts the caret back at 6.

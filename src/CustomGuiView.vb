@@ -168,7 +168,7 @@ Public Class CustomGuiView
     ''' editableEndFromEnd]. Moving SelectionStart here raises this event again, but the second pass
     ''' finds it in range and changes nothing.
     ''' </summary>
-    Private Sub queryWordPane_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles queryWordPane.SelectionChanged
+    Private Sub queryWordPane_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles queryWordPane.SelectionChanged
         If queryWordPane.SelectionStart < editableStart Then
             queryWordPane.SelectionStart = editableStart
         End If

@@ -40,7 +40,7 @@ Public Class FormAnswerLines
     End Sub
 
 
-    Private Sub FormAnswerLines_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub FormAnswerLines_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'load the default line properties
         ColorPickerButton1.SelectedColor = FormWorkspace.AppSettings.DefaultAnswerLineColor
         m_lineColor = FormWorkspace.AppSettings.DefaultAnswerLineColor

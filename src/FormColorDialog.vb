@@ -26,7 +26,7 @@ Public Class FormColorDialog
 		Me.LabelInfo.Font = New Drawing.Font(oldFont.Name, 10.5, oldFont.Style)
 
 	End Sub
-	Private Sub FormColorDialog_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+	Private Sub FormColorDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 		' Load reads MyColor, so the caller must set it before showing the dialog.
 		Me.ColorPickerButton1.SelectedColor = Me.MyColor
 		Me.ShowSample(Me.MyColor)
@@ -49,7 +49,7 @@ Public Class FormColorDialog
 		Me.PanelExBorderColor.Style.BackColor2.Color = color
 	End Sub
 
-	Private Sub ColorPickerButton1_SelectedColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ColorPickerButton1.SelectedColorChanged
+	Private Sub ColorPickerButton1_SelectedColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ColorPickerButton1.SelectedColorChanged
 		Me.ShowSample(Me.ColorPickerButton1.SelectedColor)
 	End Sub
 End Class

@@ -108,7 +108,7 @@ Public Class FormImportWordList
     ''' ButtonOk closes the dialog with OK after this runs, so defaults are saved only on Import.
     ''' Cancel leaves them unchanged.
     ''' </summary>
-    Private Sub ButtonOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonOk.Click
+    Private Sub ButtonOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonOk.Click
 
         'Set default options
         My.Forms.FormWorkspace.AppSettings.DelimiterIndex = ComboBoxDelimiter.SelectedIndex

@@ -159,7 +159,7 @@ Public Class FormNumbering
         End If
 
     End Sub
-    Private Sub ColorPickerButton1_SelectedColorChanged(ByVal sender As System.Object, ByVal e As EventArgs) Handles ColorPickerButton1.SelectedColorChanged
+    Private Sub ColorPickerButton1_SelectedColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColorPickerButton1.SelectedColorChanged
         Me.LabelSampleText.ForeColor = Me.ColorPickerButton1.SelectedColor
     End Sub
 

@@ -23,7 +23,7 @@ Public Class FormThesaurus
         Me.Font = New System.Drawing.Font(fontobj.Name, fontobj.Size, fontobj.Style)
     End Sub
 
-    Private Sub ButtonLookUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonLookUp.Click
+    Private Sub ButtonLookUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonLookUp.Click
         '
         ' Fill the listboxes
         '
@@ -77,7 +77,7 @@ Public Class FormThesaurus
         TextBoxSelection.Text = CStr(ListBoxSynonyms.SelectedValue)
     End Sub
 
-    Private Sub ListBoxSynonymsDoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles ListBoxSynonyms.DoubleClick
+    Private Sub ListBoxSynonymsDoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBoxSynonyms.DoubleClick
         'allow user to get more synonyms by double-clicking a synonym
         TextBoxSearch.Text = CStr(ListBoxSynonyms.SelectedValue)
         ' The handler ignores sender and e.

@@ -1403,6 +1403,7 @@ Public Class MyApplicationSettings
                 XmlPropertiesWriter = MyBackgroundProperties.WriteProperties(XmlPropertiesWriter)
                 XmlPropertiesWriter = Numbering.WriteProperties(XmlPropertiesWriter)
                 XmlPropertiesWriter = ImportWordListColumnSettings.WriteProperties(XmlPropertiesWriter, "ImportWordListColumnSettings")
+                XmlPropertiesWriter = MyPrintDialogSettings.WriteProperties(XmlPropertiesWriter)
                 XmlPropertiesWriter = MyInfoPops.WriteProperties(XmlPropertiesWriter)
                 XmlPropertiesWriter.WriteEndElement()
                 ' WriteEndDocument closes any element a nested writer left open before the
@@ -1492,6 +1493,7 @@ Public Class MyApplicationSettings
             MyBackgroundProperties.ReadProperties(nodeIterator)
             Numbering.ReadProperties(nodeIterator)
             ImportWordListColumnSettings.ReadProperties(nodeIterator, "ImportWordListColumnSettings")
+            MyPrintDialogSettings.ReadProperties(nodeIterator, "PrintMenuSettings")
             MyInfoPops.ReadProperties(nodeIterator)
         Finally
             ' Any error while disposing the stream is swallowed, so it cannot hide an exception

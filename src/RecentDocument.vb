@@ -51,7 +51,7 @@ Public Class RecentDocument
 
 #Region "Read Write Xml"
 
-    Public Sub ReadXml(ByVal myIterator As XPath.XPathNodeIterator)
+    Public Sub ReadXml(ByVal myIterator As XPath.XPathNodeIterator) Implements IWriteRead.ReadXml
 
         ' A Nothing iterator leaves every property at its current value.
         If myIterator IsNot Nothing Then
@@ -69,9 +69,9 @@ Public Class RecentDocument
 
         If myWriter Is Nothing Then Throw New ArgumentNullException("myWriter")
 
-        ' Properties are written between start and end, so they nest inside one RecentDocument
-        ' element.
-        myWriter.WriteStartElement("RecentDocument")
+        ' Properties are written between start and end, so they nest inside one element named
+        ' like the class (RecentDocument, RecentWordList ...).
+        myWriter.WriteStartElement(Me.GetType().Name)
 
         ' The returned writer replaces myWriter, and the end element goes to it.
         myWriter = XmlUtilities.WriteProperties(myWriter, Me, String.Empty)

@@ -15,7 +15,7 @@ Partial Public Class UDocument
     ''' Docking is set before m_isLoading is cleared so the width applied during load is not written
     ''' back by the resize handler.
     ''' </summary>
-    Private Sub UDocument_Load(ByVal sender As System.Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub UDocument_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadDocking()
         m_isLoading = False
     End Sub
@@ -36,19 +36,19 @@ Partial Public Class UDocument
 #End Region
 
 #Region "Navigation"
-    Private Sub ButtonItemNavigateFirst_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonItemNavigateFirst.Click
+    Private Sub ButtonItemNavigateFirst_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemNavigateFirst.Click
         NavigateFirst()
     End Sub
 
-    Private Sub ButtonItemNavigatePrevious_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonItemNavigatePrevious.Click
+    Private Sub ButtonItemNavigatePrevious_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemNavigatePrevious.Click
         NavigatePrevious()
     End Sub
 
-    Private Sub ButtonItemNavigateNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonItemNavigateNext.Click
+    Private Sub ButtonItemNavigateNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemNavigateNext.Click
         NavigateNext()
     End Sub
 
-    Private Sub ButtonItemNavigateLast_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonItemNavigateLast.Click
+    Private Sub ButtonItemNavigateLast_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemNavigateLast.Click
         NavigateLast()
     End Sub
 
@@ -119,7 +119,7 @@ Partial Public Class UDocument
         DockContainerItem1.Width = FormWorkspace.AppSettings.BarOptionsWidth + 6
     End Sub
 
-    Private Sub Bar1_GotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles BarOptions.GotFocus
+    Private Sub Bar1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BarOptions.GotFocus
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 
@@ -127,7 +127,7 @@ Partial Public Class UDocument
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 
-    Private Sub Bar1_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles BarOptions.Resize
+    Private Sub Bar1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles BarOptions.Resize
         ' Width is saved only outside loading, so resizes while loading do not overwrite the
         ' setting.
         If (Not m_isLoading) Then
@@ -135,17 +135,17 @@ Partial Public Class UDocument
         End If
     End Sub
 
-    Private Sub ButtonItemCollapseAll_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles ButtonItemCollapseAll.Click
+    Private Sub ButtonItemCollapseAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemCollapseAll.Click
         ElementPropertyGrid.ExpandAllProperties(False)
     End Sub
 
-    Private Sub ButtonItemExpandAll_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles ButtonItemExpandAll.Click
+    Private Sub ButtonItemExpandAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemExpandAll.Click
         ElementPropertyGrid.ExpandAllProperties(True)
     End Sub
 #End Region
 
 #Region "Save Options"
-    Private Sub ButtonItemSaveOptions_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonItemSaveOptions.Click
+    Private Sub ButtonItemSaveOptions_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemSaveOptions.Click
         Dim activeSection As DocData.Section = AcquireActiveDataSection()
 
         ' A selected section saves section options; anything else saves the options of the active
@@ -185,8 +185,8 @@ Partial Public Class UDocument
         DrawPage(0)
 
         ' The undo baseline is taken after setup so the initial state is not an undoable step.
-        Me.UndoRedo.SetCurrent(DocumentData)
         RefreshNoElementsAndBuild()
+        Me.UndoRedo.SetCurrent(DocumentData)
         ' Cleared last so setup itself does not mark the document as changed.
         IsChanged = False
     End Sub

@@ -202,7 +202,7 @@ Public Class AlphabetElement
             Throw New ArgumentNullException("writer")
         End If
 
-        writer.WriteStartElement(Me.ElementName, "http://www.worksheets.example")
+        writer.WriteStartElement(Me.ElementName, "http://www.zallalor.com")
 
         writer = XmlUtilities.WriteProperties(writer, Me, "General")
         writer = Border.WriteProperties(writer)

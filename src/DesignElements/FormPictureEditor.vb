@@ -89,7 +89,7 @@ Public Class FormPictureEditor
     ''' A saved Left of 0 means no position was stored, and the form then opens 50 pixels right of
     ''' and below the workspace. Width, height and the splitter always come from the settings.
     ''' </summary>
-    Private Sub FormPictureEditor_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub FormPictureEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If FormWorkspace.AppSettings.PictureEditorLocationSize.Left = 0 Then
             Me.Left = FormWorkspace.Left + 50
@@ -130,7 +130,7 @@ Public Class FormPictureEditor
     ''' Re-checks the clipboard each time the form gains focus, because another program may have
     ''' changed it. Only the first file of a file-drop list is tested.
     ''' </summary>
-    Private Sub FormPictureEditor_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
+    Private Sub FormPictureEditor_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Dim iData As IDataObject = System.Windows.Forms.Clipboard.GetDataObject()
         If iData.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
             Dim filenames() As String
@@ -205,7 +205,7 @@ Public Class FormPictureEditor
     ''' <summary>
     ''' Runs once after the first render; the timer is disabled at once so it does not repeat.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
+    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         'The Timer1_Tick event is only fired one time. Disable the time immediately so that you don't get
         'repeated consecutive Timer1_Tick events.
         Timer1.Enabled = False
@@ -575,7 +575,7 @@ Public Class FormPictureEditor
     ''' Uses the first selected row's Tag, which holds the full path. A missing file is ignored
     ''' silently, and the buttons are refreshed either way.
     ''' </summary>
-    Private Sub ListViewClipArt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ListViewClipart.Click
+    Private Sub ListViewClipArt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListViewClipart.Click
         If ListViewClipart.Items.Count > 0 Then
 
             If ListViewClipart.SelectedItems.Count > 0 Then

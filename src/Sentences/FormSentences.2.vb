@@ -475,7 +475,7 @@ Namespace Sentences
 #Region " Current Editor "
 
         Private Sub CurrentEditorTextBox_MouseMove(ByVal sender As Object, _
-            ByVal e As System.Windows.Forms.MouseEventArgs)
+            ByVal e As System.Windows.Forms.MouseEventArgs) Handles m_currentTextBox.MouseMove
 
             ' Refreshes only while text is selected, so plain mouse movement does not update the
             ' buttons on every event.
@@ -484,25 +484,25 @@ Namespace Sentences
         End Sub
 
         Private Sub CurrentTextBox_KeyDown(ByVal sender As Object, _
-            ByVal e As System.Windows.Forms.KeyEventArgs)
+            ByVal e As System.Windows.Forms.KeyEventArgs) Handles m_currentTextBox.KeyDown
 
             UpdateEditButtons()
         End Sub
 
         Private Sub CurrentTextBox_MouseClick(ByVal sender As Object, _
-            ByVal e As System.Windows.Forms.MouseEventArgs)
+            ByVal e As System.Windows.Forms.MouseEventArgs) Handles m_currentTextBox.MouseClick
 
             UpdateEditButtons()
         End Sub
 
         Private Sub CurrentTextBox_MouseDoubleClick(ByVal sender As Object, _
-            ByVal e As System.Windows.Forms.MouseEventArgs)
+            ByVal e As System.Windows.Forms.MouseEventArgs) Handles m_currentTextBox.MouseDoubleClick
 
             UpdateEditButtons()
         End Sub
 
         'apparently must trap for focus change - selections persist in nonfocused text box
-        Private Sub CurrentTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub CurrentTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_currentTextBox.Enter
 
             m_currentTextBox.HideSelection = False
             ' A fresh context menu is attached each time the editor gains focus.
@@ -974,7 +974,7 @@ Namespace Sentences
                     fDialog.AddExtension = True
                     fDialog.ValidateNames = True
                     fDialog.OverwritePrompt = True
-                    fDialog.DefaultExt = ".vqr"
+                    fDialog.DefaultExt = ".vsc"
                     fDialog.FileName = "sentences 1"
                     fDialog.Filter = "Sentences (*.vsc)|*.vsc; *.xml"
                     fDialog.InitialDirectory = FileUtilities.AcquireSentencesFolder

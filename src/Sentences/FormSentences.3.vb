@@ -75,7 +75,7 @@ Partial Public Class FormSentences
         For Each row As DataGridViewRow In DataGridView1.Rows
             ' Convert.ToString turns a Nothing cell value into an empty string, so unset cells
             ' count as having no data.
-            If Not Convert.ToString(row.Cells(1).Value) = String.Empty Then
+            If Not Convert.ToString(row.Cells(2).Value) = String.Empty Then
                 hasData = True
                 Exit For
             End If

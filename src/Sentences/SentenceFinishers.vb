@@ -45,6 +45,20 @@ Namespace Sentences
         End Property
 
 
+        ''' <summary>
+        ''' Extra space between answer lines in 100ths of an inch. The grid keeps it within 0 to 100.
+        ''' </summary>
+        <System.ComponentModel.Browsable(True), PropertyValidator(GetType(PropertyValidatorMinMax), 0, 100)> _
+        Public Property AnswerLineSpacing() As Integer = 10
+
+        ''' <summary>
+        ''' Answer lines added under each sentence beyond those its length calls for. The grid keeps
+        ''' it within 0 to 6.
+        ''' </summary>
+        <System.ComponentModel.Browsable(True), PropertyValidator(GetType(PropertyValidatorMinMax), 0, 6)> _
+        Public Property AdditionalAnswerLines() As Integer
+
+
         Friend Overrides Sub GetProperties(ByVal propGrid As PropertyGrid)
             If propGrid Is Nothing Then Throw New ArgumentNullException("propGrid")
             Dim propEnum As PropertyEnumerator = GetInitialProperties(propGrid)

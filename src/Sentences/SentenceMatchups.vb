@@ -397,7 +397,7 @@ Namespace Sentences
             If writer Is Nothing Then Throw New ArgumentNullException("writer")
 
             ' ElementName from the constructor becomes the element name here.
-            writer.WriteStartElement(Me.ElementName, "http://www.worksheetmaker.example")
+            writer.WriteStartElement(Me.ElementName, "http://www.zallalor.com")
 
             writer = XmlUtilities.WriteProperties(writer, Me, "General")
 

@@ -29,6 +29,22 @@ Namespace Sentences
 
 #End Region
 
+#Region " Answer Lines "
+
+        ''' <summary>
+        ''' Copied into each value set when the data is generated. The grid keeps it within 1 to 6.
+        ''' </summary>
+        <Browsable(True), PropertyValidator(GetType(PropertyValidatorMinMax), 1, 6)> _
+        Public Property NumberOfAnswerLines() As Integer = 2
+
+        ''' <summary>
+        ''' Extra space between answer lines in 100ths of an inch. The grid keeps it within 0 to 100.
+        ''' </summary>
+        <Browsable(True), PropertyValidator(GetType(PropertyValidatorMinMax), 0, 100)> _
+        Public Property AnswerLineSpacing() As Integer = 10
+
+#End Region
+
 #Region " Create Properties "
 
         Friend Overrides Sub GetProperties(ByVal propGrid As PropertyGrid)

@@ -44,6 +44,11 @@ Public Class Cryptogram
     <Browsable(True)> Public Property DecoderScript() As String = "e,m,z,j,o,i,k,x,w,g,u,a,p,f,v,l,t,n,c,d,y,h,r,s,q,b"
     <Browsable(True)> Public Property Hints() As String = String.Empty
     <Browsable(True)> Public Property AnswerKeyCharacters() As String = String.Empty
+    ''' <summary>
+    ''' When set, every code letter on the worksheet gets an answer line above it for the decoded
+    ''' letter. The key always has them.
+    ''' </summary>
+    <Browsable(True)> Public Property AnswerLine() As Boolean = True
 
     ' Property Procedures
     ' ========================================================================================================
@@ -85,6 +90,9 @@ Public Class Cryptogram
         ' reopened worksheet keeps its code.
         LoadDecoderData()
         LoadHints()
+        ' The encoded text is not saved, so it is encoded again with the loaded decoder, whose
+        ' keys are the script the text was first encoded over.
+        EncodeText(Me.DecoderKey.Replace(",", ""))
         MyBase.SetupAfterOpen()
     End Sub
     ' ========================================================================================================
@@ -101,8 +109,6 @@ Public Class Cryptogram
     Public Overrides Sub GenerateNewData()
         Dim myLangScript As String = String.Empty
 
-        Dim rtb As RichTextBox = Nothing
-
         ' A language script of 10 characters or fewer is ignored, and the English alphabet is used
         ' instead.
         If FormWorkspace.AppSettings.LangScript.Length > 10 Then
@@ -118,17 +124,6 @@ Public Class Cryptogram
         Dim myIndex As Integer
         Dim myDecoderItem As DecoderItem
         Dim myIntegers As TCollection(Of Integer) = Utilities.GetRandomizedIntegers(myLangScript.Length)
-
-        Try
-            rtb = New RichTextBox()
-            rtb.Rtf = MyRtfText
-
-            Dim myWord As String = String.Empty
-            Dim myLetter As String = String.Empty
-            Dim myLetterInDecoder As String = String.Empty
-            Dim myDecoderCorrespondingLetter As String = String.Empty
-
-            AnswerKeyCharacters = String.Empty
 
             Select Case MyDecoderProperties.DecoderType
                 Case DecoderTypeEnumeration.Alphabetic
@@ -170,6 +165,52 @@ Public Class Cryptogram
                         m_myDecoder.Add(myDecoderItem)
                     Next
             End Select
+
+        EncodeText(myLangScript)
+
+        Dim myDecoderScript As New StringBuilder
+        Dim myDecoderKey As New StringBuilder
+
+        ' DKey values go into DecoderKey and DScript values into DecoderScript, whatever the
+        ' builder names suggest. LoadDecoderData relies on this pairing.
+        For i As Integer = 0 To (m_myDecoder.Count - 1)
+            If (i = 0) Then
+                myDecoderScript.Append(m_myDecoder.Item(i).DKey)
+                myDecoderKey.Append(m_myDecoder.Item(i).DScript)
+            Else
+                myDecoderScript.Append("," + m_myDecoder.Item(i).DKey)
+                myDecoderKey.Append("," + m_myDecoder.Item(i).DScript)
+            End If
+        Next
+
+        Me.DecoderKey = myDecoderScript.ToString.ToUpper(System.Globalization.CultureInfo.CurrentCulture)
+        Me.DecoderScript = myDecoderKey.ToString
+
+        ' This method only sets the warning; it never clears it.
+        If (BadWordCheck() > 0) Then
+            MyBase.ShowBadWordWarning = True
+        End If
+
+    End Sub
+
+    ' ========================================================================================================
+    ''' <summary>
+    ''' Encodes MyRtfText with the current decoder into the worksheet text and the answer key.
+    ''' Characters outside myLangScript are left unchanged.
+    ''' </summary>
+    Private Sub EncodeText(ByVal myLangScript As String)
+        Dim rtb As RichTextBox = Nothing
+
+        Try
+            rtb = New RichTextBox()
+            rtb.Rtf = MyRtfText
+
+            Dim myWord As String = String.Empty
+            Dim myLetter As String = String.Empty
+            Dim myLetterInDecoder As String = String.Empty
+            Dim myDecoderCorrespondingLetter As String = String.Empty
+
+            AnswerKeyCharacters = String.Empty
 
             ' Each position is replaced by exactly one character, so rtb.Text keeps its length and
             ' i stays valid while the text is rewritten.
@@ -217,29 +258,6 @@ Public Class Cryptogram
         ' Both start from the same encoded text. The answer letters are added later as
         ' UpperKeyText from AnswerKeyCharacters.
         Me.TextAnswerKey = DirectCast(Me.TextWorksheet.Clone(), RichText)
-
-        Dim myDecoderScript As New StringBuilder
-        Dim myDecoderKey As New StringBuilder
-
-        ' DKey values go into DecoderKey and DScript values into DecoderScript, whatever the
-        ' builder names suggest. LoadDecoderData relies on this pairing.
-        For i As Integer = 0 To (m_myDecoder.Count - 1)
-            If (i = 0) Then
-                myDecoderScript.Append(m_myDecoder.Item(i).DKey)
-                myDecoderKey.Append(m_myDecoder.Item(i).DScript)
-            Else
-                myDecoderScript.Append("," + m_myDecoder.Item(i).DKey)
-                myDecoderKey.Append("," + m_myDecoder.Item(i).DScript)
-            End If
-        Next
-
-        Me.DecoderKey = myDecoderScript.ToString.ToUpper(System.Globalization.CultureInfo.CurrentCulture)
-        Me.DecoderScript = myDecoderKey.ToString
-
-        ' This method only sets the warning; it never clears it.
-        If (BadWordCheck() > 0) Then
-            MyBase.ShowBadWordWarning = True
-        End If
 
     End Sub
 

@@ -59,7 +59,7 @@ Namespace TextActivities
 
 
 #Region " Category Properties "
-        Friend Overrides Sub GetProperties(ByVal propGrid As PropertyGrid)
+        Friend Overrides Sub GetProperties(ByVal propGrid As VisualHint.SmartPropertyGrid.PropertyGrid)
             If propGrid Is Nothing Then Throw New ArgumentNullException("propGrid")
             Dim e As PropertyEnumerator
             Dim myEnum As PropertyEnumerator = GetInitialProperties(propGrid)
@@ -292,7 +292,7 @@ Namespace TextActivities
         Friend Overrides Function WriteElement(ByVal writer As System.Xml.XmlTextWriter) As System.Xml.XmlTextWriter
             If writer Is Nothing Then Throw New ArgumentNullException("writer")
 
-            writer.WriteStartElement(MyBase.ElementName, "http://www.worksheets.example")
+            writer.WriteStartElement(MyBase.ElementName, "http://www.zallalor.com")
             ' The "General" section name must match the one ReadElement and ReadOptions use.
             writer = XmlUtilities.WriteProperties(writer, Me, "General")
 

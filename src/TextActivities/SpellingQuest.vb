@@ -4,7 +4,7 @@ Imports System.ComponentModel
 Imports ZallaLor.VocabularyWF5.MyCollections
 Imports System.Drawing
 Imports ZallaLor.VocabularyWF5.TextActivities
-Imports ZallaLor.VocabularyWF5.Items.RichTextLineItem
+Imports ZallaLor.VocabularyWF5.Items
 Imports ZallaLor.VocabularyWF5.Wordlists.WordlistExt
 Imports ZallaLor.VocabularyWF5.Wordlists
 Imports VisualHint.SmartPropertyGrid

@@ -380,7 +380,7 @@ Public Class AlphabetSoup
             Dim result As DialogResult = form.ShowDialog
             If result = Windows.Forms.DialogResult.OK Then
                 ' refresh data
-                GenerateNewData()
+                ExerciseSetGenerate()
             End If
         End Using
         Return True
@@ -392,6 +392,7 @@ Public Class AlphabetSoup
         writer.WriteStartElement(ElementName, "http://www.zallalor.com")
         ' write all properties
         writer = XmlUtilities.WriteProperties(writer, Me, "General")
+        writer = Me.BadWordOptions.WriteProperties(writer)
         ' The generated lines are saved so reopening shows the same puzzle rather than a new
         ' random one.
         writer = Me.m_activeWords.WriteXml(writer, "ActiveWords")
@@ -405,12 +406,14 @@ Public Class AlphabetSoup
         If writer Is Nothing Then Throw New ArgumentNullException("writer")
         ' Options hold only the settings; the active words are not written.
         writer = XmlUtilities.WriteProperties(writer, Me, "General")
+        writer = Me.BadWordOptions.WriteProperties(writer)
         writer = MyBase.WriteOptions(writer)
         Return writer
     End Function
     Public Overrides Sub ReadElement(ByVal myIterator As XPathNodeIterator)
         If Not myIterator Is Nothing Then
             XmlUtilities.ReadProperties(myIterator, Me, "General")
+            Me.BadWordOptions.ReadProperties(myIterator)
             Me.m_activeWords.ReadXml(myIterator, "ActiveWords", "Wordlists.WordItem")
             ' call base activities ReadElement which will read data from element into Activities's properties
             MyBase.ReadElement(myIterator)
@@ -419,6 +422,7 @@ Public Class AlphabetSoup
     Public Overrides Sub ReadOptions(ByVal myIterator As XPathNodeIterator)
         If Not myIterator Is Nothing Then
             XmlUtilities.ReadProperties(myIterator, Me, "General")
+            Me.BadWordOptions.ReadProperties(myIterator)
             ' call base activities ReadOptions which will read data from element into Activities's properties
             MyBase.ReadOptions(myIterator)
         End If

@@ -376,7 +376,7 @@ Public Class AlphabeticalTwo
         If writer Is Nothing Then Throw New ArgumentNullException("writer")
         ' Properties, ValueSets and base components are written inside this element in the same
         ' order that ReadElement reads them back.
-        writer.WriteStartElement(Me.ElementName, "http://www.worksheetmaker.example")
+        writer.WriteStartElement(Me.ElementName, "http://www.zallalor.com")
 
         '--- Write Properties -------------------------------------------------------
         writer = XmlUtilities.WriteProperties(writer, Me, "General")

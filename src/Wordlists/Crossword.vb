@@ -631,7 +631,7 @@ Namespace Wordlists
         ''' </summary>
         Friend Overrides Function WriteElement(writer As Xml.XmlTextWriter) As Xml.XmlTextWriter
             If writer Is Nothing Then Throw New ArgumentNullException("writer")
-            writer.WriteStartElement(ElementName, "http://www.publisher.example")
+            writer.WriteStartElement(ElementName, "http://www.zallalor.com")
             writer = XmlUtilities.WriteProperties(writer, Me, "General")
             writer = m_activeWords.WriteXml(writer, "ActiveWords")
             writer = MyTable.WriteTable(writer)

@@ -248,6 +248,7 @@ Namespace Wordlists
                         If MyDecoderProperties.DecoderType = "Numeric Ordered" Then
                             orderedBool = True
                         End If
+                        m_myDecoder.Clear()
                         For i As Integer = 0 To allChars.Length - 1
                             myDecoderItem = New DecoderItem
                             If orderedBool Then
@@ -287,6 +288,7 @@ Namespace Wordlists
 
                     ' Here the number comes from the shuffled sequence itself rather than i + 1.
                     Case "Numeric Random"
+                        m_myDecoder.Clear()
                         For i As Integer = 0 To allChars.Length - 1
                             myDecoderItem = New DecoderItem
                             myDecoderItem.DScript = allChars.Substring(i, 1)
@@ -319,6 +321,7 @@ Namespace Wordlists
                     ' Each key is paired with the character before it in allChars, and the first
                     ' key wraps to the last character.
                     Case "Letter Before"
+                        m_myDecoder.Clear()
                         For i As Integer = 0 To allChars.Length - 1
                             myDecoderItem = New DecoderItem
                             myDecoderItem.DKey = allChars.Substring(i, 1)
@@ -346,6 +349,7 @@ Namespace Wordlists
                     ' Each key is paired with the character after it in allChars, and the last key
                     ' wraps to the first.
                     Case "Letter After"
+                        m_myDecoder.Clear()
                         For i As Integer = 0 To allChars.Length - 1
                             myDecoderItem = New DecoderItem
                             myDecoderItem.DKey = allChars.Substring(i, 1)
@@ -684,7 +688,7 @@ Namespace Wordlists
             Using badWordOptionsform As New FormBadWordOptions
                 Dim dr As DialogResult = badWordOptionsform.ShowDialog()
                 If dr = Windows.Forms.DialogResult.OK Then
-                    GenerateNewData()
+                    ExerciseSetGenerate()
                 End If
             End Using
             Return True
@@ -719,7 +723,7 @@ Namespace Wordlists
 #Region "IO"
         ''' <summary>
         ''' The sections are written in the same order ReadElement reads them: General, decoder
-        ''' properties, ValueSets, then the base data.
+        ''' properties, bad word options, ValueSets, then the base data.
         ''' </summary>
         Friend Overrides Function WriteElement(ByVal writer As Xml.XmlTextWriter) As Xml.XmlTextWriter
             If writer Is Nothing Then Throw New ArgumentNullException("writer")
@@ -727,6 +731,7 @@ Namespace Wordlists
             writer.WriteStartElement(ElementName, "http://www.zallalor.com")
             writer = XmlUtilities.WriteProperties(writer, Me, "General")
             writer = MyDecoderProperties.WriteProperties(writer)
+            writer = BadWordOptions.WriteProperties(writer)
 
             writer = ValueSets.WriteXml(writer, "ValueSets")
             writer = MyBase.WriteElement(writer)
@@ -740,6 +745,7 @@ Namespace Wordlists
 
             writer = MyDecoderProperties.WriteProperties(writer)
             writer = XmlUtilities.WriteProperties(writer, Me, "General")
+            writer = BadWordOptions.WriteProperties(writer)
             writer = MyBase.WriteOptions(writer)
 
             Return writer
@@ -749,6 +755,7 @@ Namespace Wordlists
             If myIterator Is Nothing Then Exit Sub
             XmlUtilities.ReadProperties(myIterator, Me, "General")
             MyDecoderProperties.ReadProperties(myIterator)
+            BadWordOptions.ReadProperties(myIterator)
             ValueSets.ReadXml(myIterator, "ValueSets", "Wordlists.DecodingValueSet")
             MyBase.ReadElement(myIterator)
 
@@ -759,6 +766,7 @@ Namespace Wordlists
             XmlUtilities.ReadProperties(myIterator, Me, "General")
 
             MyDecoderProperties.ReadProperties(myIterator)
+            BadWordOptions.ReadProperties(myIterator)
 
             MyBase.ReadOptions(myIterator)
 

@@ -66,7 +66,7 @@ Public Class FormDictionaryClues
 
     End Sub
 
-    Private Sub DictionaryLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DictionaryLoad(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If TextBoxSearch.Text.Trim <> String.Empty Then
             GetDictionaryItem()
@@ -130,6 +130,7 @@ Public Class FormDictionaryClues
         Else
             'add this one
             strDefinitions(0) = m_Dictionary(k)(1)
+            j = 1
             'see if any more
             Try
                 ' Entries for the same word sit next to each other in sorted order, so scanning
@@ -151,7 +152,7 @@ Public Class FormDictionaryClues
             End Try
             Try
                 For i = 1 To 15
-                    If k + i < 65842 Then
+                    If k + i < m_Dictionary.Length Then
                         If m_Dictionary(k + i)(0) = strSearchWord Then
                             ReDim Preserve strDefinitions(j + 1)
                             strDefinitions(j) = m_Dictionary(k + i)(1)
@@ -211,7 +212,7 @@ Public Class FormDictionaryClues
                 m = j + Int((n - j) / 2)
                 If item < m_Dictionary(m)(0) Then
                     n = m
-                ElseIf j + 1 = n Then
+                ElseIf j + 1 = n AndAlso item <> m_Dictionary(j)(0) Then
                     j = n
                 Else
                     j = m

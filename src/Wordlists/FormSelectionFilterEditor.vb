@@ -71,10 +71,10 @@ Public Class FormSelectionFilterEditor
     End Sub
 
     ''' <summary>
-    ''' Runs on every close, Cancel and the title-bar button included, so settings and collections
-    ''' are written whatever the DialogResult is, unless a warning below is answered No.
+    ''' Only an OK close writes the settings and collections, unless a warning below is answered No.
     ''' </summary>
     Private Sub FormSelectionFilterEditor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If DialogResult <> DialogResult.OK Then Exit Sub
         ' Levels are checked before classifications. Answering No keeps the dialog open and stores
         ' nothing, and the classification question is then not asked.
         If Not LevelsOk() Then

@@ -329,7 +329,7 @@ ByVal e As System.ComponentModel.CancelEventArgs) _
                 objWord.Clue1 = CStr(m_retrieveDataRow("Clue"))
             End With
             ' Add this word to the retrieved words this search has retrieved.
-            Words.Add(objWord)
+            Me.Words.Add(objWord)
         Next
 
 
@@ -337,7 +337,7 @@ ByVal e As System.ComponentModel.CancelEventArgs) _
         Me.ListBoxWords.Items.Clear()
         ' The list box is rebuilt from all of Words, so it shows earlier retrievals as well. Only
         ' each batch is sorted by word.
-        For Each item As WordItem In Words
+        For Each item As WordItem In Me.Words
             Me.ListBoxWords.Items.Add(item.Word)
         Next
 

@@ -192,7 +192,7 @@ Namespace Wordlists
         ''' concatenation, square size, unconnected words) are tagged ActivityGenerate; display-only
         ''' settings are tagged DocumentRefresh.
         ''' </summary>
-        Friend Overrides Sub GetProperties(ByVal propGrid As PropertyGrid)
+        Friend Overrides Sub GetProperties(ByVal propGrid As VisualHint.SmartPropertyGrid.PropertyGrid)
             If propGrid Is Nothing Then Throw New System.ArgumentNullException("propGrid")
 
             Dim p As PropertyEnumerator = Nothing
@@ -530,7 +530,7 @@ Namespace Wordlists
         ''' </summary>
         Friend Overrides Function WriteElement(ByVal writer As XmlTextWriter) As XmlTextWriter
             If writer Is Nothing Then Throw New System.ArgumentNullException("writer")
-            writer.WriteStartElement(ElementName, "http://www.worksheets.example")
+            writer.WriteStartElement(ElementName, "http://www.zallalor.com")
             writer = WriteProperties(writer, Me, "General")
             writer = m_activeWords.WriteXml(writer, "ActiveWords")
             writer = MyTable.WriteTable(writer)

@@ -297,6 +297,46 @@ Public Class FrameworkWordBankTable
 
 End Class
 
+Public Class Column
+  Implements ICloneable
+
+#Region "Properties"
+
+  Public Property Width As Integer
+  Public Property Left As Integer
+  Public Property Top As Integer
+
+#End Region
+
+#Region "Public Methods"
+
+  Public Sub SetLocationLeft(left As Integer)
+    Me.Left = left
+  End Sub
+
+  Public Sub SetLocationTop(top As Integer)
+    Me.Top = top
+  End Sub
+
+  Public Sub AdjustLocationLeft(leftAdjustment As Integer)
+    Left += leftAdjustment
+  End Sub
+
+  Public Sub AdjustLocationTop(topAdjustment As Integer)
+    Top += topAdjustment
+  End Sub
+
+  ''' <summary>
+  ''' A column holds only integers, so a memberwise copy is enough.
+  ''' </summary>
+  Public Function Clone() As Object Implements ICloneable.Clone
+    Return CType(MyBase.MemberwiseClone(), Column)
+  End Function
+
+#End Region
+
+End Class
+
 Public Class Row
   Implements ICloneable
 

@@ -385,7 +385,7 @@ Namespace Wordlists
         Public Function WriteXml(ByVal myWriter As XmlTextWriter) As XmlTextWriter Implements IWriteRead.WriteXml
 
             If myWriter IsNot Nothing Then
-                myWriter = Utilities.XmlUtilities.WriteProperties(myWriter, Me, "ValueSet")
+                myWriter = XmlUtilities.WriteProperties(myWriter, Me, "ValueSet")
             End If
 
             Return myWriter
@@ -394,7 +394,7 @@ Namespace Wordlists
         Public Sub ReadXml(ByVal myIterator As System.Xml.XPath.XPathNodeIterator) Implements IWriteRead.ReadXml
 
             If myIterator IsNot Nothing Then
-                Utilities.XmlUtilities.ReadProperties(myIterator, Me)
+                XmlUtilities.ReadProperties(myIterator, Me)
             End If
 
         End Sub

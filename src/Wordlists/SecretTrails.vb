@@ -279,7 +279,7 @@ Namespace Wordlists
                 If result = Windows.Forms.DialogResult.OK Then
                     ' Only OK regenerates the data; a cancel leaves the current words unchanged.
                     ' True is returned either way.
-                    Me.GenerateNewData()
+                    Me.ExerciseSetGenerate()
                 End If
             End Using
             Return True

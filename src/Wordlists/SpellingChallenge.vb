@@ -552,7 +552,7 @@ Namespace Wordlists
             Dim item As Items.ActivityItem
 
             'go through each item
-            For Each container As Container In Items
+            For Each container As Item In Items
 
                 'get item
                 item = CType(container, Items.ActivityItem)
@@ -568,7 +568,7 @@ Namespace Wordlists
         Public Sub RefreshStructure()
 
             'refresh structure
-            For Each container As Container In Items
+            For Each container As Item In Items
 
                 'refresh items
                 Dim item As SpellingChallengeExercise = CType(container, SpellingChallengeExercise)
@@ -581,7 +581,7 @@ Namespace Wordlists
             Next
 
             'now that all fonts are set, set dimensions of items
-            For Each container As Container In Items
+            For Each container As Item In Items
 
                 'get item
                 Dim item As SpellingChallengeExercise = CType(container, SpellingChallengeExercise)
@@ -604,7 +604,7 @@ Namespace Wordlists
             ' Every item gets the widest label width found across all items, and the same text
             ' width. Example: a column of 500 with a widest label of 40 leaves 452, the 8 being
             ' padding. With no items, the width is only reduced by 8.
-            For Each container As Container In Items
+            For Each container As Item In Items
                 Dim item As SpellingChallengeExercise = CType(container, SpellingChallengeExercise)
                 If item.AcquireAnswerLabelWidth() > maxAnswerLabelWidth Then maxAnswerLabelWidth = item.AcquireAnswerLabelWidth()
             Next
@@ -613,7 +613,7 @@ Namespace Wordlists
             adjustedColumnWidth = columnWidth - maxAnswerLabelWidth - 8
 
             'recalculate dimensions
-            For Each container As Container In Items
+            For Each container As Item In Items
 
                 'get item
                 Dim item As SpellingChallengeExercise = CType(container, SpellingChallengeExercise)
@@ -699,7 +699,7 @@ Namespace Wordlists
 
                 'refresh all items to reflect change
                 If result = DialogResult.OK Then
-                    GenerateNewData()
+                    ExerciseSetGenerate()
                 End If
 
             End Using

@@ -12,7 +12,7 @@ Imports ZallaLor.VocabularyWF5.Items
 Imports ZallaLor.VocabularyWF5.Components
 Imports ZallaLor.VocabularyWF5.MyCollections
 Imports ZallaLor.VocabularyWF5.Properties.Editors
-Imports ZallaLor.VocabularyWF5.WordItem
+Imports ZallaLor.VocabularyWF5.Wordlists.WordItem
 
 
 Namespace Wordlists
@@ -495,7 +495,7 @@ Public Class Spiral
       If intNumberDown > 0 Then intRows = intNumberAcross + 1 Else intRows = intNumberAcross
       Dim intColumns As Integer = intPerfectSquare
       ' Now create the table
-      MyTable.Build(intRows, intColumns)
+      MyTable.Build(intColumns, intRows)
 
       ' collect letter objects
       ' We need to avoid adding elements with Item
@@ -675,7 +675,7 @@ Public Class Spiral
          ' OK or Cancel result
          If myResult = System.Windows.Forms.DialogResult.OK Then
             ' user pressed OK - new Bad Words list must be generated
-            GenerateNewData()
+            ExerciseSetGenerate()
          End If
       End Using
       ' Returns True whether the dialog ended with OK or Cancel.

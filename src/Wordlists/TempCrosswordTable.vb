@@ -316,7 +316,8 @@ WordsPlaced:
             {
                 .Word = unplacedWord.ModifiedWord,
                 .Clue = unplacedWord.Clue, _
-                .Index = unplacedWord.Index
+                .Index = unplacedWord.Index, _
+                .WordIndex = unplacedWord.WordIndex
             }   
 
         myWord = myNewCrossword.Word
@@ -472,6 +473,7 @@ WordsPlaced:
             myNewCrossword = New MyCrossword
             myNewCrossword.Word = UnplacedWords(wordIndex).ModifiedWord
             myNewCrossword.Clue = UnplacedWords(wordIndex).Clue
+            myNewCrossword.WordIndex = UnplacedWords(wordIndex).WordIndex
             myWord = myNewCrossword.Word
 
             For charIndex = 0 To myWord.Length - 1

@@ -16,7 +16,7 @@ Namespace Wordlists
         ''' Words picked by the last generation. They feed the word and clue banks and are saved
         ''' under "ActiveWords", so reopening rebuilds the banks without picking new words.
         ''' </summary>
-        Private m_activeWords As ZallaLor.VocabularyWF5.MyCollections.TCollection(Of ZallaLor.VocabularyWF5.WordItem) = New ZallaLor.VocabularyWF5.MyCollections.TCollection(Of ZallaLor.VocabularyWF5.WordItem)
+        Private m_activeWords As ZallaLor.VocabularyWF5.MyCollections.TCollection(Of ZallaLor.VocabularyWF5.Wordlists.WordItem) = New ZallaLor.VocabularyWF5.MyCollections.TCollection(Of ZallaLor.VocabularyWF5.Wordlists.WordItem)
 
 #End Region
 
@@ -137,7 +137,7 @@ Namespace Wordlists
             ' The count is reset on every generation, but IsDuplicates is only ever set to True in
             ' this method.
             DuplicateCount = 0
-            For Each item As ZallaLor.VocabularyWF5.WordItem In m_activeWords
+            For Each item As ZallaLor.VocabularyWF5.Wordlists.WordItem In m_activeWords
                 textValue = item.Word.Trim
                 splitWord = String.Empty
                 ' A space takes priority over a hyphen, and only the first one splits the word.
@@ -167,7 +167,7 @@ Namespace Wordlists
             ValueSets.Clear()
 
             Dim itemCounter As Integer = 0
-            For Each item As ZallaLor.VocabularyWF5.WordItem In m_activeWords
+            For Each item As ZallaLor.VocabularyWF5.Wordlists.WordItem In m_activeWords
                 Dim newWordLinksValueSet As New ZallaLor.VocabularyWF5.Wordlists.WordLinksValueSet
                 newWordLinksValueSet.NumberText = (itemCounter + 1) & "."
                 Dim splitArray() As String = Split(item.ModifiedWord, "|")

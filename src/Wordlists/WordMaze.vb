@@ -352,7 +352,22 @@ Namespace Wordlists
             ' m_activeWords.
             UpdatePlacedWords(MyTable.PlacedWordIndexes)
 
+            'Check for bad words
+            If BadWordCheck() > 0 Then ShowBadWordWarning = True
+
         End Sub
+
+        ''' <summary>
+        ''' The count is reset first, so with the check turned off this returns 0 and no warning is
+        ''' raised.
+        ''' </summary>
+        Private Function BadWordCheck() As Integer
+            BadWordCount = 0
+            If BadWordOptions.Active Then
+                BadWordCount = MyTable.BadWordCheck()
+            End If
+            Return BadWordCount
+        End Function
 
         ''' <summary>
         ''' Each entry is a boxed index into m_activeWords, hence the CInt. This only sets flags to
@@ -481,8 +496,8 @@ Namespace Wordlists
         End Sub
 
         ''' <summary>
-        ''' On OK, only the word selection is redrawn from the data; the table and banks are not
-        ''' rebuilt here. The return value is True in every case.
+        ''' On OK, the words are picked again and the table and banks rebuilt from them. The return
+        ''' value is True in every case.
         ''' </summary>
         Public Overrides Function EditBadWords() As Boolean
             ' bad word options is in finalproperties
@@ -491,7 +506,7 @@ Namespace Wordlists
                 Dim result As DialogResult = optionsForm.ShowDialog()
 
                 If result = DialogResult.OK Then
-                    GenerateNewData()
+                    ExerciseSetGenerate()
                 End If
             End Using
 
@@ -507,7 +522,7 @@ Namespace Wordlists
             If writer Is Nothing Then Throw New ArgumentNullException("writer")
 
             writer.WriteStartElement(ElementName, "http://www.zallalor.com")
-            writer = Utilities.XmlUtilities.WriteProperties(writer, Me, "General")
+            writer = XmlUtilities.WriteProperties(writer, Me, "General")
             writer = m_activeWords.WriteXml(writer, "ActiveWords")
             ' note: use custom write/read methods
             ' mytable writes the word array (with geometry)
@@ -525,7 +540,7 @@ Namespace Wordlists
         Public Overrides Function WriteOptions(ByVal writer As System.Xml.XmlTextWriter) As System.Xml.XmlTextWriter
             If writer Is Nothing Then Throw New ArgumentNullException("writer")
 
-            writer = Utilities.XmlUtilities.WriteProperties(writer, Me, "General")
+            writer = XmlUtilities.WriteProperties(writer, Me, "General")
             writer = MyBase.WriteOptions(writer)
 
             Return writer
@@ -536,7 +551,7 @@ Namespace Wordlists
 
             If myIterator IsNot Nothing Then
 
-                Utilities.XmlUtilities.ReadProperties(myIterator, Me, "General")
+                XmlUtilities.ReadProperties(myIterator, Me, "General")
                 ' The general properties are read first so that Build uses the saved Columns and
                 ' Rows before ReadTable restores the placement into that grid.
                 m_activeWords.ReadXml(myIterator, "ActiveWords", "Wordlists.WordItem")
@@ -556,7 +571,7 @@ Namespace Wordlists
         Public Overrides Sub ReadOptions(ByVal myIterator As System.Xml.XPath.XPathNodeIterator)
 
             If myIterator IsNot Nothing Then
-                Utilities.XmlUtilities.ReadProperties(myIterator, Me, "General")
+                XmlUtilities.ReadProperties(myIterator, Me, "General")
                 MyBase.ReadOptions(myIterator)
             End If
 

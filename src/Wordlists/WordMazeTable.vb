@@ -103,6 +103,7 @@ Namespace Wordlists
             ByVal allowDiagonal As Boolean)
 
             m_keyCells.Clear()
+            m_currentCellPathBest.Clear()
 
             UnplacedWords.Clear()
             PlacedWordIndexes.Clear()
@@ -182,8 +183,8 @@ Namespace Wordlists
                 Next
                 If Not doBreak Then Exit For
             Next
-            ' Lays the trail from the last pass along m_currentCellPathBest, reading trail.Length
-            ' entries from that path.
+            ' Lays the trail from the last pass along m_currentCellPathBest, as far as both the
+            ' trail and that path reach.
             PlaceWordTrail(trail)
             AddFillLetters()
         End Sub
@@ -277,7 +278,7 @@ Namespace Wordlists
         ''' </summary>
         Private Sub PlaceWordTrail(ByVal trail As String)
             Dim index As Integer
-            For i As Integer = 0 To trail.Length - 1
+            For i As Integer = 0 To Math.Min(trail.Length, m_currentCellPathBest.Count) - 1
                 If i = 0 Then m_cells(CInt(m_currentCellPathBest.Item(i))).IsFirstLetter = True
                 m_cells(CInt(m_currentCellPathBest.Item(i))).OriginalText = trail.Substring(i, 1)
                 m_cells(CInt(m_currentCellPathBest.Item(i))).IsKey = True
@@ -397,8 +398,7 @@ Namespace Wordlists
                     .Width = m_cellWidth
                     .Height = m_cellWidth
                     .Refresh(myFont, color, keyColor)
-                    ' Text is the displayed, case-changed form of OriginalText. BadWordCheck reads
-                    ' Text, so its result depends on the case chosen here.
+                    ' Text is the displayed, case-changed form of OriginalText.
                     .Text = StringUtilities.ChangeTextCase(.OriginalText, textCase)
                 End With
             Next
@@ -406,8 +406,8 @@ Namespace Wordlists
 
         ''' <summary>
         ''' Counts columns (read top to bottom) and rows (read left to right) whose joined text
-        ''' IsBadWord flags, passing each line whole. Before Refresh sets Text, every line is empty
-        ''' and skipped, so the count is 0.
+        ''' IsBadWord flags, passing each line whole. It reads OriginalText, so it works right after
+        ''' PlaceWords, before Refresh has set Text.
         ''' </summary>
         Public Function BadWordCheck() As Integer
             Dim trail As String = String.Empty
@@ -419,7 +419,7 @@ Namespace Wordlists
                 For j As Integer = 0 To m_rows.Count - 1
                     ' Row-major index: with 5 columns, row 2 of column 3 is 5 * 2 + 3 = 13.
                     index = m_columns.Count * j + i
-                    trail += m_cells(index).Text
+                    trail += m_cells(index).OriginalText
                 Next
                 If trail <> String.Empty Then
                     If Utilities.IsBadWord(trail, True) Then
@@ -432,7 +432,7 @@ Namespace Wordlists
                 trail = String.Empty
                 For j As Integer = 0 To m_columns.Count - 1
                     index = m_columns.Count * i + j
-                    trail += m_cells(index).Text
+                    trail += m_cells(index).OriginalText
                 Next
                 If trail <> String.Empty Then
                     If Utilities.IsBadWord(trail, True) Then

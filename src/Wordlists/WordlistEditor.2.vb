@@ -52,18 +52,18 @@ Partial Public Class WordlistEditor
 
     End Sub
 
-    Private Sub WordListEditor_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub WordListEditor_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
         ' Cancelling stops the form's own help-button handling, so only the help file topic is
         ' shown.
         e.Cancel = True
         Help.ShowHelp(Me, Application.StartupPath + FormWorkspace.HelpFile, "WordListEditor.htm")
     End Sub
 
-    Private Sub WordListEditor_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs)
+    Private Sub WordListEditor_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
         Help.ShowHelp(Me, Application.StartupPath + FormWorkspace.HelpFile, "WordListEditor.htm")
     End Sub
 
-    Private Sub WordListEditor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub WordListEditor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Only an OK close is checked with OkToClose; when it returns False, closing is cancelled.
         If DialogResult = Windows.Forms.DialogResult.OK Then
             DataGridView1.Update()
@@ -117,7 +117,7 @@ Partial Public Class WordlistEditor
         GC.Collect()
     End Sub
 
-    Private Sub WordListEditor_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub WordListEditor_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         ' Same rule as in FormClosing: only Normal-state bounds are saved.
         If WindowState = FormWindowState.Normal Then
             FormWorkspace.AppSettings.WordlistEditorLocationSize.Height = Me.Height
@@ -146,7 +146,7 @@ Partial Public Class WordlistEditor
         End If
     End Sub
 
-    Private Sub ButtonItemOpenAppend_ExpandChange(ByVal Sender As Object, ByVal e As System.EventArgs)
+    Private Sub ButtonItemOpenAppend_ExpandChange(ByVal Sender As Object, ByVal e As System.EventArgs) Handles ButtonItemOpenAppend.ExpandChange
         If ButtonItemOpenAppend.Expanded Then
             ShowRecentWordListsForAppend()
         End If
@@ -160,7 +160,7 @@ Partial Public Class WordlistEditor
         Open(False)
     End Sub
 
-    Private Sub ButtonItemOpenAppend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonItemOpenAppend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemOpenAppend.Click
         Open(True)
     End Sub
 
@@ -207,7 +207,7 @@ Partial Public Class WordlistEditor
         ShowDictionary()
     End Sub
 
-    Private Sub ButtonItemFillDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonItemFillDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemFillDown.Click
         ' The undo step is added after the change so it holds the new state.
         FillDown()
         AddUndo()
@@ -278,11 +278,11 @@ Partial Public Class WordlistEditor
         ItemActivation(True)
     End Sub
 
-    Private Sub ButtonItemDeactivateAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonItemDeactivateAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemDeactivateAll.Click
         ItemActivation(False)
     End Sub
 
-    Private Sub ButtonItemFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonItemFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemFilter.Click
         SelectionFilter()
     End Sub
 
@@ -294,11 +294,11 @@ Partial Public Class WordlistEditor
         Redo()
     End Sub
 
-    Private Sub ButtonItemSymbols_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonItemSymbols_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemSymbols.Click
         InsertSymbol()
     End Sub
 
-    Private Sub ButtonItemCharacterMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonItemCharacterMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemCharacterMap.Click
         LaunchCharacterMap()
     End Sub
 

@@ -228,7 +228,7 @@ Partial Public Class WordlistEditor
                     For Each cl As FilterClassification In FilterClassifications
 
                         If cl.Selected Then
-                            If (row.Cells(3).Value IsNot Nothing) Then
+                            If (row.Cells(4).Value IsNot Nothing) Then
                                 cls = CType(row.Cells(4).Value, String).Trim
                                 If cls.Trim <> String.Empty Then
                                     If cls.Trim = cl.Value.Trim Then
@@ -296,7 +296,7 @@ Partial Public Class WordlistEditor
                 For Each cls As FilterClassification In FilterClassifications
 
                     If cls.Selected Then
-                        If (row.Cells(3).Value IsNot Nothing) Then
+                        If (row.Cells(4).Value IsNot Nothing) Then
                             val = CType(row.Cells(4).Value, String)
                             If val.Trim <> String.Empty Then
                                 If val = cls.Value Then

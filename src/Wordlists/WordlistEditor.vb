@@ -113,7 +113,7 @@ Partial Public Class WordlistEditor
     Private _wordPool As TCollection(Of WordItem)
     Private _filterLevels As TCollection(Of FilterLevel)
     Private _filterClassifications As TCollection(Of FilterClassification)
-    Private _undoRedo As UndoRedo
+    Private _undoRedo As WordlistUndoRedo
 
 End Class
 End Namespace

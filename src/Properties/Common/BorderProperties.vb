@@ -1,5 +1,5 @@
 Imports System.Drawing
-Imports ZallaLor.VocabularyWF5.Utility
+Imports ZallaLor.VocabularyWF5.Utilities
 Imports ZallaLor.VocabularyWF5.Properties.Editors
 Imports ZallaLor.VocabularyWF5.Enumerations
 Imports VisualHint.SmartPropertyGrid

@@ -19,7 +19,7 @@ Public Class EditorColumnsControl
         Font = New Font(defaultFont.Name, 9.75!, defaultFont.Style)
     End Sub
 
-    Private Sub EditorColumnsControl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub EditorColumnsControl_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         ' Seven rows at an ItemHeight of 17 give 119 pixels, with no scroll bar.
         Me.Height = ListBox1.ItemHeight * ListBox1.Items.Count
     End Sub
@@ -58,7 +58,7 @@ Public Class EditorColumnsControl
         EditorService.CloseDropDown()
     End Sub
 
-    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox1.SelectedIndexChanged
+    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
         Select Case ListBox1.SelectedIndex
             Case 0
                 Columns = Enumerations.AnswerBankColumnsEnumeration.Auto

@@ -20,7 +20,7 @@ Public Class EditorMissingLettersControl
         Font = New Font(defaultFont.Name, 9.75!, defaultFont.Style)
     End Sub
 
-    Private Sub EditorColumnsControl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub EditorColumnsControl_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         ' This fits all rows without scrolling. For example, an ItemHeight of 17 times ten items
         ' gives 170 pixels.
         Me.Height = ListBox1.ItemHeight * ListBox1.Items.Count
@@ -69,7 +69,7 @@ Public Class EditorMissingLettersControl
         EditorService.CloseDropDown()
     End Sub
 
-    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox1.SelectedIndexChanged
+    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
         Select Case ListBox1.SelectedIndex
             Case 0
                 Letters = Enumerations.MissingLettersEnumeration.Custom
