@@ -711,15 +711,29 @@ Partial Public Class UDocument
     End Sub
 
     ''' <summary>
-    ''' Prints pages fromPage to toPage (1-based; every second page when evenOrOddPages) as
-    ''' documentCopies worksheets and keyCopies answer keys through MyPrintDocument. Collated
-    ''' copies print whole sets, uncollated ones each page the number of times; with regenerate
-    ''' every set after the first is printed from newly generated activities, its key with it.
+    ''' Prints pages fromPage to toPage through MyPrintDocument as PreparePrintJob sets them out.
     ''' </summary>
     Friend Sub PrintDocumentPages(ByVal documentCopies As Integer, ByVal keyCopies As Integer, ByVal collate As Boolean, _
                                   ByVal regenerate As Boolean, ByVal fromPage As Integer, ByVal toPage As Integer, _
                                   ByVal evenOrOddPages As Boolean)
+        If Not PreparePrintJob(documentCopies, keyCopies, collate, regenerate, fromPage, toPage, evenOrOddPages) Then Return
+        MyPrintDocument.DocumentName = Title
+        MyPrintDocument.Print()
+    End Sub
+
+    ''' <summary>
+    ''' Sets out the sheets to print: pages fromPage to toPage (1-based; every second page when
+    ''' evenOrOddPages) as documentCopies worksheets and keyCopies answer keys. Collated copies
+    ''' print whole sets, uncollated ones each page the number of times; with regenerate every
+    ''' set after the first is printed from newly generated activities, its key with it. False
+    ''' when there is nothing to print.
+    ''' </summary>
+    Friend Function PreparePrintJob(ByVal documentCopies As Integer, ByVal keyCopies As Integer, ByVal collate As Boolean, _
+                                    ByVal regenerate As Boolean, ByVal fromPage As Integer, ByVal toPage As Integer, _
+                                    ByVal evenOrOddPages As Boolean) As Boolean
         m_evenOrOddPages = evenOrOddPages
+        m_printPageCount = 0
+        m_printJob.Clear()
         fromPage = Math.Max(1, fromPage)
         If toPage < 1 OrElse toPage > DocumentPages.Pages.Count Then toPage = DocumentPages.Pages.Count
 
@@ -729,9 +743,7 @@ Partial Public Class UDocument
             pageIndexes.Add(pageNumber - 1)
             pageNumber += If(m_evenOrOddPages, 2, 1)
         End While
-        If pageIndexes.Count = 0 Then Return
 
-        m_printJob.Clear()
         If regenerate Then
             For copy As Integer = 0 To Math.Max(documentCopies, keyCopies) - 1
                 Dim regenerateBefore As Boolean = copy > 0
@@ -749,11 +761,8 @@ Partial Public Class UDocument
             AddPrintSet(pageIndexes, documentCopies, False, False)
             AddPrintSet(pageIndexes, keyCopies, True, False)
         End If
-        If m_printJob.Count = 0 Then Return
-
-        MyPrintDocument.DocumentName = Title
-        MyPrintDocument.Print()
-    End Sub
+        Return m_printJob.Count > 0
+    End Function
 
     ''' <summary>Each page copiesOfEachPage times, in page order.</summary>
     Private Sub AddPrintSet(ByVal pageIndexes As List(Of Integer), ByVal copiesOfEachPage As Integer, _
@@ -775,28 +784,35 @@ Partial Public Class UDocument
     End Sub
 
     ''' <summary>
-    ''' Draws the next sheet of the print job at full size; the page coordinates count from the
-    ''' paper edge, the printer's from its hard margins.
+    ''' The page coordinates count from the paper edge, the printer's from its hard margins.
     ''' </summary>
     Private Sub MyPrintDocument_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles MyPrintDocument.PrintPage
+        Dim offsetLeft, offsetTop As Integer
+        Try
+            offsetLeft = CInt(e.PageSettings.HardMarginX)
+            offsetTop = CInt(e.PageSettings.HardMarginY)
+        Catch ex As InvalidPrinterException
+        End Try
+        e.HasMorePages = PrintNextSheet(e.Graphics, offsetLeft, offsetTop)
+    End Sub
+
+    ''' <summary>
+    ''' Draws the next sheet of the print job at full size as a printed page (with the
+    ''' evaluation banner where it applies); True while more sheets follow.
+    ''' </summary>
+    Friend Function PrintNextSheet(ByVal graphics As Graphics, ByVal offsetLeft As Integer, ByVal offsetTop As Integer) As Boolean
         Do While m_printPageCount < m_printJob.Count
             Dim jobPage As PrintJobPage = m_printJob(m_printPageCount)
             m_printPageCount += 1
             If jobPage.RegenerateBefore Then GenerateActivities()
             If IsValidPageIndex(jobPage.PageIndex) Then
                 m_printKey = jobPage.DrawKey
-                Dim offsetLeft, offsetTop As Integer
-                Try
-                    offsetLeft = CInt(e.PageSettings.HardMarginX)
-                    offsetTop = CInt(e.PageSettings.HardMarginY)
-                Catch ex As InvalidPrinterException
-                End Try
-                DocumentPages.Pages(jobPage.PageIndex).Draw(e.Graphics, offsetLeft, offsetTop, 1.0F, m_printKey, True)
+                DocumentPages.Pages(jobPage.PageIndex).Draw(graphics, offsetLeft, offsetTop, 1.0F, m_printKey, True)
                 Exit Do
             End If
         Loop
-        e.HasMorePages = m_printPageCount < m_printJob.Count
-    End Sub
+        Return m_printPageCount < m_printJob.Count
+    End Function
 #End Region
 
 End Class

@@ -155,6 +155,7 @@ Namespace Wordlists
 
             'CluesBank
             HasCluesBank = True
+            CluesBank.Visible = True
             HasSubNumbering = False
             CluesBank.IgnoreNumberingDirection = True
         End Sub

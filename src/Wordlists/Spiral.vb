@@ -364,6 +364,7 @@ Public Class Spiral
 
       HasWordBank = True            'activity uses word bank
       HasCluesBank = True           'number of questions limited to available words
+      CluesBank.Visible = True
       HasSubNumbering = False       'Designates a subordinate numbering sequence for one activity.
       CluesBank.IgnoreNumberingDirection = True
       NumberOfQuestions = 10     'default for a new document

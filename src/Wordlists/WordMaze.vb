@@ -265,6 +265,7 @@ Namespace Wordlists
 
             HasWordBank = True
             HasCluesBank = True
+            CluesBank.Visible = True
             HasSubNumbering = False
 
             ' by default, gap-filling activities use a separated clues numbering area

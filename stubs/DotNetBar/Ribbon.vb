@@ -31,7 +31,7 @@ Namespace DevComponents.DotNetBar
             End Get
             Set(ByVal value As RibbonPanel)
                 m_panel = value
-                ItemChanged()
+                If m_owner IsNot Nothing Then m_owner.OnItemsChanged()
             End Set
         End Property
 

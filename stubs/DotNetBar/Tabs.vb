@@ -217,7 +217,7 @@ Namespace DevComponents.DotNetBar
             End Get
             Set(ByVal value As Control)
                 m_attached = value
-                ItemChanged()
+                If m_owner IsNot Nothing Then m_owner.OnItemsChanged()
             End Set
         End Property
 
