@@ -101,7 +101,7 @@ Partial Friend Class FormExceptions
 
     Private Sub SendReport()
         Try
-            Dim myReport As New FogBugz.BugReport("http://www.company.example/fogbugz/scoutSubmit.asp", "scoutuser")
+            Dim myReport As New FogBugz.BugReport(FormWorkspace.AppSettings.BugReportUrl, "scoutuser")
             myReport.Project = "New Bugs"
             myReport.Area = "Submitted Bugs"
 

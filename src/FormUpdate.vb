@@ -24,7 +24,7 @@ Public Class FormUpdate
 
         Try
             Using client As New System.Net.WebClient()
-                Dim url As New Uri("http://www.vendor.example/common/versions/vocabularyworksheetfactory.txt")
+                Dim url As New Uri(FormWorkspace.AppSettings.UpdateVersionUrl)
                 Dim stream As New System.IO.StreamReader(client.OpenRead(url))
                 Dim version As String = stream.ReadToEnd()
                 stream.Close()

@@ -295,6 +295,31 @@ Public Class MyApplicationSettings
         End Set
     End Property
 
+    ''' <summary>
+    ''' Where Check for Updates reads the latest version, and where error reports are sent.
+    ''' </summary>
+    Private _UpdateVersionUrl As String = "http://www.vendor.example/common/versions/vocabularyworksheetfactory.txt"
+    <Browsable(True)> _
+   Public Property UpdateVersionUrl() As String
+        Get
+            Return _UpdateVersionUrl
+        End Get
+        Set(ByVal Value As String)
+            _UpdateVersionUrl = Value
+        End Set
+    End Property
+
+    Private _BugReportUrl As String = "http://www.company.example/fogbugz/scoutSubmit.asp"
+    <Browsable(True)> _
+   Public Property BugReportUrl() As String
+        Get
+            Return _BugReportUrl
+        End Get
+        Set(ByVal Value As String)
+            _BugReportUrl = Value
+        End Set
+    End Property
+
     Private _FolderEpigraphs As String = String.Empty
     <Browsable(True)> _
    Public Property FolderEpigraphs() As String

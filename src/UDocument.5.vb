@@ -375,7 +375,7 @@ Partial Public Class UDocument
         Dim activeElement As Element = activeSection.AcquireActiveElement()
         If activeElement Is Nothing Then Return 0
 
-        Return activeElement.ElementType
+        Return DocumentDisplay.Sections(activeSection.Index).Column.Width
 
     End Function
 

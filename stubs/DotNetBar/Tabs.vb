@@ -601,6 +601,7 @@ Namespace DevComponents.DotNetBar
         Private ReadOnly m_tabs As TabsCollection
         Private ReadOnly m_strip As TabStripLogic
         Private m_selected As TabItem
+        Private m_creating As Boolean
 
         Public Event SelectedTabChanged As EventHandler(Of TabStripTabChangedEventArgs)
         ''' <summary>Raised by a tab's close button; unless cancelled the tab and its panel are then removed.</summary>
@@ -671,7 +672,7 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        ''' <summary>Adds a tab with a new, empty page panel and returns it.</summary>
+        ''' <summary>Adds a tab with a new, empty page panel and returns it; it is not selected (set SelectedTab when its page is filled).</summary>
         Public Function CreateTab(ByVal text As String) As TabItem
             Dim tab As New TabItem()
             Dim panel As New TabControlPanel()
@@ -681,7 +682,12 @@ Namespace DevComponents.DotNetBar
             tab.AttachedControl = panel
             tab.m_ownsPanel = True
             Controls.Add(panel)
-            m_tabs.Add(tab)
+            m_creating = True
+            Try
+                m_tabs.Add(tab)
+            Finally
+                m_creating = False
+            End Try
             Return tab
         End Function
 
@@ -701,7 +707,7 @@ Namespace DevComponents.DotNetBar
                 m_selected = If(m_tabs.Count > 0, m_tabs(m_tabs.Count - 1), Nothing)
                 UpdatePanels()
                 RaiseEvent SelectedTabChanged(Me, New TabStripTabChangedEventArgs(old, m_selected))
-            ElseIf m_selected Is Nothing AndAlso m_tabs.Count > 0 Then
+            ElseIf m_selected Is Nothing AndAlso m_tabs.Count > 0 AndAlso Not m_creating Then
                 SelectedTab = m_tabs(0)
             Else
                 UpdatePanels()
