@@ -158,7 +158,7 @@ Namespace Items
                     If character.OverScore Then
                         ' Short lines with a gap between them, one per letter.
                         Dim inset As Integer = Math.Max(1, character.GlyphWidth \ 10)
-                        DrawAnswerLine(graphics, characterLeft + inset, characterLeft + character.GlyphWidth - inset, characterTop, offsetLeft, offsetTop, zoom)
+                        DrawAnswerLine(graphics, characterLeft + inset, characterLeft + character.GlyphWidth - inset, characterTop - 3, offsetLeft, offsetTop, zoom)
                     End If
                 Next
 

@@ -1,7 +1,7 @@
 Namespace Miscellaneous
 
     ''' <summary>
-    ''' The words the Boggle solver accepts: lower-case words of 3 to 17 letters a to z, grouped by
+    ''' The words the Boggle solver accepts: lower-case words of 3 to 17 letters a to z with a vowel, grouped by
     ''' first letter in DictTable, each group sorted so that prefixes can be looked up. The words
     ''' come from the first word list found among WordListPaths (one word a line; a Hunspell .dic
     ''' file also serves, its affix flags being dropped). Words with capitals (names), apostrophes
@@ -99,6 +99,8 @@ Namespace Miscellaneous
             For Each c As Char In word
                 If c < "a"c OrElse c > "z"c Then Return
             Next
+            ' Abbreviations such as "tsp" have no vowel.
+            If word.IndexOfAny("aeiouy".ToCharArray) < 0 Then Return
             Dim group As List(Of String) = Nothing
             If Not m_dictTable.TryGetValue(word(0), group) Then
                 group = New List(Of String)

@@ -215,7 +215,7 @@ Namespace Miscellaneous
 
                 ' A row closes when it is full or the entries run out.
                 If column = columnCount - 1 OrElse i = m_items.Count - 1 Then
-                    Dim rowHeight As Integer
+                    Dim rowHeight As Integer = 0
                     For Each rowItem As Items.Item In stack.MyItems
                         rowHeight = Math.Max(rowHeight, rowItem.Height)
                     Next

@@ -20,7 +20,29 @@ Namespace TextActivities
             KeyColor = System.Drawing.Color.Red
         End Sub
 
-        <Browsable(True)> Public Property Text() As String
+        Public Property Text() As String
+
+        ''' <summary>
+        ''' Text as character codes ("32" for a space), the form in which it is saved: the XML
+        ''' reader drops element text that is only white space, such as a space or a line break.
+        ''' </summary>
+        <Browsable(True)> Public Property TextCodes() As String
+            Get
+                Dim codes As New List(Of String)
+                For Each c As Char In If(Text, String.Empty)
+                    codes.Add(AscW(c).ToString(Globalization.CultureInfo.InvariantCulture))
+                Next
+                Return String.Join(",", codes.ToArray)
+            End Get
+            Set(ByVal value As String)
+                Dim newText As New System.Text.StringBuilder
+                For Each code As String In If(value, String.Empty).Split(","c)
+                    Dim number As Integer
+                    If Integer.TryParse(code.Trim, Globalization.NumberStyles.Integer, Globalization.CultureInfo.InvariantCulture, number) Then newText.Append(ChrW(number))
+                Next
+                Text = newText.ToString
+            End Set
+        End Property
 
         <Browsable(True)> Public Property Font() As Font
 

@@ -317,7 +317,7 @@ Namespace TextActivities
                 Next
 
                 ' Places along the line; the correct word goes on the margin line of the key.
-                Dim x As Single
+                Dim x As Single = 0
                 For Each character As RichTextCharacter In row.Characters
                     SetCharacterMetrics(character, kerning)
                     character.Left = CInt(x)
@@ -442,13 +442,12 @@ Namespace TextActivities
                 If s_measureGraphics Is Nothing Then
                     s_measureBitmap = New Bitmap(1, 1)
                     s_measureGraphics = Graphics.FromImage(s_measureBitmap)
-                    s_measureGraphics.PageUnit = GraphicsUnit.Point
                     s_measureGraphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                 End If
                 Using format As StringFormat = TypographicFormat()
-                    ' The font size is in points, like the page unit, so the width comes in points.
-                    Dim points As Single = s_measureGraphics.MeasureString(text, font, New PointF(0, 0), format).Width
-                    width = points * 100.0F / 72.0F
+                    ' Measured in device pixels, then turned into 100ths of an inch.
+                    Dim pixels As Single = s_measureGraphics.MeasureString(text, font, New PointF(0, 0), format).Width
+                    width = pixels * 100.0F / s_measureGraphics.DpiX
                 End Using
                 s_widthCache(key) = width
                 Return width
