@@ -230,7 +230,7 @@ Public Class Boggle
         Using myForm As New FormBadWordOptions
             Dim myResult As DialogResult = myForm.ShowDialog
             If myResult = Windows.Forms.DialogResult.OK Then
-                Me.GenerateNewData()
+                Me.ExerciseSetGenerate()
             End If
         End Using
         Return True

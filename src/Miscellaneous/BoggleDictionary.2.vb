@@ -1,11 +1,11 @@
 Namespace Miscellaneous
 
     ''' <summary>
-    ''' The words the Boggle solver accepts: lower-case words of 3 to 17 letters a to z with a vowel, grouped by
-    ''' first letter in DictTable, each group sorted so that prefixes can be looked up. The words
-    ''' come from the first word list found among WordListPaths (one word a line; a Hunspell .dic
-    ''' file also serves, its affix flags being dropped). Words with capitals (names), apostrophes
-    ''' or other letters are left out.
+    ''' The words the Boggle solver accepts: lower-case words of 3 to 17 letters a to z with a
+    ''' vowel, grouped by first letter in DictTable, each group sorted so that prefixes can be
+    ''' looked up. The words come from the first word list found among WordListPaths (one word a
+    ''' line; a Hunspell .dic file also serves, its affix flags being dropped). Words with capitals
+    ''' (names), apostrophes or other letters are left out.
     ''' </summary>
     Partial Public Class BoggleDictionary
 

@@ -125,46 +125,46 @@ Public Class Cryptogram
         Dim myDecoderItem As DecoderItem
         Dim myIntegers As TCollection(Of Integer) = Utilities.GetRandomizedIntegers(myLangScript.Length)
 
-            Select Case MyDecoderProperties.DecoderType
-                Case DecoderTypeEnumeration.Alphabetic
-                    ' Each key gets the script letter at the randomized index. The text loop stops
-                    ' at the first matching DScript, so the code can only be decoded if myIntegers
-                    ' holds no repeated index.
-                    For i As Integer = 0 To (myLangScript.Length - 1)
-                        myDecoderItem = New DecoderItem
-                        myDecoderItem.DKey = myLangScript.Substring(i, 1)
-                        myIndex = myIntegers.Item(i)
-                        myDecoderItem.DScript = myLangScript.Substring(myIndex, 1)
-                        m_myDecoder.Add(myDecoderItem)
-                    Next
-                ' Each key gets the preceding letter, wrapping at the start. With A to Z, key B
-                ' has script A and key A has script Z, so the plain letter A prints as B and Z
-                ' prints as A.
-                Case DecoderTypeEnumeration.LetterBefore
-                    For i As Integer = 0 To (myLangScript.Length - 1)
-                        myDecoderItem = New DecoderItem
-                        myDecoderItem.DKey = myLangScript.Substring(i, 1)
-                        If (i = 0) Then
-                            myDecoderItem.DScript = myLangScript.Substring(myLangScript.Length - 1, 1)
-                        Else
-                            myDecoderItem.DScript = myLangScript.Substring(i - 1, 1)
-                        End If
-                        m_myDecoder.Add(myDecoderItem)
-                    Next
-                ' Each key gets the following letter, wrapping at the end. Key A has script B and
-                ' key Z has script A, so the plain letter B prints as A and A prints as Z.
-                Case DecoderTypeEnumeration.LetterAfter
-                    For i As Integer = 0 To (myLangScript.Length - 1)
-                        myDecoderItem = New DecoderItem
-                        myDecoderItem.DKey = myLangScript.Substring(i, 1)
-                        If (i = (myLangScript.Length - 1)) Then
-                            myDecoderItem.DScript = myLangScript.Substring(0, 1)
-                        Else
-                            myDecoderItem.DScript = myLangScript.Substring(i + 1, 1)
-                        End If
-                        m_myDecoder.Add(myDecoderItem)
-                    Next
-            End Select
+        Select Case MyDecoderProperties.DecoderType
+            Case DecoderTypeEnumeration.Alphabetic
+                ' Each key gets the script letter at the randomized index. The text loop stops
+                ' at the first matching DScript, so the code can only be decoded if myIntegers
+                ' holds no repeated index.
+                For i As Integer = 0 To (myLangScript.Length - 1)
+                    myDecoderItem = New DecoderItem
+                    myDecoderItem.DKey = myLangScript.Substring(i, 1)
+                    myIndex = myIntegers.Item(i)
+                    myDecoderItem.DScript = myLangScript.Substring(myIndex, 1)
+                    m_myDecoder.Add(myDecoderItem)
+                Next
+            ' Each key gets the preceding letter, wrapping at the start. With A to Z, key B
+            ' has script A and key A has script Z, so the plain letter A prints as B and Z
+            ' prints as A.
+            Case DecoderTypeEnumeration.LetterBefore
+                For i As Integer = 0 To (myLangScript.Length - 1)
+                    myDecoderItem = New DecoderItem
+                    myDecoderItem.DKey = myLangScript.Substring(i, 1)
+                    If (i = 0) Then
+                        myDecoderItem.DScript = myLangScript.Substring(myLangScript.Length - 1, 1)
+                    Else
+                        myDecoderItem.DScript = myLangScript.Substring(i - 1, 1)
+                    End If
+                    m_myDecoder.Add(myDecoderItem)
+                Next
+            ' Each key gets the following letter, wrapping at the end. Key A has script B and
+            ' key Z has script A, so the plain letter B prints as A and A prints as Z.
+            Case DecoderTypeEnumeration.LetterAfter
+                For i As Integer = 0 To (myLangScript.Length - 1)
+                    myDecoderItem = New DecoderItem
+                    myDecoderItem.DKey = myLangScript.Substring(i, 1)
+                    If (i = (myLangScript.Length - 1)) Then
+                        myDecoderItem.DScript = myLangScript.Substring(0, 1)
+                    Else
+                        myDecoderItem.DScript = myLangScript.Substring(i + 1, 1)
+                    End If
+                    m_myDecoder.Add(myDecoderItem)
+                Next
+        End Select
 
         EncodeText(myLangScript)
 
