@@ -207,7 +207,11 @@ Namespace Sentences
         Private Sub GridToCollection()
             ' EndEdit commits the cell being typed in, so its latest text is read back. Rows with
             ' no text or only whitespace are skipped; kept text is stored untrimmed.
+            ' Under Mono, EndEdit raises CellValueChanged again, whose undo step would come back here.
+            Dim blocked As Boolean = m_blockGridEvents
+            m_blockGridEvents = True
             DataGridView1.EndEdit()
+            m_blockGridEvents = blocked
             DataGridView1.Update()
             m_sentences.Clear()
             Dim aSentence As Sentence
@@ -454,6 +458,8 @@ Namespace Sentences
         ''' numbered 6.
         ''' </summary>
         Private Sub NewRowUpdate(ByVal rowIndex As Integer)
+            ' Under Mono the index names the typed row itself, not the new-entry row after it.
+            If rowIndex < DataGridView1.Rows.Count AndAlso Not DataGridView1.Rows(rowIndex).IsNewRow Then rowIndex += 1
             If rowIndex > 0 Then
                 If DataGridView1.Rows(rowIndex - 1).Cells(0).Value Is Nothing Then
                     DataGridView1.Rows(rowIndex - 1).Cells(0).Value = rowIndex

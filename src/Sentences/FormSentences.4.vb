@@ -45,6 +45,8 @@ Partial Public Class FormSentences
 #Region "Form"
 
     Private Sub FormSentences_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Mono leaves no room for the text of a cell with padding in a row of the usual height.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then DataGridView1.DefaultCellStyle.Padding = Padding.Empty
         m_sentences = New TCollection(Of Sentence)
         GetNewContextMenuStrip()
         DataGridView1.Font = New Font(FormWorkspace.AppSettings.DefaultEditorFont.Name, FormWorkspace.AppSettings.DefaultEditorFont.Size, FormWorkspace.AppSettings.DefaultEditorFont.Style)

@@ -36,7 +36,7 @@ Namespace TextActivities
         ''' blanked instead. The validator keeps it within 1 to 15.
         ''' </summary>
         <Browsable(True), PropertyValidator(GetType(PropertyValidatorMinMax), 1, 15)>
-        Public Property MinimumWordLength() As Integer = 3
+        Public Property MinimumWordLength() As Integer = 4
 
         ''' <summary>
         ''' Passed to ProcessTextForCloze as the answer line length. The validator keeps it within 1

@@ -15,6 +15,7 @@ Namespace TextActivities
         Private ReadOnly m_wordTexts As New List(Of String)
         Private ReadOnly m_marked As New List(Of Integer)
         Private ReadOnly m_picked As New SortedSet(Of Integer)
+        Private ReadOnly m_wordColors As New List(Of Color)
 
         Friend WithEvents RichTextBox1 As New RichTextBox
         Friend WithEvents ComboBoxIncrement As New ComboBox
@@ -41,6 +42,8 @@ Namespace TextActivities
             Dim text As String = RichTextBox1.Text
             For Each word As TextWord In m_words
                 m_wordTexts.Add(text.Substring(word.Start, word.Length))
+                RichTextBox1.Select(word.Start, word.Length)
+                m_wordColors.Add(If(RichTextBox1.SelectionColor.IsEmpty, RichTextBox1.ForeColor, RichTextBox1.SelectionColor))
             Next
             For Each number As Integer In TextWords.SplitNumbers(cloze.ClozeWords)
                 If number >= 0 AndAlso number < m_words.Count Then m_picked.Add(number)
@@ -244,9 +247,14 @@ Namespace TextActivities
             ShowCount()
         End Sub
 
+        ''' <summary>
+        ''' A blank is shown in red on gold; a word that is not a blank gets its own colour back.
+        ''' </summary>
         Private Sub HighlightWord(ByVal index As Integer)
+            Dim picked As Boolean = m_picked.Contains(index)
             RichTextBox1.Select(m_words(index).Start, m_words(index).Length)
-            RichTextBox1.SelectionBackColor = If(m_picked.Contains(index), Color.Gold, RichTextBox1.BackColor)
+            RichTextBox1.SelectionBackColor = If(picked, Color.Gold, RichTextBox1.BackColor)
+            RichTextBox1.SelectionColor = If(picked, Color.Red, m_wordColors(index))
             RichTextBox1.Select(m_words(index).Start, 0)
         End Sub
 

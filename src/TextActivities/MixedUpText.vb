@@ -243,6 +243,13 @@ Namespace TextActivities
                 XmlUtilities.ReadProperties(myIterator, Me, "General")
                 Sentences.Clear()
                 Sentences.ReadXml(myIterator, "Sentences", "TextActivities.RichTextSentence")
+                ' A sentence never ends in a space or line break, but reading its RTF may add the
+                ' paragraph mark that ends the RTF.
+                For Each sentence As RichTextSentence In Sentences
+                    Do While sentence.Characters.Count > 0 AndAlso String.IsNullOrWhiteSpace(sentence.Characters(sentence.Characters.Count - 1).Text)
+                        sentence.Characters.RemoveAt(sentence.Characters.Count - 1)
+                    Loop
+                Next
                 MyBase.ReadElement(myIterator)
             End If
         End Sub

@@ -106,7 +106,9 @@ Public Class RichTextSentence
             For intCharNum As Integer = 0 To Me.Characters.Count - 1
                 Try
                     rtc = Me.Characters(intCharNum)
-                    rtbToRtf.Select(intCharNum, 1)
+                    ' Formats to the end (later characters override), so equal characters form one
+                    ' run: Mono's RTF reader loses runs of a single character.
+                    rtbToRtf.Select(intCharNum, rtbToRtf.TextLength - intCharNum)
                     rtbToRtf.SelectionColor = rtc.Color
                     rtbToRtf.SelectionCharOffset = rtc.SelectionCharOffset
                     ' A new clone is made only when the font changes, so runs of equal fonts reuse

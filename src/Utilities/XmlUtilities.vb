@@ -225,7 +225,7 @@ Public Module XmlUtilities
             If section.LocalName = sectionName AndAlso Not HasChildElement(section, sectionName) Then
                 ' The iterator already stands on the section.
             Else
-                section = FindElement(section, sectionName, True)
+                section = If(FindElement(section, sectionName, False), FindElement(section, sectionName, True))
                 If section Is Nothing Then Return
             End If
         End If

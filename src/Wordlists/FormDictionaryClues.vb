@@ -56,6 +56,8 @@ Public Class FormDictionaryClues
 
     Private Sub FormDictionaryClues_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
+        ' Mono leaves no room for the text of a cell with padding in a row of the usual height.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then DataGridView1.DefaultCellStyle.Padding = Padding.Empty
         If TextBoxSearch.Text.Trim <> String.Empty Then
             GetDictionaryItem()
         End If

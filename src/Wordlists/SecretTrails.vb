@@ -268,7 +268,7 @@ Namespace Wordlists
                 secretTrailsExerciseBW = DirectCast(listItem, SecretTrailsExercise)
                 BadWordCount += secretTrailsExerciseBW.BadWordCheck()
             Next
-            If BadWordCount > 0 Then
+            If BadWordCount > 0 AndAlso BadWordOptions.Active Then
                 ShowBadWordWarning = True
             End If
         End Sub

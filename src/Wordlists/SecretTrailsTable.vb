@@ -278,7 +278,7 @@ Namespace Wordlists
                         Case 4
                             cell.Neighbors.AddRange(New Integer() {3, 9})
                         Case 5
-                            cell.Neighbors.AddRange(New Integer() {0, 6})
+                            cell.Neighbors.AddRange(New Integer() {0, 6, 10})
                         Case 6
                             cell.Neighbors.AddRange(New Integer() {1, 5, 7, 11})
                         Case 7
@@ -362,7 +362,7 @@ Namespace Wordlists
                         Case 4
                             cell.Neighbors.AddRange(New Integer() {3, 9, 8})
                         Case 5
-                            cell.Neighbors.AddRange(New Integer() {0, 6, 11})
+                            cell.Neighbors.AddRange(New Integer() {0, 1, 6, 10, 11})
                         Case 6
                             cell.Neighbors.AddRange(New Integer() {1, 5, 7, 11, 0, 2, 10, 12})
                         Case 7
@@ -455,9 +455,9 @@ Namespace Wordlists
                         Case 8
                             cell.Neighbors.AddRange(New Integer() {1, 7, 13, 14, 15, 9, 3, 2})
                         Case 9
-                            cell.Neighbors.AddRange(New Integer() {2, 8, 14, 15, 16, 9, 4, 3})
+                            cell.Neighbors.AddRange(New Integer() {2, 8, 14, 15, 16, 10, 4, 3})
                         Case 10
-                            cell.Neighbors.AddRange(New Integer() {3, 9, 15, 16, 17, 10, 5, 4})
+                            cell.Neighbors.AddRange(New Integer() {3, 9, 15, 16, 17, 11, 5, 4})
                         Case 11
                             cell.Neighbors.AddRange(New Integer() {5, 4, 10, 16, 17})
                         Case 12

@@ -478,10 +478,11 @@ Public Class Spiral
       ' and just make a table which is
       ' the same across as it is down.
       Dim fltPerfectSquare As Double = System.Math.Sqrt(intWordLengthSum)
-      ' CInt rounds to the nearest integer and does not truncate. For example, a total of 7
-      ' letters gives Sqrt 2.65, which becomes 3. A total of 0 letters makes this 0, and the
-      ' integer division below raises DivideByZeroException, so at least one letter is required.
-      Dim intPerfectSquare As Integer = CInt(fltPerfectSquare)
+      ' The root is rounded up, so there are never more rows than columns and the square spiral
+      ' stays inside the grid. For example, a total of 7 letters gives Sqrt 2.65, which becomes 3.
+      ' A total of 0 letters makes this 0, and the integer division below raises
+      ' DivideByZeroException, so at least one letter is required.
+      Dim intPerfectSquare As Integer = CInt(Math.Ceiling(fltPerfectSquare))
 
       'numberAcross is the number of columns
       Dim intNumberAcross As Integer = intWordLengthSum \ intPerfectSquare
@@ -491,8 +492,8 @@ Public Class Spiral
       Dim intRows As Integer
       ' Rows are the quotient, plus one when there is a remainder, and columns are the rounded
       ' root. The cells always number at least the letter count. For example, 40 letters give a
-      ' root of 6, 40 \ 6 = 6 with a remainder of 4, so the grid has 7 rows and 6 columns (42
-      ' cells). 30 letters give 6 rows and 5 columns.
+      ' root of 7, 40 \ 7 = 5 with a remainder of 5, so the grid has 6 rows and 7 columns (42
+      ' cells). 30 letters give 5 rows and 6 columns.
       If intNumberDown > 0 Then intRows = intNumberAcross + 1 Else intRows = intNumberAcross
       Dim intColumns As Integer = intPerfectSquare
       ' Now create the table

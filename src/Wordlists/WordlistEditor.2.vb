@@ -517,7 +517,11 @@ Partial Public Class WordlistEditor
     ''' <summary>Load m_words from DataGridView1</summary> 
     Private Sub GridToCollection()
         ' EndEdit commits the value still being typed, so it is included in m_words.
+        ' Under Mono, EndEdit raises CellValueChanged again, whose undo step would come back here.
+        Dim blocked As Boolean = m_blockGridEvents
+        m_blockGridEvents = True
         DataGridView1.EndEdit()
+        m_blockGridEvents = blocked
         DataGridView1.Update()
         ' m_words is rebuilt from scratch on each call; duplicate words are kept as separate
         ' items.

@@ -62,6 +62,8 @@ Partial Public Class WordlistEditor
 #Region "Form"
 
     Private Sub WordlistEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Mono leaves no room for the text of a cell with padding in a row of the usual height.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then DataGridView1.DefaultCellStyle.Padding = Padding.Empty
         DataGridView1.Font = New Font(FormWorkspace.AppSettings.DefaultEditorFont.Name, FormWorkspace.AppSettings.DefaultEditorFont.Size, FormWorkspace.AppSettings.DefaultEditorFont.Style)
         With FormWorkspace.AppSettings.WordlistEditorLocationSize
             If .Width > 0 AndAlso .Height > 0 Then
@@ -399,6 +401,8 @@ Partial Public Class WordlistEditor
     ''' A row typed into the new-entry row gets its number and starts active.
     ''' </summary>
     Private Sub NewRowUpdate(ByVal rowIndex As Integer)
+        ' Under Mono the index names the typed row itself, not the new-entry row after it.
+        If rowIndex < DataGridView1.Rows.Count AndAlso Not DataGridView1.Rows(rowIndex).IsNewRow Then rowIndex += 1
         If rowIndex > 0 AndAlso DataGridView1.Rows(rowIndex - 1).Cells(0).Value Is Nothing Then
             m_blockGridEvents = True
             DataGridView1.Rows(rowIndex - 1).Cells(0).Value = rowIndex

@@ -479,9 +479,6 @@ Namespace DevComponents.DotNetBar
 #Region "SuperTooltip"
     ''' <summary>Content of a tooltip: header and body are shown, the footer (a help link) is not.</summary>
     Public Class SuperTooltipInfo
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal headerText As String, ByVal footerText As String, ByVal bodyText As String,
                        ByVal bodyImage As Image, ByVal footerImage As Image, ByVal color As eTooltipColor)
             Me.HeaderText = headerText
@@ -527,7 +524,6 @@ Namespace DevComponents.DotNetBar
         Inherits Component
 
         Private ReadOnly m_tip As New ToolTip()
-        Private ReadOnly m_infos As New Dictionary(Of IComponent, SuperTooltipInfo)
         Private m_duration As Integer
 
         Public Sub New()
@@ -554,7 +550,6 @@ Namespace DevComponents.DotNetBar
         End Property
 
         Public Sub SetSuperTooltip(ByVal component As IComponent, ByVal info As SuperTooltipInfo)
-            If info Is Nothing Then m_infos.Remove(component) Else m_infos(component) = info
             Dim text As String = If(info Is Nothing, "", info.ToText())
             If TypeOf component Is BaseItem Then
                 Dim item As BaseItem = CType(component, BaseItem)
@@ -564,12 +559,6 @@ Namespace DevComponents.DotNetBar
                 m_tip.SetToolTip(CType(component, Control), If(text = "", Nothing, text))
             End If
         End Sub
-
-        Public Function GetSuperTooltip(ByVal component As IComponent) As SuperTooltipInfo
-            Dim info As SuperTooltipInfo = Nothing
-            m_infos.TryGetValue(component, info)
-            Return info
-        End Function
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing Then m_tip.Dispose()
@@ -590,12 +579,6 @@ Namespace DevComponents.DotNetBar.Controls
         Private ReadOnly m_fonts As New Dictionary(Of String, Font)
 
         Public Property Style As DevComponents.DotNetBar.eDotNetBarStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
-
-        Friend ReadOnly Property FontsLoaded As Boolean
-            Get
-                Return m_fontsLoaded
-            End Get
-        End Property
 
         ''' <summary>Fills the list with the names of the installed font families.</summary>
         Public Sub LoadFonts()
@@ -698,7 +681,6 @@ Namespace DevComponents.DotNetBar.Controls
 
         Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle()
         Public Property Style As DevComponents.DotNetBar.eDotNetBarStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
-        Public Property ProgressColor As Color = Color.DarkSlateGray
 
         Public Property IsRunning As Boolean
             Get
@@ -728,7 +710,7 @@ Namespace DevComponents.DotNetBar.Controls
                 Dim age As Integer = (m_step - i + 12) Mod 12
                 Dim alpha As Integer = Math.Max(30, 255 - age * 20)
                 Dim angle As Double = i * Math.PI / 6
-                Using b As New SolidBrush(Color.FromArgb(alpha, ProgressColor))
+                Using b As New SolidBrush(Color.FromArgb(alpha, Color.DarkSlateGray))
                     e.Graphics.FillEllipse(b, CSng(cx + radius * Math.Cos(angle) - dot / 2), CSng(cy + radius * Math.Sin(angle) - dot / 2), dot, dot)
                 End Using
             Next

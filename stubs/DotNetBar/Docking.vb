@@ -173,14 +173,6 @@ Namespace DevComponents.DotNetBar
         Private m_control As Control
         Private m_width As Integer
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal name As String, ByVal text As String)
-            Me.Name = name
-            Me.Text = text
-        End Sub
-
         Public Property Control As Control
             Get
                 Return m_control

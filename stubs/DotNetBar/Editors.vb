@@ -12,18 +12,9 @@ Namespace DevComponents.Editors
     Public Class ComboItem
         Inherits Component
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal text As String)
-            Me.Text = text
-        End Sub
-
         Public Property Text As String = ""
         Public Property Image As Image
-        Public Property TextAlignment As StringAlignment = StringAlignment.Near
         Public Property TextLineAlignment As StringAlignment = StringAlignment.Near
-        Public Property Tag As Object
 
         Public Overrides Function ToString() As String
             Return Text
@@ -33,7 +24,6 @@ Namespace DevComponents.Editors
     ''' <summary>Settings of an input control's extra button.</summary>
     Public Class InputButtonSettings
         Public Property Shortcut As DevComponents.DotNetBar.eShortcut = DevComponents.DotNetBar.eShortcut.None
-        Public Property Visible As Boolean
     End Class
 
     ''' <summary>Whole-number input with up/down buttons; values outside MinValue..MaxValue are brought inside.</summary>

@@ -142,9 +142,6 @@ Namespace DevComponents.DotNetBar
 
     Public Enum eTabStripStyle
         Flat = 0
-        Office2003
-        VS2005
-        Office2007Document
         Metro
     End Enum
 
@@ -167,28 +164,13 @@ Namespace DevComponents.DotNetBar
         F7 = Keys.F7
         ShiftF7 = Keys.Shift Or Keys.F7
         CtrlA = Keys.Control Or Keys.A
-        CtrlB = Keys.Control Or Keys.B
         CtrlC = Keys.Control Or Keys.C
-        CtrlD = Keys.Control Or Keys.D
-        CtrlE = Keys.Control Or Keys.E
-        CtrlF = Keys.Control Or Keys.F
         CtrlG = Keys.Control Or Keys.G
-        CtrlH = Keys.Control Or Keys.H
-        CtrlI = Keys.Control Or Keys.I
-        CtrlJ = Keys.Control Or Keys.J
-        CtrlK = Keys.Control Or Keys.K
-        CtrlL = Keys.Control Or Keys.L
-        CtrlM = Keys.Control Or Keys.M
         CtrlN = Keys.Control Or Keys.N
         CtrlO = Keys.Control Or Keys.O
         CtrlP = Keys.Control Or Keys.P
-        CtrlQ = Keys.Control Or Keys.Q
-        CtrlR = Keys.Control Or Keys.R
         CtrlS = Keys.Control Or Keys.S
-        CtrlT = Keys.Control Or Keys.T
-        CtrlU = Keys.Control Or Keys.U
         CtrlV = Keys.Control Or Keys.V
-        CtrlW = Keys.Control Or Keys.W
         CtrlX = Keys.Control Or Keys.X
         CtrlY = Keys.Control Or Keys.Y
         CtrlZ = Keys.Control Or Keys.Z

@@ -148,12 +148,6 @@ Namespace DevComponents.DotNetBar
             End Get
         End Property
 
-        Public ReadOnly Property Parent As BaseItem
-            Get
-                Return TryCast(m_owner, BaseItem)
-            End Get
-        End Property
-
         ''' <summary>True while the item's sub-items are shown as a drop-down; a change raises ExpandChange.</summary>
         Public Property Expanded As Boolean
             Get
@@ -167,7 +161,7 @@ Namespace DevComponents.DotNetBar
         End Property
 
         ''' <summary>Raises the Click event as if the user clicked the item.</summary>
-        Public Sub RaiseClick()
+        Friend Sub RaiseClick()
             OnClick(EventArgs.Empty)
         End Sub
 
@@ -308,14 +302,6 @@ Namespace DevComponents.DotNetBar
         Private m_buttonStyle As eButtonStyle = eButtonStyle.Default
         Private m_checked As Boolean
         Private m_menu As ContextMenuStrip
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal name As String, ByVal text As String)
-            Me.Name = name
-            Me.Text = text
-        End Sub
 
         Public ReadOnly Property Shortcuts As New ShortcutsCollection()
         Public Property AutoExpandOnClick As Boolean
@@ -559,7 +545,7 @@ Namespace DevComponents.DotNetBar
 
         Friend Overrides Function MeasureView() As Size
             Dim s As Size = TextRenderer.MeasureText(If(Text = "", " ", Text), View().Font)
-            Return New Size(s.Width + PaddingLeft + PaddingRight + 6, s.Height + 8)
+            Return New Size(s.Width + PaddingLeft + PaddingRight + 6, s.Height + 2)
         End Function
 
         Friend Overrides Function CreateMenuItem() As ToolStripItem
@@ -655,12 +641,6 @@ Namespace DevComponents.DotNetBar
 
         Public Property ComboWidth As Integer = 120
 
-        Public ReadOnly Property ComboBoxEx As DevComponents.DotNetBar.Controls.ComboBoxEx
-            Get
-                Return m_combo
-            End Get
-        End Property
-
         Public ReadOnly Property Items As ComboBox.ObjectCollection
             Get
                 Return m_combo.Items
@@ -713,25 +693,6 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Public Property DropDownStyle As ComboBoxStyle
-            Get
-                Return m_combo.DropDownStyle
-            End Get
-            Set(ByVal value As ComboBoxStyle)
-                m_combo.DropDownStyle = value
-            End Set
-        End Property
-
-        ''' <summary>When set, the combo lists the installed font names.</summary>
-        Public Property FontCombo As Boolean
-            Get
-                Return m_combo.FontsLoaded
-            End Get
-            Set(ByVal value As Boolean)
-                If value AndAlso Not m_combo.FontsLoaded Then m_combo.LoadFonts()
-            End Set
-        End Property
-
         Private Sub Combo_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
             RaiseEvent SelectedIndexChanged(Me, e)
         End Sub
@@ -759,12 +720,6 @@ Namespace DevComponents.DotNetBar
 
         Private ReadOnly m_box As New TextBox()
 
-        Public Sub New()
-            AddHandler m_box.TextChanged, AddressOf Box_TextChanged
-        End Sub
-
-        Public Event InputTextChanged As EventHandler
-
         Public Property TextBoxWidth As Integer = 64
         Public Property WatermarkColor As Color = SystemColors.GrayText
 
@@ -785,10 +740,6 @@ Namespace DevComponents.DotNetBar
                 m_box.MaxLength = value
             End Set
         End Property
-
-        Private Sub Box_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
-            RaiseEvent InputTextChanged(Me, e)
-        End Sub
 
         Protected Overrides Function CreateView() As Control
             Return m_box
@@ -816,8 +767,6 @@ Namespace DevComponents.DotNetBar
         Public Event ValueChanged As EventHandler
 
         Public Property Width As Integer = 136
-        Public Property [Step] As Integer = 1
-        Public Property LabelVisible As Boolean = True
 
         Public Property Minimum As Integer
             Get
@@ -883,16 +832,15 @@ Namespace DevComponents.DotNetBar
             m_syncing = True
             track.Minimum = m_minimum
             track.Maximum = m_maximum
-            track.SmallChange = Math.Max(1, [Step])
             track.Value = m_value
             m_syncing = False
             label.Text = Text
-            label.Visible = LabelVisible AndAlso Text <> ""
+            label.Visible = Text <> ""
             label.Width = If(label.Visible, TextRenderer.MeasureText(Text, m_view.Font).Width + 6, 0)
         End Sub
 
         Friend Overrides Function MeasureView() As Size
-            Dim labelWidth As Integer = If(LabelVisible AndAlso Text <> "", TextRenderer.MeasureText(Text, View().Font).Width + 6, 0)
+            Dim labelWidth As Integer = If(Text <> "", TextRenderer.MeasureText(Text, View().Font).Width + 6, 0)
             Return New Size(Width + labelWidth, 26)
         End Function
     End Class
@@ -941,8 +889,9 @@ Namespace DevComponents.DotNetBar
             Dim h As Integer = s.Height + p.Vertical
             w = Math.Max(w, MinimumSize.Width)
             h = Math.Max(h, MinimumSize.Height)
-            If FixedSize.Width > 0 Then w = FixedSize.Width
-            If FixedSize.Height > 0 Then h = FixedSize.Height
+            ' A fixed size is kept unless the items need more room (fonts here may be wider than the designer's).
+            If FixedSize.Width > 0 Then w = Math.Max(FixedSize.Width, s.Width + p.Horizontal)
+            If FixedSize.Height > 0 Then h = Math.Max(FixedSize.Height, s.Height + p.Vertical)
             Return New Size(w, h)
         End Function
 
@@ -1040,7 +989,8 @@ Namespace DevComponents.DotNetBar
             m_downAt = New Point(-1, -1)
             MyBase.OnClick(e)
             If expand Then
-                m_item.ShowDropDown(Me)
+                ' Opened once the click is over, so the mouse release does not close the menu at once.
+                BeginInvoke(New MethodInvoker(Sub() m_item.ShowDropDown(Me)))
             Else
                 m_item.RaiseClick()
             End If

@@ -50,10 +50,6 @@ Namespace DevComponents.DotNetBar
         Friend Sub SetChecked(ByVal value As Boolean)
             m_checked = value
         End Sub
-
-        Public Sub [Select]()
-            Checked = True
-        End Sub
     End Class
 
     ''' <summary>Ribbon: tab headers over the selected tab's panel.</summary>
@@ -64,10 +60,6 @@ Namespace DevComponents.DotNetBar
         Private ReadOnly m_items As SubItemsCollection
         Private ReadOnly m_strip As TabStripLogic
         Private m_selected As RibbonTabItem
-        Private m_expanded As Boolean = True
-        Private m_expandedHeight As Integer
-
-        Public Event SelectedRibbonTabChanged As EventHandler
 
         Public Sub New()
             m_items = New SubItemsCollection(Me)
@@ -85,8 +77,6 @@ Namespace DevComponents.DotNetBar
 
         Public Property Style As eDotNetBarStyle = eDotNetBarStyle.Office2007
         Public Property CaptionVisible As Boolean
-        Public Property LicenseKey As String = ""
-        Public ReadOnly Property BackgroundStyle As New ElementStyle()
 
         Public Property SelectedRibbonTabItem As RibbonTabItem
             Get
@@ -98,25 +88,6 @@ Namespace DevComponents.DotNetBar
                 For Each t As RibbonTabItem In Tabs()
                     t.SetChecked(t Is value)
                 Next
-                UpdatePanels()
-                RaiseEvent SelectedRibbonTabChanged(Me, EventArgs.Empty)
-            End Set
-        End Property
-
-        ''' <summary>False shows only the tab headers (the ribbon is collapsed).</summary>
-        Public Property Expanded As Boolean
-            Get
-                Return m_expanded
-            End Get
-            Set(ByVal value As Boolean)
-                If value = m_expanded Then Return
-                m_expanded = value
-                If Not value Then
-                    m_expandedHeight = Height
-                    Height = m_strip.Thickness()
-                ElseIf m_expandedHeight > 0 Then
-                    Height = m_expandedHeight
-                End If
                 UpdatePanels()
             End Set
         End Property
@@ -143,9 +114,9 @@ Namespace DevComponents.DotNetBar
             End If
             Dim shown As RibbonPanel = If(m_selected Is Nothing, Nothing, m_selected.Panel)
             For Each c As Control In Controls
-                If TypeOf c Is RibbonPanel Then c.Visible = m_expanded AndAlso c Is shown
+                If TypeOf c Is RibbonPanel Then c.Visible = (c Is shown)
             Next
-            If shown IsNot Nothing AndAlso m_expanded Then
+            If shown IsNot Nothing Then
                 If shown.Parent IsNot Me Then Controls.Add(shown)
                 shown.Visible = True
                 shown.BringToFront()
@@ -167,7 +138,7 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
             MyBase.OnControlAdded(e)
             If TypeOf e.Control Is RibbonPanel Then
-                e.Control.Visible = m_expanded AndAlso m_selected IsNot Nothing AndAlso m_selected.Panel Is e.Control
+                e.Control.Visible = m_selected IsNot Nothing AndAlso m_selected.Panel Is e.Control
             End If
         End Sub
 
@@ -184,11 +155,6 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             m_strip.MouseDown(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
-            MyBase.OnMouseDoubleClick(e)
-            If m_strip.HitTest(e.Location) >= 0 Then Expanded = Not Expanded
         End Sub
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
@@ -242,12 +208,8 @@ Namespace DevComponents.DotNetBar
 
         Private Sub SelectFromStrip(ByVal index As Integer) Implements ITabSource.SelectFromStrip
             Dim tab As RibbonTabItem = CType(m_items(index), RibbonTabItem)
-            If Not m_expanded Then Expanded = True
             SelectedRibbonTabItem = tab
             tab.RaiseClick()
-        End Sub
-
-        Private Sub CloseFromStrip(ByVal index As Integer) Implements ITabSource.CloseFromStrip
         End Sub
     End Class
 

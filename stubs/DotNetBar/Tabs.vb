@@ -18,7 +18,6 @@ Namespace DevComponents.DotNetBar
         Function TabTip(ByVal index As Integer) As String
         ReadOnly Property SelectedIndex As Integer
         Sub SelectFromStrip(ByVal index As Integer)
-        Sub CloseFromStrip(ByVal index As Integer)
     End Interface
 
     ''' <summary>Measures, draws and hit-tests the tab headers of a control.</summary>
@@ -33,7 +32,6 @@ Namespace DevComponents.DotNetBar
         Friend FixedTabSize As Size = Size.Empty
         Friend HSpacing As Integer = 8
         Friend VSpacing As Integer = 4
-        Friend CloseButtons As Boolean
 
         Friend Sub New(ByVal host As Control, ByVal source As ITabSource)
             m_host = host
@@ -112,17 +110,13 @@ Namespace DevComponents.DotNetBar
                     rects(i) = New Rectangle(strip.Left, pos, strip.Width, h)
                     pos += h
                 Else
-                    Dim w As Integer = If(FixedTabSize.Width > 0, FixedTabSize.Width, s.Width + 2 * HSpacing + If(CloseButtons, 16, 0))
+                    Dim w As Integer = If(FixedTabSize.Width > 0, FixedTabSize.Width, s.Width + 2 * HSpacing)
                     rects(i) = New Rectangle(pos, strip.Top, w, strip.Height)
                     pos += w
                 End If
             Next
             m_rects = rects
         End Sub
-
-        Private Function CloseRect(ByVal r As Rectangle) As Rectangle
-            Return New Rectangle(r.Right - 16, r.Top + (r.Height - 12) \ 2, 12, 12)
-        End Function
 
         Friend Function HitTest(ByVal p As Point) As Integer
             ComputeRects()
@@ -152,14 +146,6 @@ Namespace DevComponents.DotNetBar
                 End Using
                 Dim textRect As Rectangle = r
                 textRect.Inflate(-HSpacing \ 2, 0)
-                If CloseButtons AndAlso Not Vertical Then
-                    textRect.Width -= 14
-                    Dim cr As Rectangle = CloseRect(r)
-                    Using pen As New Pen(If(isSelected, SystemColors.ControlText, SystemColors.GrayText), 1.5F)
-                        g.DrawLine(pen, cr.Left + 2, cr.Top + 2, cr.Right - 2, cr.Bottom - 2)
-                        g.DrawLine(pen, cr.Right - 2, cr.Top + 2, cr.Left + 2, cr.Bottom - 2)
-                    End Using
-                End If
                 Dim flags As TextFormatFlags = TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix Or
                     If(Vertical, TextFormatFlags.Left, TextFormatFlags.HorizontalCenter)
                 TextRenderer.DrawText(g, m_source.TabText(i), If(m_source.TabFont(i, isSelected), m_host.Font), textRect,
@@ -170,12 +156,7 @@ Namespace DevComponents.DotNetBar
         Friend Sub MouseDown(ByVal e As MouseEventArgs)
             If e.Button <> MouseButtons.Left Then Return
             Dim i As Integer = HitTest(e.Location)
-            If i < 0 Then Return
-            If CloseButtons AndAlso Not Vertical AndAlso CloseRect(m_rects(i)).Contains(e.Location) Then
-                m_source.CloseFromStrip(i)
-            Else
-                m_source.SelectFromStrip(i)
-            End If
+            If i >= 0 Then m_source.SelectFromStrip(i)
         End Sub
 
         Friend Sub MouseMove(ByVal e As MouseEventArgs)
@@ -272,8 +253,6 @@ Namespace DevComponents.DotNetBar
         Private ReadOnly m_strip As TabStripLogic
         Private m_selected As Integer = -1
 
-        Public Event SelectedTabChanged As EventHandler
-
         Public Sub New()
             m_tabs = New SubItemsCollection(Me)
             m_strip = New TabStripLogic(Me, Me)
@@ -338,18 +317,14 @@ Namespace DevComponents.DotNetBar
                 If value = m_selected Then Return
                 m_selected = value
                 UpdatePanels()
-                If value >= 0 AndAlso value < m_tabs.Count Then RaiseEvent SelectedTabChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
-        Public Property SelectedTab As SuperTabItem
+        Private ReadOnly Property SelectedTab As SuperTabItem
             Get
                 Dim i As Integer = SelectedTabIndex
                 Return If(i >= 0, TryCast(m_tabs(i), SuperTabItem), Nothing)
             End Get
-            Set(ByVal value As SuperTabItem)
-                SelectedTabIndex = m_tabs.IndexOf(value)
-            End Set
         End Property
 
         ''' <summary>Shows the selected tab's panel and hides every other page panel.</summary>
@@ -463,9 +438,6 @@ Namespace DevComponents.DotNetBar
         Private Sub SelectFromStrip(ByVal index As Integer) Implements ITabSource.SelectFromStrip
             SelectedTabIndex = index
         End Sub
-
-        Private Sub CloseFromStrip(ByVal index As Integer) Implements ITabSource.CloseFromStrip
-        End Sub
     End Class
 #End Region
 
@@ -478,13 +450,7 @@ Namespace DevComponents.DotNetBar
         Friend m_owner As TabControl
         Friend m_ownsPanel As Boolean
         Private m_text As String = ""
-        Private m_visible As Boolean = True
 
-        Public Sub New()
-        End Sub
-
-        Public Property Name As String = ""
-        Public Property Tag As Object
         Public Property Tooltip As String = ""
         Public Property AttachedControl As Control
 
@@ -496,22 +462,6 @@ Namespace DevComponents.DotNetBar
                 m_text = If(value, "")
                 If m_owner IsNot Nothing Then m_owner.RefreshStrip()
             End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return m_visible
-            End Get
-            Set(ByVal value As Boolean)
-                m_visible = value
-                If m_owner IsNot Nothing Then m_owner.RefreshStrip()
-            End Set
-        End Property
-
-        Public ReadOnly Property Parent As TabControl
-            Get
-                Return m_owner
-            End Get
         End Property
 
         Public Overrides Function ToString() As String
@@ -532,12 +482,6 @@ Namespace DevComponents.DotNetBar
 
         Friend Sub New(ByVal owner As TabControl)
             m_owner = owner
-        End Sub
-
-        Public Sub AddRange(ByVal tabs As TabItem())
-            For Each t As TabItem In tabs
-                Add(t)
-            Next
         End Sub
 
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As TabItem)
@@ -583,16 +527,6 @@ Namespace DevComponents.DotNetBar
         Public ReadOnly Property NewTab As TabItem
     End Class
 
-    Public Class TabStripActionEventArgs
-        Inherits CancelEventArgs
-
-        Public Sub New(ByVal tab As TabItem)
-            Me.TabItem = tab
-        End Sub
-
-        Public ReadOnly Property TabItem As TabItem
-    End Class
-
     ''' <summary>Tabbed pages (document tabs): Tabs of TabItem, each showing its AttachedControl panel.</summary>
     Public Class TabControl
         Inherits Panel
@@ -604,8 +538,6 @@ Namespace DevComponents.DotNetBar
         Private m_creating As Boolean
 
         Public Event SelectedTabChanged As EventHandler(Of TabStripTabChangedEventArgs)
-        ''' <summary>Raised by a tab's close button; unless cancelled the tab and its panel are then removed.</summary>
-        Public Event TabItemClose As EventHandler(Of TabStripActionEventArgs)
 
         Public Sub New()
             m_tabs = New TabsCollection(Me)
@@ -620,7 +552,6 @@ Namespace DevComponents.DotNetBar
         End Property
 
         Public Property Style As eTabStripStyle = eTabStripStyle.Flat
-        Public Property CanReorderTabs As Boolean
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
@@ -628,26 +559,6 @@ Namespace DevComponents.DotNetBar
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             UpdatePanels()
         End Sub
-
-        Public Property TabAlignment As eTabStripAlignment
-            Get
-                Return m_strip.Alignment
-            End Get
-            Set(ByVal value As eTabStripAlignment)
-                m_strip.Alignment = value
-                RefreshStrip()
-            End Set
-        End Property
-
-        Public Property CloseButtonOnTabsVisible As Boolean
-            Get
-                Return m_strip.CloseButtons
-            End Get
-            Set(ByVal value As Boolean)
-                m_strip.CloseButtons = value
-                RefreshStrip()
-            End Set
-        End Property
 
         Public Property SelectedTab As TabItem
             Get
@@ -660,15 +571,6 @@ Namespace DevComponents.DotNetBar
                 m_selected = value
                 UpdatePanels()
                 RaiseEvent SelectedTabChanged(Me, New TabStripTabChangedEventArgs(old, value))
-            End Set
-        End Property
-
-        Public Property SelectedTabIndex As Integer
-            Get
-                Return If(m_selected Is Nothing, -1, m_tabs.IndexOf(m_selected))
-            End Get
-            Set(ByVal value As Integer)
-                SelectedTab = If(value >= 0 AndAlso value < m_tabs.Count, m_tabs(value), Nothing)
             End Set
         End Property
 
@@ -791,7 +693,7 @@ Namespace DevComponents.DotNetBar
         End Function
 
         Private Function TabVisible(ByVal index As Integer) As Boolean Implements ITabSource.TabVisible
-            Return m_tabs(index).Visible
+            Return True
         End Function
 
         Private Function TabTip(ByVal index As Integer) As String Implements ITabSource.TabTip
@@ -800,20 +702,12 @@ Namespace DevComponents.DotNetBar
 
         Private ReadOnly Property StripSelectedIndex As Integer Implements ITabSource.SelectedIndex
             Get
-                Return SelectedTabIndex
+                Return If(m_selected Is Nothing, -1, m_tabs.IndexOf(m_selected))
             End Get
         End Property
 
         Private Sub SelectFromStrip(ByVal index As Integer) Implements ITabSource.SelectFromStrip
             SelectedTab = m_tabs(index)
-        End Sub
-
-        Private Sub CloseFromStrip(ByVal index As Integer) Implements ITabSource.CloseFromStrip
-            Dim tab As TabItem = m_tabs(index)
-            Dim e As New TabStripActionEventArgs(tab)
-            RaiseEvent TabItemClose(Me, e)
-            If e.Cancel OrElse Not m_tabs.Contains(tab) Then Return
-            m_tabs.Remove(tab)
         End Sub
     End Class
 #End Region
