@@ -29,6 +29,8 @@ Partial Class FormWorkspace
         Me.RibbonBarFile = New DevComponents.DotNetBar.RibbonBar()
         Me.ButtonItemNew = New DevComponents.DotNetBar.ButtonItem()
         Me.ButtonItemOpen = New DevComponents.DotNetBar.ButtonItem()
+        Me.ItemContainerRecent = New DevComponents.DotNetBar.ItemContainer()
+        Me.ItemContainerTemplates = New DevComponents.DotNetBar.ItemContainer()
         Me.ButtonItemTemplates = New DevComponents.DotNetBar.ButtonItem()
         Me.ButtonItemSave = New DevComponents.DotNetBar.ButtonItem()
         Me.ButtonItemSaveAs = New DevComponents.DotNetBar.ButtonItem()
@@ -150,7 +152,13 @@ Partial Class FormWorkspace
         Me.ButtonItemOpen.Name = "ButtonItemOpen"
         Me.ButtonItemOpen.Shortcuts.Add(DevComponents.DotNetBar.eShortcut.CtrlO)
         Me.ButtonItemOpen.AutoExpandOnClick = False
+        Me.ButtonItemOpen.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ItemContainerRecent})
         Me.ButtonItemOpen.SubItemsExpandWidth = 14
+        '
+        'ItemContainerRecent
+        '
+        Me.ItemContainerRecent.LayoutOrientation = DevComponents.DotNetBar.eOrientation.Vertical
+        Me.ItemContainerRecent.Name = "ItemContainerRecent"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemOpen, New DevComponents.DotNetBar.SuperTooltipInfo("Open", "", "Open a saved document. The drop-down lists recent documents.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
         Me.ButtonItemOpen.Text = "Open"
         '
@@ -160,7 +168,13 @@ Partial Class FormWorkspace
         Me.ButtonItemTemplates.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.ButtonItemTemplates.Name = "ButtonItemTemplates"
         Me.ButtonItemTemplates.AutoExpandOnClick = True
+        Me.ButtonItemTemplates.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ItemContainerTemplates})
         Me.ButtonItemTemplates.SubItemsExpandWidth = 14
+        '
+        'ItemContainerTemplates
+        '
+        Me.ItemContainerTemplates.LayoutOrientation = DevComponents.DotNetBar.eOrientation.Vertical
+        Me.ItemContainerTemplates.Name = "ItemContainerTemplates"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemTemplates, New DevComponents.DotNetBar.SuperTooltipInfo("Templates", "", "Start a new document from a template.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
         Me.ButtonItemTemplates.Text = "Templates"
         '
@@ -807,6 +821,8 @@ Partial Class FormWorkspace
     Friend WithEvents RibbonBarFile As DevComponents.DotNetBar.RibbonBar
     Friend WithEvents ButtonItemNew As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents ButtonItemOpen As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents ItemContainerRecent As DevComponents.DotNetBar.ItemContainer
+    Friend WithEvents ItemContainerTemplates As DevComponents.DotNetBar.ItemContainer
     Friend WithEvents ButtonItemTemplates As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents ButtonItemSave As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents ButtonItemSaveAs As DevComponents.DotNetBar.ButtonItem

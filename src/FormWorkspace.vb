@@ -320,11 +320,11 @@ Public Class FormWorkspace
     ''' </summary>
     Private Sub ButtonItemOpen_ExpandChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemOpen.ExpandChange
         If Not ButtonItemOpen.Expanded Then Return
-        ButtonItemOpen.SubItems.Clear()
+        ItemContainerRecent.SubItems.Clear()
         For Each recent As RecentDocument In AppSettings.RecentDocuments
             Dim item As New ButtonItem With {.Text = recent.FileName, .Tooltip = recent.FilePath, .Tag = recent.FilePath}
             AddHandler item.Click, Sub(s, a) OpenDocument(CStr(CType(s, ButtonItem).Tag), False)
-            ButtonItemOpen.SubItems.Add(item)
+            ItemContainerRecent.SubItems.Add(item)
         Next
     End Sub
 
@@ -333,14 +333,14 @@ Public Class FormWorkspace
     ''' </summary>
     Private Sub ButtonItemTemplates_ExpandChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemTemplates.ExpandChange
         If Not ButtonItemTemplates.Expanded Then Return
-        ButtonItemTemplates.SubItems.Clear()
+        ItemContainerTemplates.SubItems.Clear()
         Dim folder As String = FileUtilities.AcquireTemplatesFolder()
         If folder = String.Empty OrElse Not System.IO.Directory.Exists(folder) Then Return
         For Each path As String In System.IO.Directory.GetFiles(folder, "*.vws")
             Dim item As New ButtonItem With {.Text = System.IO.Path.GetFileNameWithoutExtension(path), .Tag = path,
                                              .Image = ImageUtilities.GetThumbnailFromFile(path, 48)}
             AddHandler item.Click, Sub(s, a) OpenDocument(CStr(CType(s, ButtonItem).Tag), True)
-            ButtonItemTemplates.SubItems.Add(item)
+            ItemContainerTemplates.SubItems.Add(item)
         Next
     End Sub
 
