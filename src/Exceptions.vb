@@ -67,7 +67,9 @@ Public Module Exceptions
                         stack = stack.Substring(a, stack.Length - (a))
                     End If
                     b = stack.IndexOf(":", StringComparison.OrdinalIgnoreCase)
-                    If Not (b = -1) Then
+                    ' The path is cut up to its colon only where one was found; a trace without
+                    ' backslash paths (as Mono writes it) is kept whole.
+                    If Not (a = -1 OrElse b = -1) Then
                         stack = stack.Substring(b, stack.Length - b)
                     End If
                     ' The rest is appended only once no backslash remains.
@@ -140,7 +142,7 @@ Public Module Exceptions
                         stackInner = stackInner.Substring(a, stackInner.Length - (a))
                     End If
                     b = stackInner.IndexOf(":", StringComparison.OrdinalIgnoreCase)
-                    If Not (b = -1) Then
+                    If Not (a = -1 OrElse b = -1) Then
                         stackInner = stackInner.Substring(b, stackInner.Length - b)
                     End If
                     If stackInner.IndexOfAny("\") = -1 Then

@@ -138,7 +138,7 @@ Public Class FormBackground
         Try
             ' Finally restores the cursor even when reading the clipboard or a file throws.
             Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-            Dim clipboard As System.Windows.Forms.IDataObject = System.Windows.Forms.Clipboard.GetDataObject
+            Dim clipboard As System.Windows.Forms.IDataObject = If(System.Windows.Forms.Clipboard.GetDataObject, New DataObject)
             Dim img As Image = Nothing
 
             'The image we will paste depends on the format of the clipboard data and where the data came from.

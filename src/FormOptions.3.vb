@@ -299,11 +299,11 @@ Partial Public Class FormOptions
     End Sub
 
     ''' <summary>
-    ''' The replace buttons copy the program's sample files into the folder the box shows,
-    ''' replacing files of the same name.
+    ''' The replace buttons copy the program's sample files into the folder the box shows, as
+    ''' FileUtilities.Refresh*Folder do for the saved folders; files already there are kept.
     ''' </summary>
     Private Sub ButtonReplace_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonReplaceText.Click, ButtonReplaceSentences.Click, ButtonReplaceWordlists.Click, ButtonReplaceEpigraphs.Click
-        If Utilities.ShowQuestionMessageYesNo(Me, "The sample files will replace the files of the same name in this folder. Do you want to continue?") <> DialogResult.Yes Then Return
+        If Utilities.ShowQuestionMessageYesNo(Me, "The sample files missing from this folder will be copied into it. Do you want to continue?") <> DialogResult.Yes Then Return
         Dim source As String
         Dim destination As String
         Dim extension As String

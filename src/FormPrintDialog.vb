@@ -20,6 +20,8 @@ Public Class FormPrintDialog
         ' Add any initialization after the InitializeComponent() call.
         Dim messageBoxFont As Font = SystemFonts.MessageBoxFont
         Me.Font = New Font(messageBoxFont.Name, messageBoxFont.Size, messageBoxFont.Style)
+        ' Mono has no printer driver dialog (no DEVMODE), so the properties link is left out there.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then LabelItemPrinterProperties.Visible = False
     End Sub
 
 #Region "Help"

@@ -131,7 +131,7 @@ Public Class FormPictureEditor
     ''' changed it. Only the first file of a file-drop list is tested.
     ''' </summary>
     Private Sub FormPictureEditor_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        Dim iData As IDataObject = System.Windows.Forms.Clipboard.GetDataObject()
+        Dim iData As IDataObject = If(System.Windows.Forms.Clipboard.GetDataObject(), New DataObject)
         If iData.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
             Dim filenames() As String
             filenames = iData.GetData(System.Windows.Forms.DataFormats.FileDrop)
@@ -343,7 +343,6 @@ Public Class FormPictureEditor
                     dlg.Refresh()
                     Utilities.PauseForEvents(50)
                 End If
-            End Using
 
             Cursor.Current = Cursors.WaitCursor
 
@@ -472,6 +471,8 @@ Public Class FormPictureEditor
 
             thumbnails.Clear()
             thumbnails = Nothing
+            ' The wait notice closes here, once the thumbnails are loaded.
+            End Using
         Finally
             Cursor.Current = Cursors.Default
 
@@ -701,7 +702,7 @@ Public Class FormPictureEditor
         Try
             Cursor.Current = Cursors.WaitCursor
 
-            Dim iData As IDataObject = System.Windows.Forms.Clipboard.GetDataObject()
+            Dim iData As IDataObject = If(System.Windows.Forms.Clipboard.GetDataObject(), New DataObject)
             Dim tempImage As Image = Nothing
 
             If iData.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
@@ -1079,7 +1080,7 @@ Public Class FormPictureEditor
         End If
 
         ' Enable paste when appropriate
-        Dim iData As IDataObject = Clipboard.GetDataObject()
+        Dim iData As IDataObject = If(Clipboard.GetDataObject(), New DataObject)
 
         If iData.GetDataPresent(DataFormats.EnhancedMetafile) OrElse Clipboard.ContainsImage Then
             ButtonItemPaste.Enabled = True

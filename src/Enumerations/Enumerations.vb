@@ -91,6 +91,7 @@ Namespace Enumerations
     End Enum
 
     Public Enum ActivityTypeEnumeration
+        None
         Wordlists
         Sentences
         Text

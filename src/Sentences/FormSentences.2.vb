@@ -208,9 +208,11 @@ Namespace Sentences
             ' EndEdit commits the cell being typed in, so its latest text is read back. Rows with
             ' no text or only whitespace are skipped; kept text is stored untrimmed.
             ' Under Mono, EndEdit raises CellValueChanged again, whose undo step would come back here.
+            ' From CellValueChanged (blocked) the value is already committed; a second EndEdit there
+            ' makes Mono commit the new-entry row twice, which leaves an extra blank row.
             Dim blocked As Boolean = m_blockGridEvents
             m_blockGridEvents = True
-            DataGridView1.EndEdit()
+            If Not blocked Then DataGridView1.EndEdit()
             m_blockGridEvents = blocked
             DataGridView1.Update()
             m_sentences.Clear()
@@ -376,6 +378,10 @@ Namespace Sentences
 
                 'new row
                 NewRowUpdate(m_newRowIndex)
+            ElseIf DataGridView1.Rows(e.RowIndex).Cells(0).Value Is Nothing Then
+                ' Mono raises no RowsAdded for a row typed into the new-entry row; here it is still
+                ' that row.
+                NewRowUpdate(e.RowIndex + 1)
             End If
         End Sub
 
@@ -387,7 +393,9 @@ Namespace Sentences
             'update document change indicator
             m_documentChanged = True
             ' Each changed cell value records one undo step.
+            m_blockGridEvents = True
             AddUndo()
+            m_blockGridEvents = False
 
             EnableSaveMenu(True)
         End Sub
@@ -512,6 +520,8 @@ Namespace Sentences
 
             m_currentTextBox.HideSelection = False
             ' A fresh context menu is attached each time the editor gains focus.
+            ' Mono's text box shows its own menu until ContextMenu is cleared.
+            m_currentTextBox.ContextMenu = Nothing
             m_currentTextBox.ContextMenuStrip = GetNewContextMenuStrip()
         End Sub
 

@@ -1,6 +1,4 @@
 Imports System.ComponentModel
-Imports System.Xml
-Imports System.Xml.XPath
 Imports VisualHint.SmartPropertyGrid
 Imports ZallaLor.VocabularyWF5.Items
 
@@ -10,23 +8,16 @@ Namespace Sentences
     ''' Worksheet activity that shows each chosen sentence with words blanked out: every
     ''' Increment-th word, counted from the start of the sentence as Dictation counts them. The
     ''' missing words of a sentence may be listed below it. The key shows the sentence with the
-    ''' missing words in brackets. ValueSets holds the generated text, and Items is rebuilt from it.
+    ''' missing words in brackets.
     ''' </summary>
     Public Class MissingWords
-        Inherits SentenceActivity
+        Inherits SentenceExerciseActivity(Of MissingWordsValueSet)
 
         ''' <summary>
         ''' Stands for a missing word. All blanks have one length, so the blank does not tell the
         ''' length of the word.
         ''' </summary>
         Private Const Blank As String = "________"
-
-        Private _valueSets As New TCollection(Of MissingWordsValueSet)
-        Public ReadOnly Property ValueSets() As TCollection(Of MissingWordsValueSet)
-            Get
-                Return _valueSets
-            End Get
-        End Property
 
         ''' <summary>
         ''' How often a word is blanked: 1 blanks every word, 3 every third. The grid keeps it
@@ -64,28 +55,6 @@ Namespace Sentences
             ElementName = "Sentences.MissingWords"
             Name = "Missing Words"
             Instructions.MyText = "Words are missing from the sentences below. Fill in each blank with the word that belongs there."
-        End Sub
-
-        Public Overrides Sub ExerciseSetGenerate()
-            GenerateNewData()
-            CreateExercises()
-            CreateStructure()
-            MyBase.ExerciseSetGenerate()
-        End Sub
-
-        ''' <summary>
-        ''' ValueSets were read from the file, so only the exercises are rebuilt.
-        ''' </summary>
-        Public Overrides Sub SetupAfterOpen()
-            CreateExercises()
-            CreateStructure()
-            RefreshStructure()
-            MyBase.SetupAfterOpen()
-        End Sub
-
-        Public Overrides Sub Refresh()
-            MyBase.Refresh()
-            RefreshStructure()
         End Sub
 
         ''' <summary>
@@ -151,72 +120,17 @@ Namespace Sentences
             Return valueSet
         End Function
 
-        Public Sub CreateExercises()
-            Items.Clear()
-            For j As Integer = 0 To ValueSets.Count - 1
-                Dim myExercise As New MissingWordsExercise(ValueSets.Item(j))
-                myExercise.ExerciseIndex = j
-                Items.Add(myExercise)
-            Next
-        End Sub
+        Protected Overrides Function CreateExercise(ByVal valueSet As MissingWordsValueSet) As ActivityItem
+            Return New MissingWordsExercise(valueSet)
+        End Function
 
-        Public Sub CreateStructure()
-            For Each myActivityItem As ActivityItem In Items
-                myActivityItem.CreateStructure()
-            Next
-        End Sub
-
-        Public Sub RefreshStructure()
+        Public Overrides Sub RefreshStructure()
             For Each myExercise As MissingWordsExercise In Items
                 myExercise.RefreshStructureFormat(Appearance.MyFont, Appearance.MyColor, Appearance.MyKeyColor, ShowMissingWords)
                 myExercise.RefreshExerciseNumber(Numbering.MyFont, Numbering.MyColor)
                 myExercise.CalculateDimensions()
             Next
         End Sub
-
-        ''' <summary>
-        ''' The sentence, its key and its word list wrap to the column width less 4.
-        ''' </summary>
-        Public Overrides Sub AdjustQuestionsToFitColumnWidth(ByVal columnWidth As Integer)
-            For Each myExercise As MissingWordsExercise In Items
-                myExercise.RecalculateDimensions(columnWidth - 4)
-            Next
-        End Sub
-
-        Friend Overrides Function WriteElement(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-            writer.WriteStartElement(ElementName, "http://www.zallalor.com")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = ValueSets.WriteXml(writer, "ValueSets")
-            writer = MyBase.WriteElement(writer)
-            writer.WriteEndElement()
-            Return writer
-        End Function
-
-        Public Overrides Function WriteOptions(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            Return MyBase.WriteOptions(writer)
-        End Function
-
-        Public Overrides Sub ReadElement(ByVal myIterator As XPathNodeIterator)
-            If myIterator Is Nothing Then Return
-            XmlUtilities.ReadProperties(myIterator, Me, "General")
-            ValueSets.ReadXml(myIterator, "ValueSets", "Sentences.MissingWordsValueSet")
-            MyBase.ReadElement(myIterator)
-        End Sub
-
-        Public Overrides Sub ReadOptions(ByVal myIterator As XPathNodeIterator)
-            If myIterator Is Nothing Then Return
-            XmlUtilities.ReadProperties(myIterator, Me, "General")
-            MyBase.ReadOptions(myIterator)
-        End Sub
-
-        Public Overrides Function Clone() As Object
-            Dim myClone As MissingWords = CType(MemberwiseClone(), MissingWords)
-            myClone._valueSets = CType(ValueSets.Clone, TCollection(Of MissingWordsValueSet))
-            Return CloneBase(myClone)
-        End Function
 
     End Class
 

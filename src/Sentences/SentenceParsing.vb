@@ -15,19 +15,12 @@ Namespace Sentences
     ''' of its longest words.
     ''' </summary>
     Public Class SentenceParsing
-        Inherits SentenceActivity
+        Inherits SentenceExerciseActivity(Of SentenceParsingValueSet)
 
         ''' <summary>
         ''' A ParsedSentenceItem holds up to eight removals (Removal1 to Removal8).
         ''' </summary>
         Friend Const MaximumRemovals As Integer = 8
-
-        Private _valueSets As New TCollection(Of SentenceParsingValueSet)
-        Public ReadOnly Property ValueSets() As TCollection(Of SentenceParsingValueSet)
-            Get
-                Return _valueSets
-            End Get
-        End Property
 
         Private _parsedSentences As New TCollection(Of ParsedSentenceItem)
         ''' <summary>
@@ -216,28 +209,6 @@ Namespace Sentences
 
 #Region " Generation "
 
-        Public Overrides Sub ExerciseSetGenerate()
-            GenerateNewData()
-            CreateExercises()
-            CreateStructure()
-            MyBase.ExerciseSetGenerate()
-        End Sub
-
-        ''' <summary>
-        ''' ValueSets were read from the file, so only the exercises are rebuilt.
-        ''' </summary>
-        Public Overrides Sub SetupAfterOpen()
-            CreateExercises()
-            CreateStructure()
-            RefreshStructure()
-            MyBase.SetupAfterOpen()
-        End Sub
-
-        Public Overrides Sub Refresh()
-            MyBase.Refresh()
-            RefreshStructure()
-        End Sub
-
         ''' <summary>
         ''' Replaces ValueSets with up to NumberOfQuestions entries, taken from the active parsed
         ''' sentences that have a removed word. With none, the safety sentence is parsed instead.
@@ -274,35 +245,15 @@ Namespace Sentences
             If DuplicateCount > 0 Then IsDuplicates = True
         End Sub
 
-        Public Sub CreateExercises()
-            Items.Clear()
-            For j As Integer = 0 To ValueSets.Count - 1
-                Dim myExercise As New SentenceParsingExercise(ValueSets.Item(j))
-                myExercise.ExerciseIndex = j
-                Items.Add(myExercise)
-            Next
-        End Sub
+        Protected Overrides Function CreateExercise(ByVal valueSet As SentenceParsingValueSet) As ActivityItem
+            Return New SentenceParsingExercise(valueSet)
+        End Function
 
-        Public Sub CreateStructure()
-            For Each myActivityItem As ActivityItem In Items
-                myActivityItem.CreateStructure()
-            Next
-        End Sub
-
-        Public Sub RefreshStructure()
+        Public Overrides Sub RefreshStructure()
             For Each myExercise As SentenceParsingExercise In Items
                 myExercise.RefreshStructureFormat(Appearance.MyFont, Appearance.MyColor, Appearance.MyKeyColor, ShowRemovedWords)
                 myExercise.RefreshExerciseNumber(Numbering.MyFont, Numbering.MyColor)
                 myExercise.CalculateDimensions()
-            Next
-        End Sub
-
-        ''' <summary>
-        ''' The sentence, its key and its word list wrap to the column width less 4.
-        ''' </summary>
-        Public Overrides Sub AdjustQuestionsToFitColumnWidth(ByVal columnWidth As Integer)
-            For Each myExercise As SentenceParsingExercise In Items
-                myExercise.RecalculateDimensions(columnWidth - 4)
             Next
         End Sub
 
@@ -311,47 +262,24 @@ Namespace Sentences
 #Region " XML "
 
         ''' <summary>
-        ''' Writes the General properties, ValueSets and the parsed sentences, then the base
-        ''' content.
+        ''' The parsed sentences are written after ValueSets.
         ''' </summary>
-        Friend Overrides Function WriteElement(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-            writer.WriteStartElement(ElementName, "http://www.zallalor.com")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = ValueSets.WriteXml(writer, "ValueSets")
-            writer = ParsedSentences.WriteXml(writer, "ParsedSentences")
-            writer = MyBase.WriteElement(writer)
-            writer.WriteEndElement()
-            Return writer
+        Protected Overrides Function WriteData(ByVal writer As XmlTextWriter) As XmlTextWriter
+            writer = MyBase.WriteData(writer)
+            Return ParsedSentences.WriteXml(writer, "ParsedSentences")
         End Function
 
-        Public Overrides Function WriteOptions(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            Return MyBase.WriteOptions(writer)
-        End Function
-
-        Public Overrides Sub ReadElement(ByVal myIterator As XPathNodeIterator)
-            If myIterator Is Nothing Then Return
-            XmlUtilities.ReadProperties(myIterator, Me, "General")
-            ValueSets.ReadXml(myIterator, "ValueSets", "Sentences.SentenceParsingValueSet")
+        Protected Overrides Sub ReadData(ByVal myIterator As XPathNodeIterator)
+            MyBase.ReadData(myIterator)
             ParsedSentences.ReadXml(myIterator, "ParsedSentences", "Sentences.ParsedSentenceItem")
-            MyBase.ReadElement(myIterator)
-        End Sub
-
-        Public Overrides Sub ReadOptions(ByVal myIterator As XPathNodeIterator)
-            If myIterator Is Nothing Then Return
-            XmlUtilities.ReadProperties(myIterator, Me, "General")
-            MyBase.ReadOptions(myIterator)
         End Sub
 
 #End Region
 
         Public Overrides Function Clone() As Object
-            Dim myClone As SentenceParsing = CType(MemberwiseClone(), SentenceParsing)
-            myClone._valueSets = CType(ValueSets.Clone, TCollection(Of SentenceParsingValueSet))
+            Dim myClone As SentenceParsing = CType(MyBase.Clone(), SentenceParsing)
             myClone._parsedSentences = CType(ParsedSentences.Clone, TCollection(Of ParsedSentenceItem))
-            Return CloneBase(myClone)
+            Return myClone
         End Function
 
     End Class

@@ -1,107 +1,18 @@
-Imports System.ComponentModel
-Imports System.Xml
-Imports System.Xml.XPath
-Imports VisualHint.SmartPropertyGrid
-Imports ZallaLor.VocabularyWF5.Items
-
 Namespace Sentences
 
     ''' <summary>
     ''' Worksheet activity that shows each chosen sentence with one word misspelt. Pupils find
     ''' the word and write the sentence correctly on the answer lines below; the key shows the
     ''' original sentence over the lines. The layout is that of Stripped Sentences, so the
-    ''' activity uses its exercise and value set: StrippedSentence holds the misspelt sentence.
+    ''' activity is one with another ChangeSentence: StrippedSentence holds the misspelt sentence.
     ''' </summary>
     Public Class SpellingHunt
-        Inherits SentenceActivity
-
-        Private _valueSets As New TCollection(Of StrippedSentencesValueSet)
-        Public ReadOnly Property ValueSets() As TCollection(Of StrippedSentencesValueSet)
-            Get
-                Return _valueSets
-            End Get
-        End Property
-
-        ''' <summary>
-        ''' Extra space between answer lines in 100ths of an inch. The grid keeps it within 0 to 100.
-        ''' </summary>
-        <Browsable(True), PropertyValidator(GetType(PropertyValidatorMinMax), 0, 100)> _
-        Public Property AnswerLineSpacing() As Integer = 10
-
-        ''' <summary>
-        ''' Answer lines added under each sentence beyond those its length calls for. The grid keeps
-        ''' it within 0 to 6.
-        ''' </summary>
-        <Browsable(True), PropertyValidator(GetType(PropertyValidatorMinMax), 0, 6)> _
-        Public Property AdditionalAnswerLines() As Integer
-
-        Friend Overrides Sub GetProperties(ByVal propGrid As PropertyGrid)
-            If propGrid Is Nothing Then Throw New ArgumentNullException("propGrid")
-            Dim propEnum As PropertyEnumerator = GetInitialProperties(propGrid)
-            Dim lastPropEnum As PropertyEnumerator
-
-            lastPropEnum = propGrid.AppendProperty(propEnum, 5, "Answer Line Spacing", Me, "AnswerLineSpacing", "")
-            lastPropEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            lastPropEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
-            lastPropEnum.Property.Comment = "Set additional spacing between answer lines in 100ths of an inch (25 = 1/4 inch, 40 = 1 cm). Valid range: 0 to 100."
-
-            lastPropEnum = propGrid.AppendProperty(propEnum, 4, "Additional Answer Lines", Me, "AdditionalAnswerLines", "")
-            lastPropEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            lastPropEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
-            lastPropEnum.Property.Comment = "Set the number of answer lines per question in addition to lines automatically generated based on text length. Range 0 to 6."
-
-            GetFinalProperties(propGrid)
-        End Sub
+        Inherits StrippedSentences
 
         Public Sub New()
             ElementName = "Sentences.SpellingHunt"
             Name = "Spelling Hunt"
             Instructions.MyText = "Each sentence below has one misspelled word. Find the word and write the sentence with the correct spelling on the lines provided."
-            Appearance.HasAnswerLines = True
-        End Sub
-
-        Public Overrides Sub ExerciseSetGenerate()
-            GenerateNewData()
-            CreateExercises()
-            CreateStructure()
-            MyBase.ExerciseSetGenerate()
-        End Sub
-
-        ''' <summary>
-        ''' ValueSets were read from the file, so only the exercises are rebuilt.
-        ''' </summary>
-        Public Overrides Sub SetupAfterOpen()
-            CreateExercises()
-            CreateStructure()
-            RefreshStructure()
-            MyBase.SetupAfterOpen()
-        End Sub
-
-        Public Overrides Sub Refresh()
-            MyBase.Refresh()
-            RefreshStructure()
-        End Sub
-
-        ''' <summary>
-        ''' Replaces ValueSets with one entry per chosen sentence: the sentence and the sentence
-        ''' with one word misspelt.
-        ''' </summary>
-        Public Overrides Sub GenerateNewData()
-            DuplicateCount = 0
-            ValueSets.Clear()
-            For Each mySentence As Sentence In PickSentences(SentencePool, NumberOfQuestions, Randomized)
-                Dim valueSet As New StrippedSentencesValueSet
-                valueSet.OriginalSentence = mySentence.OriginalText.Trim
-                valueSet.StrippedSentence = MisspellSentence(valueSet.OriginalSentence)
-                For Each earlier As StrippedSentencesValueSet In ValueSets
-                    If earlier.OriginalSentence = valueSet.OriginalSentence Then
-                        DuplicateCount += 1
-                        Exit For
-                    End If
-                Next
-                ValueSets.Add(valueSet)
-            Next
-            If DuplicateCount > 0 Then IsDuplicates = True
         End Sub
 
         ''' <summary>
@@ -110,7 +21,7 @@ Namespace Sentences
         ''' punctuation around the word stays. A sentence without a word of two letters comes
         ''' back unchanged.
         ''' </summary>
-        Private Shared Function MisspellSentence(ByVal sentence As String) As String
+        Protected Overrides Function ChangeSentence(ByVal sentence As String) As String
             Dim words() As String = SplitWords(sentence)
             Dim index As Integer = PickLongWord(words, Nothing)
             If index < 0 Then Return sentence
@@ -118,80 +29,6 @@ Namespace Sentences
             SplitWord(words(index), leading, core, trailing)
             words(index) = leading & SpellingUtilities.GetMisspelling(core) & trailing
             Return String.Join(" ", words)
-        End Function
-
-        Public Sub CreateExercises()
-            Items.Clear()
-            For j As Integer = 0 To ValueSets.Count - 1
-                Dim myExercise As New StrippedSentencesExercise(ValueSets.Item(j))
-                myExercise.ExerciseIndex = j
-                Items.Add(myExercise)
-            Next
-        End Sub
-
-        Public Sub CreateStructure()
-            For Each myActivityItem As ActivityItem In Items
-                myActivityItem.CreateStructure()
-            Next
-        End Sub
-
-        ''' <summary>
-        ''' Each exercise gets its font and text before CalculateDimensions reads its label width.
-        ''' </summary>
-        Public Sub RefreshStructure()
-            For Each myExercise As StrippedSentencesExercise In Items
-                myExercise.RefreshStructureFormat(Appearance.MyFont, Appearance.MyColor, Appearance.MyKeyColor, _
-                          Appearance.MyAnswerLineColor, Appearance.MyAnswerLineWidth, Appearance.MyAnswerLineVisibility, _
-                          AnswerLineSpacing, AdditionalAnswerLines, Appearance.MyAnswerLineDashStyle)
-                myExercise.RefreshExerciseNumber(Numbering.MyFont, Numbering.MyColor)
-            Next
-            For Each myExercise As StrippedSentencesExercise In Items
-                myExercise.CalculateDimensions()
-            Next
-        End Sub
-
-        ''' <summary>
-        ''' These exercises have no answer label, so the text takes the column width less 4.
-        ''' </summary>
-        Public Overrides Sub AdjustQuestionsToFitColumnWidth(ByVal columnWidth As Integer)
-            For Each myExercise As StrippedSentencesExercise In Items
-                myExercise.RecalculateDimensions(columnWidth - 4)
-            Next
-        End Sub
-
-        Friend Overrides Function WriteElement(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-            writer.WriteStartElement(ElementName, "http://www.zallalor.com")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = ValueSets.WriteXml(writer, "ValueSets")
-            writer = MyBase.WriteElement(writer)
-            writer.WriteEndElement()
-            Return writer
-        End Function
-
-        Public Overrides Function WriteOptions(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            Return MyBase.WriteOptions(writer)
-        End Function
-
-        Public Overrides Sub ReadElement(ByVal myIterator As XPathNodeIterator)
-            If myIterator Is Nothing Then Return
-            XmlUtilities.ReadProperties(myIterator, Me, "General")
-            ValueSets.ReadXml(myIterator, "ValueSets", "Sentences.StrippedSentencesValueSet")
-            MyBase.ReadElement(myIterator)
-        End Sub
-
-        Public Overrides Sub ReadOptions(ByVal myIterator As XPathNodeIterator)
-            If myIterator Is Nothing Then Return
-            XmlUtilities.ReadProperties(myIterator, Me, "General")
-            MyBase.ReadOptions(myIterator)
-        End Sub
-
-        Public Overrides Function Clone() As Object
-            Dim myClone As SpellingHunt = CType(MemberwiseClone(), SpellingHunt)
-            myClone._valueSets = CType(ValueSets.Clone, TCollection(Of StrippedSentencesValueSet))
-            Return CloneBase(myClone)
         End Function
 
     End Class

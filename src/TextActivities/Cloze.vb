@@ -1,7 +1,5 @@
 Imports System.ComponentModel
 Imports System.Globalization
-Imports System.Xml
-Imports System.Xml.XPath
 Imports VisualHint.SmartPropertyGrid
 Imports ZallaLor.VocabularyWF5.Structures
 
@@ -14,7 +12,7 @@ Namespace TextActivities
     ''' blanked words are saved, so a reopened worksheet keeps its blanks.
     ''' </summary>
     Public Class Cloze
-        Inherits TextActivity
+        Inherits TextPassageActivity
 
         ''' <summary>The colour that ProcessTextForCloze turns into blanks (as in Dictation).</summary>
         Private Shared ReadOnly ClozeColor As Color = Color.FromArgb(209, 9, 19)
@@ -125,11 +123,6 @@ Namespace TextActivities
         End Sub
 
 #Region " Exercise Set Generate Update "
-
-        Public Overrides Sub ExerciseSetGenerate()
-            GenerateNewData()
-            MyBase.ExerciseSetGenerate()
-        End Sub
 
         ''' <summary>
         ''' The texts are made from the passage and the saved blanks, without picking new words.
@@ -303,49 +296,6 @@ Namespace TextActivities
             If applyChangeTo.WordBanks Then WordBank.MyColor = newColor
             MyBase.ApplyGlobalFontColorChange(applyChangeTo, newColor)
         End Sub
-
-#Region " Xml "
-
-        Friend Overrides Function WriteElement(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-
-            writer.WriteStartElement(ElementName, "http://www.zallalor.com")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = MyBase.WriteElement(writer)
-            writer.WriteEndElement()
-
-            Return writer
-        End Function
-
-        Public Overrides Function WriteOptions(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = MyBase.WriteOptions(writer)
-
-            Return writer
-        End Function
-
-        Public Overrides Sub ReadElement(ByVal myIterator As XPathNodeIterator)
-            If myIterator IsNot Nothing Then
-                XmlUtilities.ReadProperties(myIterator, Me, "General")
-                MyBase.ReadElement(myIterator)
-            End If
-        End Sub
-
-        Public Overrides Sub ReadOptions(ByVal myIterator As XPathNodeIterator)
-            If myIterator IsNot Nothing Then
-                XmlUtilities.ReadProperties(myIterator, Me, "General")
-                MyBase.ReadOptions(myIterator)
-            End If
-        End Sub
-
-        Public Overrides Function Clone() As Object
-            Dim pNew As Cloze = DirectCast(MemberwiseClone(), Cloze)
-            Return CloneBase(pNew)
-        End Function
-
-#End Region
 
     End Class
 End Namespace

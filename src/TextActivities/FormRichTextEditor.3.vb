@@ -13,8 +13,13 @@ Namespace TextActivities
         ''' </summary>
         Private Sub FormRichTextEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
             m_blockEvents = True
+            ' Sorted, each name once (Mono lists a family once per font file, unsorted).
+            Dim familyNames As New SortedSet(Of String)
             For Each family As FontFamily In FontFamily.Families
-                ComboBoxItemFonts.Items.Add(family.Name)
+                familyNames.Add(family.Name)
+            Next
+            For Each familyName As String In familyNames
+                ComboBoxItemFonts.Items.Add(familyName)
             Next
             For Each size As Integer In New Integer() {8, 9, 10, 11, 12, 14, 16, 18, 20, 24, 28, 36, 48, 72}
                 ComboBoxItemFontSize.Items.Add(size.ToString(Globalization.CultureInfo.InvariantCulture))
@@ -117,6 +122,7 @@ Namespace TextActivities
             FilePath = String.Empty
             m_startingRtf = RichTextBox1.Rtf
             UpdateTitle()
+            UpdateEditButtons()
         End Sub
 
         Private Sub ButtonItemOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemOpen.Click
@@ -135,6 +141,7 @@ Namespace TextActivities
             FormWorkspace.AppSettings.FolderText = Path.GetDirectoryName(filePath)
             RecentTextFileUtilities.AddToRecentTextFiles(filePath)
             UpdateTitle()
+            UpdateEditButtons()
         End Sub
 
         ''' <summary>
@@ -192,6 +199,7 @@ Namespace TextActivities
             m_startingRtf = RichTextBox1.Rtf
             RecentTextFileUtilities.AddToRecentTextFiles(FilePath)
             UpdateTitle()
+            UpdateEditButtons()
             Return True
         End Function
 
@@ -216,6 +224,10 @@ Namespace TextActivities
         End Sub
 
         Private Sub ButtonItemPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemPrint.Click
+            If Not PrintUtilities.PrinterInstalled() Then
+                Utilities.ShowWarningMessage("No printer is installed.")
+                Return
+            End If
             Using dialog As New PrintDialog
                 dialog.Document = PrintDocument1
                 If dialog.ShowDialog(Me) = DialogResult.OK Then PrintDocument1.Print()
@@ -223,10 +235,19 @@ Namespace TextActivities
         End Sub
 
         Private Sub ButtonItemPrintPreview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemPrintPreview.Click
+            ' Print preview needs an installed printer, so without one only a warning is shown.
+            If Not PrintUtilities.PrinterInstalled() Then
+                Utilities.ShowWarningMessage("Print preview requires at least one printer be installed and available.")
+                Return
+            End If
+            ' Mono's preview leaves its own print controller on the document; printing afterwards
+            ' must go to the printer again.
+            Dim controller As Printing.PrintController = PrintDocument1.PrintController
             Using preview As New PrintPreviewDialog
                 preview.Document = PrintDocument1
                 preview.ShowDialog(Me)
             End Using
+            PrintDocument1.PrintController = controller
         End Sub
 
         Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
@@ -297,9 +318,44 @@ Namespace TextActivities
             ContextMenuStripPasteUnformatted.Enabled = ClipboardWrapper.ContainsAnyText
             UndoToolStripMenuItem.Enabled = RichTextBox1.CanUndo
             RedoToolStripMenuItem.Enabled = RichTextBox1.CanRedo
+
+            ' Synonyms and Auto Correct follow the ten fixed items and are built anew each time.
+            While ContextMenuStrip1.Items.Count > 10
+                ContextMenuStrip1.Items.RemoveAt(10)
+            End While
+            Thesaurus1.TextBoxBase = RichTextBox1
+            synonyms = New ToolStripMenuItem("Synonyms")
+            synonymSuggestions = Thesaurus1.GetSuggestionToolStripItems
+            If synonymSuggestions IsNot Nothing Then
+                synonyms.DropDownItems.AddRange(synonymSuggestions)
+            Else
+                noSuggs = New ToolStripMenuItem("No suggestions")
+                synonyms.DropDownItems.Add(noSuggs)
+            End If
+            synonyms.DropDownItems.Add(New ToolStripSeparator)
+            thesaurus = New ToolStripMenuItem("&Thesaurus...", My.Resources.Thesaurus16, AddressOf ButtonItemThesaurus_Click)
+            synonyms.DropDownItems.Add(thesaurus)
+            ContextMenuStrip1.Items.Add(synonyms)
+
+            ' Spelling suggestions come only while spelling is checked as you type.
+            autoCorrect = New ToolStripMenuItem("Auto Correct")
+            spellSuggestions = RapidSpellAsYouType1.GetSuggestionsToolStripItems
+            If spellSuggestions IsNot Nothing Then
+                autoCorrect.DropDownItems.AddRange(spellSuggestions)
+            Else
+                noSpellingSuggs = New ToolStripMenuItem("No suggestions")
+                autoCorrect.DropDownItems.Add(noSpellingSuggs)
+            End If
+            autoCorrect.DropDownItems.Add(New ToolStripSeparator)
+            spellCheck = New ToolStripMenuItem("&Spelling...", My.Resources.Spell_Check16, AddressOf ButtonItemSpellCheck_Click)
+            autoCorrect.DropDownItems.Add(spellCheck)
+            ContextMenuStrip1.Items.Add(autoCorrect)
         End Sub
 
-        Private Sub RichTextBox1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.SelectionChanged
+        ''' <summary>
+        ''' Also after a mouse click: Mono raises no SelectionChanged for a word chosen by double-click.
+        ''' </summary>
+        Private Sub RichTextBox1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.SelectionChanged, RichTextBox1.MouseUp
             If m_blockEvents Then Return
             UpdateFormatButtons()
             UpdateEditButtons()
@@ -355,14 +411,29 @@ Namespace TextActivities
             If length = 0 OrElse RichTextBox1.SelectionFont IsNot Nothing Then
                 RichTextBox1.SelectionFont = StyledFont(RichTextBox1.SelectionFont, style, makeStyle)
             Else
-                For i As Integer = start To start + length - 1
-                    RichTextBox1.Select(i, 1)
-                    RichTextBox1.SelectionFont = StyledFont(RichTextBox1.SelectionFont, style, makeStyle)
+                ' One font per run of equal fonts, so that a run reads back as one font.
+                Dim runStart As Integer = start
+                RichTextBox1.Select(start, 1)
+                Dim runFont As Font = RichTextBox1.SelectionFont
+                For i As Integer = start + 1 To start + length
+                    Dim characterFont As Font = Nothing
+                    If i < start + length Then
+                        RichTextBox1.Select(i, 1)
+                        characterFont = RichTextBox1.SelectionFont
+                    End If
+                    If characterFont Is Nothing OrElse Not characterFont.Equals(runFont) Then
+                        RichTextBox1.Select(runStart, i - runStart)
+                        RichTextBox1.SelectionFont = StyledFont(runFont, style, makeStyle)
+                        runStart = i
+                        runFont = characterFont
+                    End If
                 Next
                 RichTextBox1.Select(start, length)
             End If
             m_blockEvents = False
             UpdateFormatButtons()
+            ' Save follows the change (Mono raises no TextChanged for a change of format).
+            UpdateEditButtons()
         End Sub
 
         Private Function StyledFont(ByVal baseFont As Font, ByVal style As FontStyle, ByVal makeStyle As Boolean) As Font
@@ -402,6 +473,7 @@ Namespace TextActivities
             RichTextBox1.SelectionColor = Color.Black
             RichTextBox1.SelectionProtected = False
             UpdateFormatButtons()
+            UpdateEditButtons()
         End Sub
 
         Private Sub ComboBoxItemFonts_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxItemFonts.SelectedIndexChanged
@@ -409,6 +481,7 @@ Namespace TextActivities
             Dim baseFont As Font = If(RichTextBox1.SelectionFont, RichTextBox1.Font)
             RichTextBox1.SelectionFont = FontUtilities.GetFontWithSafeStyle(CStr(ComboBoxItemFonts.SelectedItem), baseFont.SizeInPoints, baseFont.Style)
             RichTextBox1.Focus()
+            UpdateEditButtons()
         End Sub
 
         Private Sub ComboBoxItemFontSize_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxItemFontSize.SelectedIndexChanged
@@ -416,6 +489,7 @@ Namespace TextActivities
             Dim baseFont As Font = If(RichTextBox1.SelectionFont, RichTextBox1.Font)
             RichTextBox1.SelectionFont = New Font(baseFont.FontFamily, CSng(Val(ComboBoxItemFontSize.SelectedItem)), baseFont.Style)
             RichTextBox1.Focus()
+            UpdateEditButtons()
         End Sub
 
         Private Sub ButtonItemZoomIn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemZoomIn.Click

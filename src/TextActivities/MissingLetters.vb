@@ -1,7 +1,5 @@
 Imports System.ComponentModel
 Imports System.Globalization
-Imports System.Xml
-Imports System.Xml.XPath
 Imports VisualHint.SmartPropertyGrid
 Imports ZallaLor.VocabularyWF5.Properties.Editors
 Imports ZallaLor.VocabularyWF5.Properties.TypeConverters
@@ -14,7 +12,7 @@ Namespace TextActivities
     ''' The places of the missing letters are saved, so a reopened worksheet keeps its blanks.
     ''' </summary>
     Public Class MissingLetters
-        Inherits TextActivity
+        Inherits TextPassageActivity
 
         Private _letters As MissingLettersEnumeration = MissingLettersEnumeration.Vowels
         Private _custom As String = "ei,ai,ea"
@@ -110,11 +108,6 @@ Namespace TextActivities
 
 #Region " Exercise Set Generate Update "
 
-        Public Overrides Sub ExerciseSetGenerate()
-            GenerateNewData()
-            MyBase.ExerciseSetGenerate()
-        End Sub
-
         ''' <summary>
         ''' The texts are made again from the passage and the saved positions, without choosing new
         ''' letters.
@@ -122,10 +115,6 @@ Namespace TextActivities
         Public Overrides Sub SetupAfterOpen()
             BuildTexts()
             MyBase.SetupAfterOpen()
-        End Sub
-
-        Public Overrides Sub ExerciseSetUpdate()
-            MyBase.ExerciseSetUpdate()
         End Sub
 
 #End Region
@@ -222,49 +211,6 @@ Namespace TextActivities
             TextWorksheet = worksheet
             TextAnswerKey = DirectCast(worksheet.Clone, RichText)
         End Sub
-
-#End Region
-
-#Region " Xml "
-
-        Friend Overrides Function WriteElement(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-
-            writer.WriteStartElement(ElementName, "http://www.zallalor.com")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = MyBase.WriteElement(writer)
-            writer.WriteEndElement()
-
-            Return writer
-        End Function
-
-        Public Overrides Function WriteOptions(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = MyBase.WriteOptions(writer)
-
-            Return writer
-        End Function
-
-        Public Overrides Sub ReadElement(ByVal myIterator As XPathNodeIterator)
-            If myIterator IsNot Nothing Then
-                XmlUtilities.ReadProperties(myIterator, Me, "General")
-                MyBase.ReadElement(myIterator)
-            End If
-        End Sub
-
-        Public Overrides Sub ReadOptions(ByVal myIterator As XPathNodeIterator)
-            If myIterator IsNot Nothing Then
-                XmlUtilities.ReadProperties(myIterator, Me, "General")
-                MyBase.ReadOptions(myIterator)
-            End If
-        End Sub
-
-        Public Overrides Function Clone() As Object
-            Dim pNew As MissingLetters = DirectCast(MemberwiseClone(), MissingLetters)
-            Return CloneBase(pNew)
-        End Function
 
 #End Region
 

@@ -12,7 +12,7 @@ Namespace TextActivities
     ''' each in the passage.
     ''' </summary>
     Public Class MixedUpText
-        Inherits TextActivity
+        Inherits TextPassageActivity
 
         Private _sentences As New TCollection(Of RichTextSentence)
         Private _sentenceOrder As String = String.Empty
@@ -55,21 +55,12 @@ Namespace TextActivities
 
 #Region " Exercise Set Generate Update "
 
-        Public Overrides Sub ExerciseSetGenerate()
-            GenerateNewData()
-            MyBase.ExerciseSetGenerate()
-        End Sub
-
         ''' <summary>
         ''' The texts are made from the saved sentences and order, so the mix stays as it was.
         ''' </summary>
         Public Overrides Sub SetupAfterOpen()
             BuildTexts()
             MyBase.SetupAfterOpen()
-        End Sub
-
-        Public Overrides Sub ExerciseSetUpdate()
-            MyBase.ExerciseSetUpdate()
         End Sub
 
 #End Region
@@ -217,54 +208,26 @@ Namespace TextActivities
 
 #Region " Xml "
 
-        Friend Overrides Function WriteElement(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-
-            writer.WriteStartElement(ElementName, "http://www.zallalor.com")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = Sentences.WriteXml(writer, "Sentences")
-            writer = MyBase.WriteElement(writer)
-            writer.WriteEndElement()
-
-            Return writer
+        Protected Overrides Function WriteData(ByVal writer As XmlTextWriter) As XmlTextWriter
+            Return Sentences.WriteXml(writer, "Sentences")
         End Function
 
-        Public Overrides Function WriteOptions(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = MyBase.WriteOptions(writer)
-
-            Return writer
-        End Function
-
-        Public Overrides Sub ReadElement(ByVal myIterator As XPathNodeIterator)
-            If myIterator IsNot Nothing Then
-                XmlUtilities.ReadProperties(myIterator, Me, "General")
-                Sentences.Clear()
-                Sentences.ReadXml(myIterator, "Sentences", "TextActivities.RichTextSentence")
-                ' A sentence never ends in a space or line break, but reading its RTF may add the
-                ' paragraph mark that ends the RTF.
-                For Each sentence As RichTextSentence In Sentences
-                    Do While sentence.Characters.Count > 0 AndAlso String.IsNullOrWhiteSpace(sentence.Characters(sentence.Characters.Count - 1).Text)
-                        sentence.Characters.RemoveAt(sentence.Characters.Count - 1)
-                    Loop
-                Next
-                MyBase.ReadElement(myIterator)
-            End If
-        End Sub
-
-        Public Overrides Sub ReadOptions(ByVal myIterator As XPathNodeIterator)
-            If myIterator IsNot Nothing Then
-                XmlUtilities.ReadProperties(myIterator, Me, "General")
-                MyBase.ReadOptions(myIterator)
-            End If
+        Protected Overrides Sub ReadData(ByVal myIterator As XPathNodeIterator)
+            Sentences.Clear()
+            Sentences.ReadXml(myIterator, "Sentences", "TextActivities.RichTextSentence")
+            ' A sentence never ends in a space or line break, but reading its RTF may add the
+            ' paragraph mark that ends the RTF.
+            For Each sentence As RichTextSentence In Sentences
+                Do While sentence.Characters.Count > 0 AndAlso String.IsNullOrWhiteSpace(sentence.Characters(sentence.Characters.Count - 1).Text)
+                    sentence.Characters.RemoveAt(sentence.Characters.Count - 1)
+                Loop
+            Next
         End Sub
 
         Public Overrides Function Clone() As Object
-            Dim pNew As MixedUpText = DirectCast(MemberwiseClone(), MixedUpText)
+            Dim pNew As MixedUpText = DirectCast(MyBase.Clone(), MixedUpText)
             pNew._sentences = DirectCast(_sentences.Clone(), TCollection(Of RichTextSentence))
-            Return CloneBase(pNew)
+            Return pNew
         End Function
 
 #End Region

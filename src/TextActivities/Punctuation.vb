@@ -1,6 +1,3 @@
-Imports System.Xml
-Imports System.Xml.XPath
-
 Namespace TextActivities
     ''' <summary>
     ''' Punctuation practice. The worksheet shows the passage with its punctuation taken out, and
@@ -8,7 +5,7 @@ Namespace TextActivities
     ''' key colour. A hyphen that joins two parts of a word stays in the worksheet.
     ''' </summary>
     Public Class Punctuation
-        Inherits TextActivity
+        Inherits TextPassageActivity
 
         Friend Overrides Sub GetProperties(ByVal propGrid As VisualHint.SmartPropertyGrid.PropertyGrid)
             GetInitialProperties(propGrid)
@@ -24,11 +21,6 @@ Namespace TextActivities
 
 #Region " Exercise Set Generate Update "
 
-        Public Overrides Sub ExerciseSetGenerate()
-            GenerateNewData()
-            MyBase.ExerciseSetGenerate()
-        End Sub
-
         ''' <summary>
         ''' The texts are not saved; they are made again from the passage, which gives the same
         ''' result.
@@ -36,10 +28,6 @@ Namespace TextActivities
         Public Overrides Sub SetupAfterOpen()
             GenerateNewData()
             MyBase.SetupAfterOpen()
-        End Sub
-
-        Public Overrides Sub ExerciseSetUpdate()
-            MyBase.ExerciseSetUpdate()
         End Sub
 
 #End Region
@@ -82,49 +70,6 @@ Namespace TextActivities
                 If Char.IsLetterOrDigit(text(index - 1)) AndAlso Char.IsLetterOrDigit(text(index + 1)) Then Return False
             End If
             Return True
-        End Function
-
-#End Region
-
-#Region " Xml "
-
-        Friend Overrides Function WriteElement(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-
-            writer.WriteStartElement(ElementName, "http://www.zallalor.com")
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = MyBase.WriteElement(writer)
-            writer.WriteEndElement()
-
-            Return writer
-        End Function
-
-        Public Overrides Function WriteOptions(ByVal writer As XmlTextWriter) As XmlTextWriter
-            If writer Is Nothing Then Throw New ArgumentNullException("writer")
-
-            writer = XmlUtilities.WriteProperties(writer, Me, "General")
-            writer = MyBase.WriteOptions(writer)
-
-            Return writer
-        End Function
-
-        Public Overrides Sub ReadElement(ByVal myIterator As XPathNodeIterator)
-            If myIterator IsNot Nothing Then
-                XmlUtilities.ReadProperties(myIterator, Me, "General")
-                MyBase.ReadElement(myIterator)
-            End If
-        End Sub
-
-        Public Overrides Sub ReadOptions(ByVal myIterator As XPathNodeIterator)
-            If myIterator IsNot Nothing Then
-                XmlUtilities.ReadProperties(myIterator, Me, "General")
-                MyBase.ReadOptions(myIterator)
-            End If
-        End Sub
-
-        Public Overrides Function Clone() As Object
-            Dim pNew As Punctuation = DirectCast(MemberwiseClone(), Punctuation)
-            Return CloneBase(pNew)
         End Function
 
 #End Region

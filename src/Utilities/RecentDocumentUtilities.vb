@@ -11,6 +11,8 @@ Public Module RecentDocumentUtilities
     ''' <summary>Puts the file at the top of the list (moving it there if it is listed already).</summary>
     Friend Sub AddToRecent(Of T As {RecentDocument, New})(ByVal list As TCollection(Of T), ByVal filePath As String)
         If list Is Nothing OrElse String.IsNullOrEmpty(filePath) Then Return
+        ' The folders are built with backslashes, which stand for the separator where it is another.
+        filePath = filePath.Replace("\"c, Path.DirectorySeparatorChar)
         RemoveFromRecent(list, filePath)
         Dim entry As New T
         entry.FilePath = filePath
@@ -25,6 +27,7 @@ Public Module RecentDocumentUtilities
     ''' <summary>Takes every entry for the file out of the list.</summary>
     Friend Sub RemoveFromRecent(Of T As RecentDocument)(ByVal list As TCollection(Of T), ByVal filePath As String)
         If list Is Nothing OrElse String.IsNullOrEmpty(filePath) Then Return
+        filePath = filePath.Replace("\"c, Path.DirectorySeparatorChar)
         For i As Integer = list.Count - 1 To 0 Step -1
             If list(i) Is Nothing OrElse String.Equals(list(i).FilePath, filePath, StringComparison.OrdinalIgnoreCase) Then
                 list.RemoveAt(i)

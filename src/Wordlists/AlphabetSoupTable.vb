@@ -204,11 +204,7 @@ Namespace Wordlists
 #Region "Clone"
         Public Overrides Function Clone() As Object
             Dim myTable As AlphabetSoupTable = CType(Me.MemberwiseClone, AlphabetSoupTable)
-            Dim myRows As New TCollection(Of Row)
-            For Each myRow As Row In m_rows
-                myRows.Add(CType(myRow.Clone, Row))
-            Next
-            myTable.m_rows = myRows
+            myTable.m_rows = CType(m_rows.Clone, TCollection(Of Row))
             Return myTable
         End Function
 #End Region

@@ -187,11 +187,7 @@ Namespace Wordlists
 #Region "Clone"
         Public Overrides Function Clone() As Object
             Dim myTable As DecodingTable = CType(Me.MemberwiseClone, DecodingTable)
-            Dim myCells As New TCollection(Of Cell)
-            For Each myCell As Cell In m_cells
-                myCells.Add(CType(myCell.Clone, Cell))
-            Next
-            myTable.m_cells = myCells
+            myTable.m_cells = CType(m_cells.Clone, TCollection(Of Cell))
             Return myTable
         End Function
 #End Region

@@ -68,6 +68,9 @@ Public Class FormSelectionFilterEditor
         ' to 200 for the number and 0 to 100 for the percent.
         NumericUpDownSelectNumber.Value = FormWorkspace.AppSettings.FilteredWordRandomNumber
         NumericUpDownSelectPercent.Value = FormWorkspace.AppSettings.FilteredWordRandomPercent
+        ' Mono draws the radio buttons wider, over the numbers; the boxes stay on top.
+        NumericUpDownSelectNumber.BringToFront()
+        NumericUpDownSelectPercent.BringToFront()
     End Sub
 
     ''' <summary>

@@ -701,43 +701,12 @@ Namespace Wordlists
         ''' </summary>
         Public Overrides Function Clone() As Object
             Dim myTable As WordSearchTable = CType(Me.MemberwiseClone, WordSearchTable)
-
-            Dim myColumns As New TCollection(Of Column)
-            For Each myColumn As Column In m_columns
-                myColumns.Add(CType(myColumn.Clone, Column))
-            Next
-            myTable.m_columns = myColumns
-
-            Dim myRows As New TCollection(Of Row)
-            For Each myRow As Row In m_rows
-                myRows.Add(CType(myRow.Clone, Row))
-            Next
-            myTable.m_rows = myRows
-
-            Dim myCells As New TCollection(Of Cell)
-            For Each myCell As Cell In m_cells
-                myCells.Add(CType(myCell.Clone, Cell))
-            Next
-            myTable.m_cells = myCells
-
-            Dim myCapsules As New TCollection(Of Capsule)
-            For Each marker As Capsule In m_capsules
-                myCapsules.Add(CType(marker.Clone, Capsule))
-            Next
-            myTable.m_capsules = myCapsules
-
-            Dim myLabels As New TCollection(Of XLabel)
-            For Each myLabel As XLabel In m_columnCoordinates
-                myLabels.Add(CType(myLabel.Clone, XLabel))
-            Next
-            myTable.m_columnCoordinates = myLabels
-
-            myLabels = New TCollection(Of XLabel)
-            For Each myLabel As XLabel In m_rowCoordinates
-                myLabels.Add(CType(myLabel.Clone, XLabel))
-            Next
-            myTable.m_rowCoordinates = myLabels
-
+            myTable.m_columns = CType(m_columns.Clone, TCollection(Of Column))
+            myTable.m_rows = CType(m_rows.Clone, TCollection(Of Row))
+            myTable.m_cells = CType(m_cells.Clone, TCollection(Of Cell))
+            myTable.m_capsules = CType(m_capsules.Clone, TCollection(Of Capsule))
+            myTable.m_columnCoordinates = CType(m_columnCoordinates.Clone, TCollection(Of XLabel))
+            myTable.m_rowCoordinates = CType(m_rowCoordinates.Clone, TCollection(Of XLabel))
             Return myTable
         End Function
 #End Region

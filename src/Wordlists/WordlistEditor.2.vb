@@ -518,9 +518,11 @@ Partial Public Class WordlistEditor
     Private Sub GridToCollection()
         ' EndEdit commits the value still being typed, so it is included in m_words.
         ' Under Mono, EndEdit raises CellValueChanged again, whose undo step would come back here.
+        ' From CellValueChanged (blocked) the value is already committed; a second EndEdit there
+        ' makes Mono commit the new-entry row twice, which leaves an extra blank row.
         Dim blocked As Boolean = m_blockGridEvents
         m_blockGridEvents = True
-        DataGridView1.EndEdit()
+        If Not blocked Then DataGridView1.EndEdit()
         m_blockGridEvents = blocked
         DataGridView1.Update()
         ' m_words is rebuilt from scratch on each call; duplicate words are kept as separate
@@ -684,6 +686,10 @@ Partial Public Class WordlistEditor
         If m_rowIsAdded Then
             m_rowIsAdded = False
             NewRowUpdate(m_newRowIndex)
+        ElseIf DataGridView1.Rows(e.RowIndex).Cells(0).Value Is Nothing Then
+            ' Mono raises no RowsAdded for a row typed into the new-entry row; here it is still
+            ' that row.
+            NewRowUpdate(e.RowIndex + 1)
         End If
     End Sub
 
@@ -693,7 +699,9 @@ Partial Public Class WordlistEditor
         If m_blockGridEvents Then Exit Sub
         m_documentChanged = True
         'undo
+        m_blockGridEvents = True
         AddUndo()
+        m_blockGridEvents = False
 
         EnableSaveMenu(True)
     End Sub

@@ -353,7 +353,7 @@ Partial Public Class WordlistEditor
                 If CBool(myRow.Cells("IsFiltered").Value) Then countAvail += 1
             Next
         Else
-            countAvail = DataGridView1.Rows.Count
+            countAvail = DataGridView1.Rows.Count - 1
         End If
 
         ' Integer division truncates. For example, 7 filtered rows at 50% gives 350 \ 100 = 3. Any
@@ -483,7 +483,6 @@ Partial Public Class WordlistEditor
         End If
 
         Dim delimiterIndex As Integer
-        Dim delimiter As String
         Dim strFilePath As String = String.Empty
         Dim col1 As String = String.Empty
         Dim col2 As String = String.Empty
@@ -523,6 +522,40 @@ Partial Public Class WordlistEditor
         FormWorkspace.AppSettings.ImportExportFolderWordlists = Path.GetDirectoryName(strFilePath)
         Utilities.PauseForEvents(100)
 
+        'set the m_blockEvents to avoid cell events firing Datachanged events.
+        m_blockGridEvents = True
+        System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        Dim myWords As TCollection(Of WordItem) = ReadDelimitedTextFile(strFilePath, delimiterIndex, col1, col2, col3, col4, col5, col6)
+        ' Nothing here means the file had no non-empty lines.
+        If myWords Is Nothing Then
+            Utilities.ShowWarningMessage("File has no readable data.")
+            System.Windows.Forms.Cursor.Current = Cursors.Default
+            m_blockGridEvents = False
+            Return
+        End If
+        'Update the Collection List
+        'update the document
+        If Not deleteFirst Then
+            FilterLevels.Clear()
+            FilterClassifications.Clear()
+        End If
+        CollectionToGrid(myWords, deleteFirst)
+        UpdateFileInfo("Imported")
+
+        m_documentChanged = True
+        EnableSaveMenu(True)
+        EnableGeneralMenu(True)
+        System.Windows.Forms.Cursor.Current = Cursors.Default
+        m_blockGridEvents = False
+
+    End Sub
+
+    ''' <summary>
+    ''' Reads a delimited text file into word items, one per non-blank line, each field going where
+    ''' its column name (col1 to col6) puts it. Nothing when the file has no non-blank line.
+    ''' </summary>
+    Private Function ReadDelimitedTextFile(ByVal strFilePath As String, ByVal delimiterIndex As Integer, ByVal col1 As String, ByVal col2 As String, ByVal col3 As String, ByVal col4 As String, ByVal col5 As String, ByVal col6 As String) As TCollection(Of WordItem)
+        Dim delimiter As String
         'Declare local variables to read the text file.
         Dim strBuff As String
         Dim strData() As String = Nothing
@@ -533,9 +566,6 @@ Partial Public Class WordlistEditor
         'Open the file to read it.
         Try
             sr = FileUtilities.OpenStreamReader(strFilePath, True)
-            System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-            'set the m_blockEvents to avoid cell events firing Datachanged events.
-            m_blockGridEvents = True
             strBuff = String.Empty
 
             Do
@@ -561,13 +591,7 @@ Partial Public Class WordlistEditor
         Finally
             If sr IsNot Nothing Then sr.Dispose()
         End Try
-        ' Nothing here means the file had no non-empty lines.
-        If strData Is Nothing Then
-            Utilities.ShowWarningMessage("File has no readable data.")
-            System.Windows.Forms.Cursor.Current = Cursors.Default
-            m_blockGridEvents = False
-            Return
-        End If
+        If strData Is Nothing Then Return Nothing
 
         'get the appropriate delimiter character
         delimiter = String.Empty
@@ -613,22 +637,8 @@ Partial Public Class WordlistEditor
             Next
             myWords.Add(myWordItem)
         Next
-        'Update the Collection List
-        'update the document
-        If Not deleteFirst Then
-            FilterLevels.Clear()
-            FilterClassifications.Clear()
-        End If
-        CollectionToGrid(myWords, deleteFirst)
-        UpdateFileInfo("Imported")
-
-        m_documentChanged = True
-        EnableSaveMenu(True)
-        EnableGeneralMenu(True)
-        System.Windows.Forms.Cursor.Current = Cursors.Default
-        m_blockGridEvents = False
-
-    End Sub
+        Return myWords
+    End Function
 
     ''' <summary>
     ''' Column names must match these strings exactly. A name matching none of them leaves the item

@@ -331,6 +331,8 @@ Partial Public Class WordlistEditor
 
     Private Sub CurrentTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_currentTextBox.Enter
         m_currentTextBox.HideSelection = False
+        ' Mono's text box shows its own menu until ContextMenu is cleared.
+        m_currentTextBox.ContextMenu = Nothing
         m_currentTextBox.ContextMenuStrip = GetNewContextMenuStrip()
     End Sub
 

@@ -943,6 +943,8 @@ Namespace DevComponents.DotNetBar
             FlatAppearance.MouseDownBackColor = Color.FromArgb(255, 200, 120)
             UseVisualStyleBackColor = False
             TabStop = False
+            ' Like a ribbon button, a click leaves the focus (and a cell being edited) where it was.
+            SetStyle(ControlStyles.Selectable, False)
         End Sub
 
         Friend Sub UpdateFromItem()

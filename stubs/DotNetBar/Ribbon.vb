@@ -54,18 +54,15 @@ Namespace DevComponents.DotNetBar
 
     ''' <summary>Ribbon: tab headers over the selected tab's panel.</summary>
     Public Class RibbonControl
-        Inherits Panel
+        Inherits TabStripPanel
         Implements IItemOwner, ITabSource
 
         Private ReadOnly m_items As SubItemsCollection
-        Private ReadOnly m_strip As TabStripLogic
         Private m_selected As RibbonTabItem
 
         Public Sub New()
             m_items = New SubItemsCollection(Me)
-            m_strip = New TabStripLogic(Me, Me)
             m_strip.HSpacing = 12
-            SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
             Dock = DockStyle.Top
         End Sub
 
@@ -121,15 +118,8 @@ Namespace DevComponents.DotNetBar
                 shown.Visible = True
                 shown.BringToFront()
             End If
-            PerformLayout()
-            Invalidate()
+            RefreshStrip()
         End Sub
-
-        Public Overrides ReadOnly Property DisplayRectangle As Rectangle
-            Get
-                Return m_strip.ContentRect()
-            End Get
-        End Property
 
         Friend Sub OnItemsChanged() Implements IItemOwner.OnItemsChanged
             UpdatePanels()
@@ -145,37 +135,6 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
             MyBase.OnLayout(levent)
             Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            MyBase.OnPaint(e)
-            m_strip.Paint(e.Graphics)
-        End Sub
-
-        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
-            m_strip.MouseDown(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
-            MyBase.OnMouseMove(e)
-            m_strip.MouseMove(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-            MyBase.OnMouseLeave(e)
-            m_strip.MouseLeave()
-        End Sub
-
-        Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)
-            MyBase.OnFontChanged(e)
-            PerformLayout()
-            Invalidate()
-        End Sub
-
-        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            If disposing Then m_strip.Dispose()
-            MyBase.Dispose(disposing)
         End Sub
 
         Private ReadOnly Property TabCount As Integer Implements ITabSource.TabCount

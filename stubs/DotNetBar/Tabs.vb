@@ -182,6 +182,62 @@ Namespace DevComponents.DotNetBar
             If m_tip IsNot Nothing Then m_tip.Dispose()
         End Sub
     End Class
+
+    ''' <summary>
+    ''' A panel with a tab strip along one side (TabStripLogic, which asks the subclass for the
+    ''' tabs through ITabSource); the page panels fill the rest (DisplayRectangle).
+    ''' </summary>
+    Public MustInherit Class TabStripPanel
+        Inherits Panel
+
+        Friend ReadOnly m_strip As TabStripLogic
+
+        Protected Sub New()
+            m_strip = New TabStripLogic(Me, DirectCast(Me, ITabSource))
+            SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
+        End Sub
+
+        Friend Sub RefreshStrip()
+            PerformLayout()
+            Invalidate()
+        End Sub
+
+        Public Overrides ReadOnly Property DisplayRectangle As Rectangle
+            Get
+                Return m_strip.ContentRect()
+            End Get
+        End Property
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            m_strip.Paint(e.Graphics)
+        End Sub
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            m_strip.MouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            m_strip.MouseMove(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+            MyBase.OnMouseLeave(e)
+            m_strip.MouseLeave()
+        End Sub
+
+        Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)
+            MyBase.OnFontChanged(e)
+            RefreshStrip()
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then m_strip.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
 #End Region
 
 #Region "SuperTabControl"
@@ -246,17 +302,14 @@ Namespace DevComponents.DotNetBar
     End Class
 
     Public Class SuperTabControl
-        Inherits Panel
+        Inherits TabStripPanel
         Implements IItemOwner, ITabSource, ISupportInitialize
 
         Private ReadOnly m_tabs As SubItemsCollection
-        Private ReadOnly m_strip As TabStripLogic
         Private m_selected As Integer = -1
 
         Public Sub New()
             m_tabs = New SubItemsCollection(Me)
-            m_strip = New TabStripLogic(Me, Me)
-            SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
         End Sub
 
         Public ReadOnly Property Tabs As SubItemsCollection
@@ -343,17 +396,6 @@ Namespace DevComponents.DotNetBar
             RefreshStrip()
         End Sub
 
-        Private Sub RefreshStrip()
-            PerformLayout()
-            Invalidate()
-        End Sub
-
-        Public Overrides ReadOnly Property DisplayRectangle As Rectangle
-            Get
-                Return m_strip.ContentRect()
-            End Get
-        End Property
-
         Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
             MyBase.OnControlAdded(e)
             If TypeOf e.Control Is SuperTabControlPanel Then UpdatePanels()
@@ -362,36 +404,6 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
             MyBase.OnLayout(levent)
             Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            MyBase.OnPaint(e)
-            m_strip.Paint(e.Graphics)
-        End Sub
-
-        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
-            m_strip.MouseDown(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
-            MyBase.OnMouseMove(e)
-            m_strip.MouseMove(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-            MyBase.OnMouseLeave(e)
-            m_strip.MouseLeave()
-        End Sub
-
-        Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)
-            MyBase.OnFontChanged(e)
-            RefreshStrip()
-        End Sub
-
-        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            If disposing Then m_strip.Dispose()
-            MyBase.Dispose(disposing)
         End Sub
 
         Friend Sub OnItemsChanged() Implements IItemOwner.OnItemsChanged
@@ -529,11 +541,10 @@ Namespace DevComponents.DotNetBar
 
     ''' <summary>Tabbed pages (document tabs): Tabs of TabItem, each showing its AttachedControl panel.</summary>
     Public Class TabControl
-        Inherits Panel
+        Inherits TabStripPanel
         Implements ITabSource, ISupportInitialize
 
         Private ReadOnly m_tabs As TabsCollection
-        Private ReadOnly m_strip As TabStripLogic
         Private m_selected As TabItem
         Private m_creating As Boolean
 
@@ -541,8 +552,6 @@ Namespace DevComponents.DotNetBar
 
         Public Sub New()
             m_tabs = New TabsCollection(Me)
-            m_strip = New TabStripLogic(Me, Me)
-            SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
         End Sub
 
         Public ReadOnly Property Tabs As TabsCollection
@@ -629,53 +638,12 @@ Namespace DevComponents.DotNetBar
             RefreshStrip()
         End Sub
 
-        Friend Sub RefreshStrip()
-            PerformLayout()
-            Invalidate()
-        End Sub
-
-        Public Overrides ReadOnly Property DisplayRectangle As Rectangle
-            Get
-                Return m_strip.ContentRect()
-            End Get
-        End Property
-
         Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
             MyBase.OnControlAdded(e)
             If TypeOf e.Control Is TabControlPanel Then
                 Dim tab As TabItem = CType(e.Control, TabControlPanel).TabItem
                 e.Control.Visible = (tab IsNot Nothing AndAlso tab Is m_selected)
             End If
-        End Sub
-
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            MyBase.OnPaint(e)
-            m_strip.Paint(e.Graphics)
-        End Sub
-
-        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
-            m_strip.MouseDown(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
-            MyBase.OnMouseMove(e)
-            m_strip.MouseMove(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-            MyBase.OnMouseLeave(e)
-            m_strip.MouseLeave()
-        End Sub
-
-        Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)
-            MyBase.OnFontChanged(e)
-            RefreshStrip()
-        End Sub
-
-        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            If disposing Then m_strip.Dispose()
-            MyBase.Dispose(disposing)
         End Sub
 
         Private ReadOnly Property TabCount As Integer Implements ITabSource.TabCount

@@ -83,7 +83,8 @@ Namespace VisualHint.SmartPropertyGrid
         Inherits Attribute
     End Class
 
-    Public Class PropertyChangedEventArgs
+    ''' <summary>Event arguments that name the property (row) of the grid.</summary>
+    Public Class PropertyEventArgs
         Inherits System.EventArgs
 
         Private ReadOnly m_enum As PropertyEnumerator
@@ -97,38 +98,30 @@ Namespace VisualHint.SmartPropertyGrid
                 Return m_enum
             End Get
         End Property
+    End Class
+
+    Public Class PropertyChangedEventArgs
+        Inherits PropertyEventArgs
+
+        Public Sub New(propEnum As PropertyEnumerator)
+            MyBase.New(propEnum)
+        End Sub
     End Class
 
     Public Class PropertyButtonClickedEventArgs
-        Inherits System.EventArgs
-
-        Private ReadOnly m_enum As PropertyEnumerator
+        Inherits PropertyEventArgs
 
         Public Sub New(propEnum As PropertyEnumerator)
-            m_enum = propEnum
+            MyBase.New(propEnum)
         End Sub
-
-        Public ReadOnly Property PropertyEnum As PropertyEnumerator
-            Get
-                Return m_enum
-            End Get
-        End Property
     End Class
 
     Public Class PropertyExpandedEventArgs
-        Inherits System.EventArgs
-
-        Private ReadOnly m_enum As PropertyEnumerator
+        Inherits PropertyEventArgs
 
         Public Sub New(propEnum As PropertyEnumerator)
-            m_enum = propEnum
+            MyBase.New(propEnum)
         End Sub
-
-        Public ReadOnly Property PropertyEnum As PropertyEnumerator
-            Get
-                Return m_enum
-            End Get
-        End Property
     End Class
 
     ''' <summary>
@@ -136,22 +129,15 @@ Namespace VisualHint.SmartPropertyGrid
     ''' the text in the edit box, and what a handler leaves in it is written to the property.
     ''' </summary>
     Public Class PropertyUpDownEventArgs
-        Inherits System.EventArgs
+        Inherits PropertyEventArgs
 
-        Private ReadOnly m_enum As PropertyEnumerator
         Private ReadOnly m_button As Integer
 
         Public Sub New(propEnum As PropertyEnumerator, buttonPressed As Integer, value As String)
-            m_enum = propEnum
+            MyBase.New(propEnum)
             m_button = buttonPressed
             Me.Value = value
         End Sub
-
-        Public ReadOnly Property PropertyEnum As PropertyEnumerator
-            Get
-                Return m_enum
-            End Get
-        End Property
 
         Public ReadOnly Property ButtonPressed As Integer
             Get
