@@ -428,8 +428,9 @@ Namespace TextActivities
                         runFont = characterFont
                     End If
                 Next
-                RichTextBox1.Select(start, length)
             End If
+            ' Selected again, the selection's font reads anew (Mono keeps the font it had).
+            RichTextBox1.Select(start, length)
             m_blockEvents = False
             UpdateFormatButtons()
             ' Save follows the change (Mono raises no TextChanged for a change of format).
@@ -472,6 +473,7 @@ Namespace TextActivities
             RichTextBox1.SelectionCharOffset = 0
             RichTextBox1.SelectionColor = Color.Black
             RichTextBox1.SelectionProtected = False
+            RichTextBox1.Select(RichTextBox1.SelectionStart, RichTextBox1.SelectionLength)
             UpdateFormatButtons()
             UpdateEditButtons()
         End Sub

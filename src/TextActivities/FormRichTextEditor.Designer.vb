@@ -202,6 +202,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemNew
         '
+        Me.ButtonItemNew.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemNew.Image = My.Resources.Resources.New16
         Me.ButtonItemNew.Name = "ButtonItemNew"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemNew, New DevComponents.DotNetBar.SuperTooltipInfo("New", "", "Start a new text.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -209,6 +210,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemSave
         '
+        Me.ButtonItemSave.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemSave.Image = My.Resources.Resources.Save16
         Me.ButtonItemSave.Name = "ButtonItemSave"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemSave, New DevComponents.DotNetBar.SuperTooltipInfo("Save", "", "Save the text.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -216,6 +218,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemSaveAs
         '
+        Me.ButtonItemSaveAs.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemSaveAs.Image = My.Resources.Resources.Save_As16
         Me.ButtonItemSaveAs.Name = "ButtonItemSaveAs"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemSaveAs, New DevComponents.DotNetBar.SuperTooltipInfo("Save As", "", "Save the text under a new name.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -248,6 +251,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemPrintPreview
         '
+        Me.ButtonItemPrintPreview.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemPrintPreview.Image = My.Resources.Resources.Print_View16
         Me.ButtonItemPrintPreview.Name = "ButtonItemPrintPreview"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemPrintPreview, New DevComponents.DotNetBar.SuperTooltipInfo("Preview", "", "Preview the printed text.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -255,6 +259,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemPageSetup
         '
+        Me.ButtonItemPageSetup.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemPageSetup.Image = My.Resources.Resources.Print16
         Me.ButtonItemPageSetup.Name = "ButtonItemPageSetup"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemPageSetup, New DevComponents.DotNetBar.SuperTooltipInfo("Page Setup", "", "Set up the printed page.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -301,6 +306,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemCut
         '
+        Me.ButtonItemCut.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemCut.Image = My.Resources.Resources.Cut16
         Me.ButtonItemCut.Name = "ButtonItemCut"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemCut, New DevComponents.DotNetBar.SuperTooltipInfo("Cut", "", "Cut the selection.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -308,6 +314,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemCopy
         '
+        Me.ButtonItemCopy.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemCopy.Image = My.Resources.Resources.Copy16
         Me.ButtonItemCopy.Name = "ButtonItemCopy"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemCopy, New DevComponents.DotNetBar.SuperTooltipInfo("Copy", "", "Copy the selection.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -315,6 +322,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemSelectAll
         '
+        Me.ButtonItemSelectAll.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemSelectAll.Image = My.Resources.Resources.Select_All16
         Me.ButtonItemSelectAll.Name = "ButtonItemSelectAll"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemSelectAll, New DevComponents.DotNetBar.SuperTooltipInfo("Select All", "", "Select the whole text.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -339,6 +347,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemUndo
         '
+        Me.ButtonItemUndo.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemUndo.Image = My.Resources.Resources.Undo16
         Me.ButtonItemUndo.Name = "ButtonItemUndo"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemUndo, New DevComponents.DotNetBar.SuperTooltipInfo("Undo", "", "Undo the last change.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -346,6 +355,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemRedo
         '
+        Me.ButtonItemRedo.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemRedo.Image = My.Resources.Resources.Redo16
         Me.ButtonItemRedo.Name = "ButtonItemRedo"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemRedo, New DevComponents.DotNetBar.SuperTooltipInfo("Redo", "", "Redo the last undone change.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -415,6 +425,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemClear
         '
+        Me.ButtonItemClear.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemClear.Image = My.Resources.Resources.Clear16
         Me.ButtonItemClear.Name = "ButtonItemClear"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemClear, New DevComponents.DotNetBar.SuperTooltipInfo("Clear", "", "Clear the formatting of the selection.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -439,6 +450,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemSymbols
         '
+        Me.ButtonItemSymbols.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemSymbols.Image = My.Resources.Resources.Symbol_Insert16
         Me.ButtonItemSymbols.Name = "ButtonItemSymbols"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemSymbols, New DevComponents.DotNetBar.SuperTooltipInfo("Symbols", "", "Insert a symbol at the cursor.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -446,6 +458,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemCharacterMap
         '
+        Me.ButtonItemCharacterMap.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemCharacterMap.Image = My.Resources.Resources.charactermap
         Me.ButtonItemCharacterMap.Name = "ButtonItemCharacterMap"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemCharacterMap, New DevComponents.DotNetBar.SuperTooltipInfo("Character Map", "", "Choose any character of the current font and insert it.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -497,6 +510,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemZoomIn
         '
+        Me.ButtonItemZoomIn.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemZoomIn.Image = My.Resources.Resources.ImageIncrease
         Me.ButtonItemZoomIn.Name = "ButtonItemZoomIn"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemZoomIn, New DevComponents.DotNetBar.SuperTooltipInfo("Zoom In", "", "Enlarge the text on the screen.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))
@@ -504,6 +518,7 @@ Partial Class FormRichTextEditor
         '
         'ButtonItemZoomOut
         '
+        Me.ButtonItemZoomOut.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonItemZoomOut.Image = My.Resources.Resources.ImageDecrease
         Me.ButtonItemZoomOut.Name = "ButtonItemZoomOut"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItemZoomOut, New DevComponents.DotNetBar.SuperTooltipInfo("Zoom Out", "", "Reduce the text on the screen.", Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Yellow, True, False, New System.Drawing.Size(0, 0)))

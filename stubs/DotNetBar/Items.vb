@@ -1131,17 +1131,29 @@ Namespace DevComponents.DotNetBar
         End Sub
     End Module
 
-    ''' <summary>Tooltips of item views and of controls given a SuperTooltip.</summary>
+    ''' <summary>Tooltips of item views: the one shared ToolTip holds only the control under the mouse,
+    ''' so that a control of a hidden panel at the same place can't lend it its text.</summary>
     Friend Module ItemTips
         Private s_tip As ToolTip
+        Private ReadOnly s_texts As New Dictionary(Of Control, String)
 
         Friend Sub SetTip(ByVal c As Control, ByVal text As String)
+            If Not s_texts.ContainsKey(c) Then
+                AddHandler c.MouseEnter, AddressOf ShowTip
+                AddHandler c.Disposed, Sub(sender, e) s_texts.Remove(CType(sender, Control))
+            End If
+            s_texts(c) = text
+        End Sub
+
+        Private Sub ShowTip(ByVal sender As Object, ByVal e As EventArgs)
+            Dim text As String = s_texts(CType(sender, Control))
             If s_tip Is Nothing Then
                 If String.IsNullOrEmpty(text) Then Return
                 s_tip = New ToolTip()
                 s_tip.ShowAlways = True
             End If
-            s_tip.SetToolTip(c, If(String.IsNullOrEmpty(text), Nothing, text))
+            s_tip.RemoveAll()
+            If Not String.IsNullOrEmpty(text) Then s_tip.SetToolTip(CType(sender, Control), text)
         End Sub
     End Module
 

@@ -215,7 +215,14 @@ Namespace Global.Keyoti.RapidSpell.DialogViews
             m_finished = True
             If m_view IsNot Nothing AndAlso Not m_view.IsDisposed Then
                 m_dialog.Location = m_view.Location
-                m_view.Close()
+                Dim viewForm As Form = TryCast(m_view, Form)
+                If m_dialog.Modal AndAlso viewForm IsNot Nothing Then
+                    ' A modal view is ended through its DialogResult: Mono ignores Close() while
+                    ' another modal form (the editor that started the check) is the active window.
+                    viewForm.DialogResult = If(cancelled, DialogResult.Cancel, DialogResult.OK)
+                Else
+                    m_view.Close()
+                End If
             End If
             If Not m_dialog.Modal Then Cleanup()
         End Sub

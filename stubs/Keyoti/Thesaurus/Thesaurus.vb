@@ -74,9 +74,11 @@ Namespace Global.Keyoti.Thesaurus.Windows
         Private Function WordOfTextBox() As String
             Dim box As TextBoxBase = TextBoxBase
             If box.SelectionLength > 0 Then
-                m_wordStart = box.SelectionStart
-                m_wordLength = box.SelectionLength
-                Return box.SelectedText.Trim()
+                ' The selected word without the spaces a double-click takes with it.
+                Dim selected As String = box.SelectedText
+                m_wordStart = box.SelectionStart + (selected.Length - selected.TrimStart().Length)
+                m_wordLength = selected.Trim().Length
+                Return selected.Trim()
             End If
             Dim found() As Object = GetWord(box.SelectionStart, box.Text)
             m_wordStart = CInt(found(1))
