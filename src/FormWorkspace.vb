@@ -495,13 +495,22 @@ Public Class FormWorkspace
 #End Region
 
 #Region "Content"
+    ''' <summary>The open documents but the given one, for "apply to all documents".</summary>
+    Private Function OtherDocuments(ByVal doc As UDocument) As List(Of UDocument)
+        Dim others As New List(Of UDocument)
+        For Each tab As TabItem In TabControlDocuments.Tabs
+            If DocumentOf(tab) IsNot doc Then others.Add(DocumentOf(tab))
+        Next
+        Return others
+    End Function
+
     Private Sub ButtonItemEditWordList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemEditWordList.Click
         Dim doc As UDocument = ActiveDocument()
         If doc Is Nothing Then Return
         Dim result As WordListFileInfoArg = doc.EditWordlists(TabControlDocuments.Tabs.Count > 1)
         If result IsNot Nothing AndAlso result.ApplyToAllDocuments Then
-            For Each tab As TabItem In TabControlDocuments.Tabs
-                If DocumentOf(tab) IsNot doc Then DocumentOf(tab).ApplyToAllWordListActivities(result.WordPool, result.FilePath)
+            For Each other As UDocument In OtherDocuments(doc)
+                other.ApplyToAllWordListActivities(result.WordPool, result.FilePath)
             Next
         End If
         UpdateAllButtons()
@@ -512,8 +521,8 @@ Public Class FormWorkspace
         If doc Is Nothing Then Return
         Dim result As SentencesFileInfoArg = doc.EditSentences(TabControlDocuments.Tabs.Count > 1)
         If result IsNot Nothing AndAlso result.ApplyToAllDocuments Then
-            For Each tab As TabItem In TabControlDocuments.Tabs
-                If DocumentOf(tab) IsNot doc Then DocumentOf(tab).ApplyToAllSentenceActivities(result.SentencePool, result.FilePath)
+            For Each other As UDocument In OtherDocuments(doc)
+                other.ApplyToAllSentenceActivities(result.SentencePool, result.FilePath)
             Next
         End If
         UpdateAllButtons()
@@ -524,8 +533,8 @@ Public Class FormWorkspace
         If doc Is Nothing Then Return
         Dim result As TextFileInfoArg = doc.EditText(TabControlDocuments.Tabs.Count > 1)
         If result IsNot Nothing AndAlso result.ApplyToAllDocuments Then
-            For Each tab As TabItem In TabControlDocuments.Tabs
-                If DocumentOf(tab) IsNot doc Then DocumentOf(tab).ApplyToAllTextActivities(result.RtfText, result.FilePath)
+            For Each other As UDocument In OtherDocuments(doc)
+                other.ApplyToAllTextActivities(result.RtfText, result.FilePath)
             Next
         End If
         UpdateAllButtons()
