@@ -450,7 +450,7 @@ Namespace VisualHint.SmartPropertyGrid
             Dim host As New ToolStripControlHost(control) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False, .Size = control.Size}
             Dim resize As EventHandler = Sub(s, e) host.Size = control.Size
             AddHandler control.SizeChanged, resize
-            m_dropDown = New ToolStripDropDown With {.Padding = Padding.Empty}
+            If m_dropDown Is Nothing Then m_dropDown = New ToolStripDropDown With {.Padding = Padding.Empty}
             m_dropDown.Items.Add(host)
             m_dropDown.Show(anchor, New Point(x, m_prop.Grid.LineHeight))
             control.Focus()
@@ -460,8 +460,6 @@ Namespace VisualHint.SmartPropertyGrid
             Loop
             RemoveHandler control.SizeChanged, resize
             m_dropDown.Items.Remove(host)
-            m_dropDown.Dispose()
-            m_dropDown = Nothing
         End Sub
 
         Public Sub CloseDropDown() Implements IWindowsFormsEditorService.CloseDropDown
