@@ -429,7 +429,7 @@ Public MustInherit Class Activity
 
     ''' <summary>
     ''' Lays the activity out: the instructions, then the items in rows of Appearance.Columns
-    ''' columns (numbered along the rows or down the columns as the numbering direction says),
+    ''' columns (the numbers run along the rows or down the columns as the numbering direction says),
     ''' then the banks. Each row is one display stack, so a page may break between rows.
     ''' </summary>
     Friend Overrides Sub AddToDisplayColumn(ByVal column As DisplayColumn)
@@ -458,18 +458,12 @@ Public MustInherit Class Activity
         Instructions.AddToDisplayRow(stack, Index, Numbering.MyFont, Numbering.MyColor)
 
         Dim rowCount As Integer = (Items.Count + columnCount - 1) \ columnCount
-        Dim byColumn As Boolean = Numbering.Direction = NumberingDirectionEnumeration.ByColumn
 
         For row As Integer = 0 To rowCount - 1
             ' The items of this row, with the column each one goes in.
             Dim rowItems As New List(Of KeyValuePair(Of Integer, ActivityItem))
             For itemColumn As Integer = 0 To columnCount - 1
-                Dim itemIndex As Integer
-                If byColumn Then
-                    itemIndex = itemColumn * rowCount + row
-                Else
-                    itemIndex = row * columnCount + itemColumn
-                End If
+                Dim itemIndex As Integer = row * columnCount + itemColumn
                 If itemIndex < Items.Count Then
                     rowItems.Add(New KeyValuePair(Of Integer, ActivityItem)(itemColumn, Items(itemIndex)))
                 End If
@@ -532,8 +526,17 @@ Public MustInherit Class Activity
     Private Sub ApplyItemNumbers(ByVal numbers As List(Of String), ByVal drawInCircle As Boolean)
         Dim numberingFont As Font = Numbering.MyFont
         Dim widest As Integer
+        ' The items fill the rows; numbered by column, the numbers run down each column in turn.
+        Dim columnCount As Integer = AcquireColumnCount()
+        Dim order As New List(Of Integer)
         For i As Integer = 0 To Items.Count - 1
-            Dim text As String = If(i < numbers.Count, numbers(i), String.Empty)
+            order.Add(i)
+        Next
+        If Numbering.Direction = NumberingDirectionEnumeration.ByColumn Then
+            order.Sort(Function(a, b) ((a Mod columnCount) * Items.Count + a).CompareTo((b Mod columnCount) * Items.Count + b))
+        End If
+        For i As Integer = 0 To Items.Count - 1
+            Dim text As String = If(order.IndexOf(i) < numbers.Count, numbers(order.IndexOf(i)), String.Empty)
             Items(i).SetExerciseNumber(text, drawInCircle)
             If numberingFont IsNot Nothing Then
                 Items(i).RefreshExerciseNumber(numberingFont, Numbering.MyColor)

@@ -115,6 +115,13 @@ Public Class WordlistActivityTests
         Else
             Assert.Equal(0, keyDifference)
         End If
+        If className = "Wordlists.Alphabetical" Then
+            ' Numbered by column (the default), the key reads A to Z by number and down the columns.
+            Dim items As List(Of Items.ActivityItem) = activity.Items.Cast(Of Items.ActivityItem).ToList()
+            Dim byNumber As List(Of String) = items.OrderBy(Function(item) CInt(item.ExerciseNumber.Text.TrimEnd("."c))).Select(Function(item) item.AcquireFormattedSolution.ToLowerInvariant).ToList()
+            Assert.Equal(Sorted(byNumber), byNumber)
+            Assert.Equal(byNumber, items.OrderBy(Function(item) item.Left).Select(Function(item) item.AcquireFormattedSolution.ToLowerInvariant).ToList())
+        End If
 
         Dim reopened As UDocument = TestDocument.SaveAndReopen(doc)
         Dim elements As List(Of Element) = TestDocument.Elements(reopened)
