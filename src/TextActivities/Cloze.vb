@@ -281,7 +281,8 @@ Namespace TextActivities
                 ShowNumbering = editor.Numbered
             End Using
             BuildTexts()
-            MyBase.ExerciseSetGenerate()
+            CreateBanks()
+            Refresh()
             Return True
         End Function
 

@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Xunit
 Imports ZallaLor.VocabularyWF5
 Imports ZallaLor.VocabularyWF5.DocData
@@ -43,6 +44,27 @@ Public Class TextActivityTests
         Assert.NotEqual(String.Empty, cloze.ClozeWords)
         Assert.True(cloze.WordBankWords.Count > 0, "word bank " & cloze.WordBankWords.Count)
         Assert.Equal(cloze.ClozeWords, DirectCast(reopened, Cloze).ClozeWords)
+
+        ' The words picked in the cloze editor are the blanks after OK.
+        Dim word As String = CStr(cloze.WordBankWords(0))
+        Using picker As New Timer With {.Interval = 100}
+            AddHandler picker.Tick, Sub(sender As Object, e As System.EventArgs)
+                                        For Each form As Form In Application.OpenForms
+                                            Dim editor As FormClozeEditor = TryCast(form, FormClozeEditor)
+                                            If editor Is Nothing Then Continue For
+                                            picker.Stop()
+                                            editor.ComboBoxIncrement.SelectedIndex = 0
+                                            editor.CheckBoxSpecificRemove.Checked = True
+                                            editor.TextBoxSpecificRemove.Text = word
+                                            editor.ButtonMarkWords.PerformClick()
+                                            editor.ButtonOK.PerformClick()
+                                            Return
+                                        Next
+                                    End Sub
+            picker.Start()
+            Assert.True(cloze.EditElement2())
+        End Using
+        Assert.All(cloze.WordBankWords.Cast(Of String), Sub(blank) Assert.Equal(word, blank, ignoreCase:=True))
     End Sub
 
     <Fact>
