@@ -568,6 +568,12 @@ Public Class FormWorkspace
                 dialog.LoadFooterProperties(doc.DocumentData.Properties.Footer)
             End If
             If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+            ' Load Current Default Settings gives the dialog new properties objects.
+            If isHeader Then
+                doc.DocumentData.Properties.Header = dialog.HeaderProperties
+            Else
+                doc.DocumentData.Properties.Footer = dialog.FooterProperties
+            End If
         End Using
         If isHeader Then
             doc.DocumentPages.ConstructHeader(doc.DocumentData.Properties.Header)
