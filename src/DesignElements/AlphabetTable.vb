@@ -2,7 +2,7 @@ Imports ZallaLor.VocabularyWF5.Items
 
 Namespace DesignElements
     ''' <summary>
-    ''' The letters of the alphabet (or of the language script set in the options), each shown as
+    ''' The letters of the alphabet (or of the language script) set in the options, each shown as
     ''' its capital and small letter, in equal cells that wrap over as many rows as the width needs.
     ''' </summary>
     Public Class AlphabetTable
@@ -31,7 +31,7 @@ Namespace DesignElements
             m_color = color
             m_letters.Clear()
 
-            Dim letters As String = "ABCDEFGHIJKLMNOPQRSTUVWXYZ"
+            Dim letters As String = FormWorkspace.AppSettings.Alphabet
             If script = AlphabetScriptEnumeration.Script Then
                 Dim langScript As String = FormWorkspace.AppSettings.LangScript
                 If langScript IsNot Nothing AndAlso langScript.Trim <> String.Empty Then letters = langScript

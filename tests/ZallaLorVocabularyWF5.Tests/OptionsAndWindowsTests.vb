@@ -54,6 +54,10 @@ Public Class OptionsAndWindowsTests
             Assert.Equal("ABCDEFGHIJKLMNOPQRSTUVWXYZ", settings.CustomScript2)
             Assert.Equal("abcdefghijklmnopqrstuvwxyzæøå", settings.NumberingScript)
             Assert.Equal(templates, settings.TemplatesFolder)
+            ' The Alphabet element shows the chosen alphabet.
+            Dim alphabet As New DesignElements.AlphabetTable
+            alphabet.Build(SystemFonts.DefaultFont, Color.Black, 600, AlphabetScriptEnumeration.Alphabet)
+            Assert.Contains("Ññ", DirectCast(GetType(DesignElements.AlphabetTable).GetField("m_letters", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(alphabet), List(Of String)))
 
             ' Closing the program writes the settings; the next start reads them.
             settings.WriteProperties()
