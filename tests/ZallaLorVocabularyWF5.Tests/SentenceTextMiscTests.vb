@@ -27,7 +27,20 @@ Public Class SentenceTextMiscTests
     <InlineData("Miscellaneous.Boggle", True)>
     Public Sub ActivityDrawsSavesAndReopens(ByVal className As String, ByVal hasKey As Boolean)
         Dim doc As UDocument = TestDocument.NewDocument()
-        Assert.Equal(className, TestDocument.AddActivity(doc, className).ElementName)
+        Dim activity As Element = TestDocument.AddActivity(doc, className)
+        Assert.Equal(className, activity.ElementName)
+        Dim sentenceActivity As Sentences.SentenceActivity = TryCast(activity, Sentences.SentenceActivity)
+        If sentenceActivity IsNot Nothing Then
+            ' With fewer sentences than questions, the sentences repeat to fill the questions.
+            Dim pool As MyCollections.TCollection(Of Sentences.Sentence) = Sentences.SentenceUtilities.GetDefaultSentences()
+            Do While pool.Count > 6
+                pool.RemoveAt(6)
+            Loop
+            sentenceActivity.ShowDuplicateWarning = False
+            sentenceActivity.ApplySentenceCollection(pool, String.Empty)
+            doc.RefreshActiveElementAndBuild()
+            Assert.Equal(sentenceActivity.NumberOfQuestions, sentenceActivity.Items.Count)
+        End If
         Dim sheet As Bitmap = TestDocument.DrawPage(doc, 0, False)
         Dim key As Bitmap = TestDocument.DrawPage(doc, 0, True)
         Dim ink As Integer = TestDocument.InkCount(sheet)
