@@ -34,6 +34,7 @@ Public Class FormThesaurus
 
         myTerms.Clear()
         ListBoxMeanings.Items.Clear()
+        ListBoxSynonyms.DataSource = Nothing
         'loop to strip out prefix in brackets and add gram class indication
         For i As Integer = 0 To myAlTerms.Count - 1
             myTerm = CType(myAlTerms.Item(i), Keyoti.Thesaurus.Model.Term)
