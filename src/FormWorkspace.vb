@@ -143,6 +143,11 @@ Public Class FormWorkspace
     End Sub
 
     Private Sub TabControlDocuments_SelectedTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControlDocuments.SelectedTabChanged
+        If ActiveDocument() IsNot Nothing Then
+            m_blockZoomEvents = True
+            SliderItemZoom.Value = ActiveDocument().Zoom
+            m_blockZoomEvents = False
+        End If
         UpdateAllButtons()
     End Sub
 #End Region
@@ -204,7 +209,7 @@ Public Class FormWorkspace
         End If
         If Not isTemplate Then
             doc.FilePath = filePath
-            doc.Title = System.IO.Path.GetFileNameWithoutExtension(filePath)
+            doc.Title = System.IO.Path.GetFileName(filePath)
             RecentDocumentUtilities.AddToRecentDocuments(filePath)
         End If
         AddDocumentTab(doc)
