@@ -27,7 +27,7 @@ Public Class MainWindowTests
 
         workspace.OpenDocument(path, False)
         Dim reopened As UDocument = workspace.ActiveDocument()
-        Assert.Equal(System.IO.Path.GetFileNameWithoutExtension(path), workspace.TabControlDocuments.SelectedTab.Text)
+        Assert.Equal(System.IO.Path.GetFileName(path), workspace.TabControlDocuments.SelectedTab.Text)
         Assert.True(workspace.IsOpen(path))
         Assert.Equal("Wordlists.Alphabetical", TestDocument.Elements(reopened)(0).ElementName)
         Assert.Contains(workspace.AppSettings.RecentDocuments, Function(recent) recent.FilePath = path)
