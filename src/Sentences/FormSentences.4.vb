@@ -45,11 +45,12 @@ Partial Public Class FormSentences
 #Region "Form"
 
     Private Sub FormSentences_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' Mono leaves no room for the text of a cell with padding in a row of the usual height.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then DataGridView1.DefaultCellStyle.Padding = Padding.Empty
+        ' Mono fits a row to its text but draws the text in 4 pixels less, and drops a line that doesn't fit.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then DataGridView1.DefaultCellStyle.Padding = New Padding(0, 0, 0, -4)
         m_sentences = New TCollection(Of Sentence)
         GetNewContextMenuStrip()
         DataGridView1.Font = New Font(FormWorkspace.AppSettings.DefaultEditorFont.Name, FormWorkspace.AppSettings.DefaultEditorFont.Size, FormWorkspace.AppSettings.DefaultEditorFont.Style)
+        DataGridView1.DefaultCellStyle.Font = DataGridView1.Font
         With FormWorkspace.AppSettings.SentencesEditorLocationSize
             If .Width > 0 AndAlso .Height > 0 Then
                 StartPosition = FormStartPosition.Manual
@@ -257,6 +258,7 @@ Partial Public Class FormSentences
             dlgOptions.MyFont = DataGridView1.Font
             If dlgOptions.ShowDialog() = DialogResult.OK Then
                 DataGridView1.Font = New Font(dlgOptions.MyFont.Name, dlgOptions.MyFont.Size, dlgOptions.MyFont.Style)
+                DataGridView1.DefaultCellStyle.Font = DataGridView1.Font
                 DataGridView1.AutoResizeRows(DataGridViewAutoSizeRowsMode.AllCellsExceptHeaders)
                 SpellingSetup()
             End If
