@@ -215,7 +215,9 @@ Partial Public Class FormSentences
 
     Private Sub ButtonItemDeleteRow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemDeleteRow.Click
         DeleteSelectedRows()
+        m_blockGridEvents = True
         UpdateIndexing()
+        m_blockGridEvents = False
         m_documentChanged = True
         EnableSaveMenu(True)
         AddUndo()
@@ -223,7 +225,9 @@ Partial Public Class FormSentences
 
     Private Sub ButtonItemInsertRow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemInsertRow.Click
         InsertRow()
+        m_blockGridEvents = True
         UpdateIndexing()
+        m_blockGridEvents = False
         AddUndo()
         EnableSaveMenu(True)
     End Sub
