@@ -238,6 +238,7 @@ Partial Public Class WordlistEditor
 
     Private Sub ButtonItemTextDistiller_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemTextDistiller.Click
         MagicDistiller()
+        AddUndo()
     End Sub
 
     Private Sub ButtonItemSearchRetrieve_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemSearch.Click
