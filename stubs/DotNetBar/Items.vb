@@ -1157,9 +1157,19 @@ Namespace DevComponents.DotNetBar
         End Sub
     End Module
 
-    ''' <summary>Raises the Click of a button item whose shortcut key is pressed on the form holding it.</summary>
+    ''' <summary>Raises the Click of a button item whose shortcut key is pressed anywhere on the form holding it.</summary>
     Friend Module ShortcutDispatcher
         Private ReadOnly s_hosts As New Dictionary(Of Form, List(Of Control))
+        Private s_filter As KeyFilter
+
+        ''' <summary>Sees each key before the focused control does; under Mono a cell's editor keeps keys from the form's KeyPreview.</summary>
+        Private Class KeyFilter
+            Implements IMessageFilter
+            Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+                Dim focused As Control = If(m.Msg = &H100, Control.FromHandle(m.HWnd), Nothing) ' WM_KEYDOWN
+                Return focused IsNot Nothing AndAlso Dispatch(focused, CType(m.WParam.ToInt32, Keys) Or Control.ModifierKeys)
+            End Function
+        End Class
 
         Friend Sub Register(ByVal host As Control, ByVal items As IList(Of BaseItem))
             If Not HasShortcuts(items) Then Return
@@ -1169,9 +1179,11 @@ Namespace DevComponents.DotNetBar
             If Not s_hosts.TryGetValue(f, list) Then
                 list = New List(Of Control)
                 s_hosts(f) = list
-                f.KeyPreview = True
-                AddHandler f.KeyDown, AddressOf Form_KeyDown
                 AddHandler f.Disposed, AddressOf Form_Disposed
+            End If
+            If s_filter Is Nothing Then
+                s_filter = New KeyFilter
+                Application.AddMessageFilter(s_filter)
             End If
             If Not list.Contains(host) Then list.Add(host)
         End Sub
@@ -1195,37 +1207,33 @@ Namespace DevComponents.DotNetBar
         End Function
 
         ''' <summary>Editing keys stay with a focused text box.</summary>
-        Private Function TextBoxKeeps(ByVal f As Form, ByVal key As Keys) As Boolean
+        Private Function TextBoxKeeps(ByVal focused As Control, ByVal key As Keys) As Boolean
             Select Case key
                 Case Keys.Control Or Keys.C, Keys.Control Or Keys.V, Keys.Control Or Keys.X, Keys.Control Or Keys.Z,
                      Keys.Control Or Keys.Y, Keys.Control Or Keys.A, Keys.Delete, Keys.Insert
-                    Dim active As Control = f.ActiveControl
-                    While TypeOf active Is ContainerControl AndAlso CType(active, ContainerControl).ActiveControl IsNot Nothing
-                        active = CType(active, ContainerControl).ActiveControl
-                    End While
-                    Return TypeOf active Is TextBoxBase OrElse
-                        (TypeOf active Is ComboBox AndAlso CType(active, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList)
+                    Return TypeOf focused Is TextBoxBase OrElse
+                        (TypeOf focused Is ComboBox AndAlso CType(focused, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList)
             End Select
             Return False
         End Function
 
-        Private Sub Form_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
-            Dim f As Form = CType(sender, Form)
+        ''' <summary>True when the key was a shortcut of an item on the focused control's form.</summary>
+        Private Function Dispatch(ByVal focused As Control, ByVal key As Keys) As Boolean
+            Dim f As Form = focused.FindForm()
             Dim list As List(Of Control) = Nothing
-            If Not s_hosts.TryGetValue(f, list) OrElse TextBoxKeeps(f, e.KeyData) Then Return
+            If f Is Nothing OrElse Not s_hosts.TryGetValue(f, list) OrElse TextBoxKeeps(focused, key) Then Return False
             For Each host As Control In list.ToArray()
                 If host.IsDisposed OrElse Not host.Visible Then Continue For
                 Dim items As IList(Of BaseItem) = If(TypeOf host Is ItemControl, CType(host, ItemControl).Items, Nothing)
                 If items Is Nothing Then Continue For
-                Dim b As ButtonItem = Find(items, CType(e.KeyData, eShortcut))
+                Dim b As ButtonItem = Find(items, CType(key, eShortcut))
                 If b IsNot Nothing Then
-                    e.Handled = True
-                    e.SuppressKeyPress = True
                     b.RaiseClick()
-                    Return
+                    Return True
                 End If
             Next
-        End Sub
+            Return False
+        End Function
 
         Private Sub Form_Disposed(ByVal sender As Object, ByVal e As EventArgs)
             s_hosts.Remove(CType(sender, Form))
