@@ -376,8 +376,8 @@ Partial Public Class WordlistEditor
     End Sub
 
     ''' <summary>
-    ''' Copies the current cell's value into the cells below it in the selection (or, with one cell
-    ''' selected, into every row below it).
+    ''' Copies the value of the topmost selected cell in the current cell's column into the cells
+    ''' below it in the selection (or, with one cell selected, into every row below it).
     ''' </summary>
     Private Sub FillDown()
         Dim current As DataGridViewCell = DataGridView1.CurrentCell
@@ -388,6 +388,7 @@ Partial Public Class WordlistEditor
             lastRow = current.RowIndex
             For Each cell As DataGridViewCell In DataGridView1.SelectedCells
                 If cell.ColumnIndex = current.ColumnIndex AndAlso cell.RowIndex > lastRow Then lastRow = cell.RowIndex
+                If cell.ColumnIndex = current.ColumnIndex AndAlso cell.RowIndex < current.RowIndex Then current = cell
             Next
         End If
         m_blockGridEvents = True

@@ -261,7 +261,10 @@ Public Class EditorTests
         End Using
     End Sub
 
-    ''' <summary>Undo brings back the grid before a change, redo the grid after it.</summary>
+    ''' <summary>
+    ''' Undo brings back the grid before a change, redo the grid after it. Fill Down on a column
+    ''' range selected from the top (current cell at the bottom) copies the top cell into the range.
+    ''' </summary>
     <Fact>
     Public Sub WordListUndoAndRedoStepThroughChanges()
         Using editor As WordlistEditor = ShownEditor(Words("one|||", "two|||", "six|||"))
@@ -273,6 +276,13 @@ Public Class EditorTests
             Click(editor, "ButtonItemRedo_Click")
             Assert.Equal(0, ActiveCount(grid))
             Assert.Equal(New Object() {1, 2, 3}, Column(grid, 0).ToArray)
+
+            grid.CurrentCell = grid.Rows(1).Cells(2)
+            grid.Rows(0).Cells(2).Selected = True
+            Click(editor, "ButtonItemFillDown_Click")
+            Assert.Equal(New Object() {"one", "one", "six"}, Column(grid, 2).ToArray)
+            Click(editor, "ButtonItemUndo_Click")
+            Assert.Equal(New Object() {"one", "two", "six"}, Column(grid, 2).ToArray)
         End Using
     End Sub
 
