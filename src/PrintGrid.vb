@@ -58,6 +58,7 @@ Public Class PrintGrid
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, _
                                          ByVal e As System.Drawing.Printing.PrintPageEventArgs) _
                                          Handles PrintDocument1.PrintPage
+        PrintUtilities.MatchTextToLines(sender, e)
 
         Dim myArray As New ArrayList()
         Dim myWidthArray As New ArrayList()
@@ -360,5 +361,18 @@ Friend Module PrintUtilities
         End Try
 
     End Function
+
+    ''' <summary>
+    ''' Mono's printer Graphics places and sizes text in points but lines in hundredths of an
+    ''' inch. Counted in points scaled to hundredths, both come out in hundredths. A preview
+    ''' draws on a bitmap, where they agree already.
+    ''' </summary>
+    Public Sub MatchTextToLines(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        If CType(sender, PrintDocument).PrintController.IsPreview Then Return
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        ' Mono hands every page the same Graphics, so the scale is set, not added to.
+        e.Graphics.ResetTransform()
+        e.Graphics.ScaleTransform(0.72F, 0.72F)
+    End Sub
 
 End Module

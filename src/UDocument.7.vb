@@ -793,6 +793,7 @@ Partial Public Class UDocument
             offsetTop = CInt(e.PageSettings.HardMarginY)
         Catch ex As InvalidPrinterException
         End Try
+        PrintUtilities.MatchTextToLines(sender, e)
         e.HasMorePages = PrintNextSheet(e.Graphics, offsetLeft, offsetTop)
     End Sub
 

@@ -255,6 +255,7 @@ Namespace TextActivities
         End Sub
 
         Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+            PrintUtilities.MatchTextToLines(sender, e)
             m_checkPrint = RichTextBox1.Print(m_checkPrint, RichTextBox1.TextLength, e)
             e.HasMorePages = m_checkPrint < RichTextBox1.TextLength
         End Sub

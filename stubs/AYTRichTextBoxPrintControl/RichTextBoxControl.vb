@@ -1,7 +1,8 @@
 ' Stand-in for ZallaLor.AYTRichTextBoxPrintControl.RichTextBoxControl: a RichTextBox that prints its
 ' contents page by page. Print(charFrom, charTo, e) lays the formatted text (fonts, colours,
 ' paragraph alignment) out on e.MarginBounds with GDI+ and returns the index of the first character
-' that did not fit, so a PrintPage handler can go on with it on the next page.
+' that did not fit, so a PrintPage handler can go on with it on the next page. Line heights are in
+' hundredths of an inch, the unit of e.MarginBounds.
 
 Imports System.Drawing
 Imports System.Drawing.Printing
@@ -41,7 +42,7 @@ Namespace Global.ZallaLor.AYTRichTextBoxPrintControl
                 If paraEnd < 0 OrElse paraEnd > limit Then paraEnd = limit
                 If pos = paraEnd Then
                     ' an empty paragraph still takes one line
-                    Dim h As Single = FontAt(pos).GetHeight(g)
+                    Dim h As Single = FontAt(pos).GetHeight(100.0F)
                     If y + h > bounds.Bottom AndAlso y > bounds.Top Then Return pos
                     y += h
                 Else
@@ -154,7 +155,7 @@ Namespace Global.ZallaLor.AYTRichTextBoxPrintControl
             ascent = 0
             For i As Integer = s To e - 1
                 Dim f As Font = FontAt(i)
-                height = Math.Max(height, f.GetHeight(g))
+                height = Math.Max(height, f.GetHeight(100.0F))
                 ascent = Math.Max(ascent, FontAscent(g, f))
             Next
             Return height
@@ -162,7 +163,7 @@ Namespace Global.ZallaLor.AYTRichTextBoxPrintControl
 
         Private Shared Function FontAscent(ByVal g As Graphics, ByVal f As Font) As Single
             Dim family As FontFamily = f.FontFamily
-            Return f.GetHeight(g) * family.GetCellAscent(f.Style) / family.GetLineSpacing(f.Style)
+            Return f.GetHeight(100.0F) * family.GetCellAscent(f.Style) / family.GetLineSpacing(f.Style)
         End Function
 
         Private Sub DrawLine(ByVal g As Graphics, ByVal s As Integer, ByVal e As Integer, ByVal x As Single, ByVal y As Single, ByVal lineAscent As Single)
