@@ -50,6 +50,11 @@ Partial Public Class FormSentences
         m_sentences = New TCollection(Of Sentence)
         GetNewContextMenuStrip()
         DataGridView1.Font = New Font(FormWorkspace.AppSettings.DefaultEditorFont.Name, FormWorkspace.AppSettings.DefaultEditorFont.Size, FormWorkspace.AppSettings.DefaultEditorFont.Style)
+        ' Mono's columns don't inherit the grid's cell style, and printing draws each heading in
+        ' its column's font: the one the cells show.
+        For Each column As DataGridViewColumn In DataGridView1.Columns
+            column.DefaultCellStyle.Font = DataGridView1.DefaultCellStyle.Font
+        Next
         With FormWorkspace.AppSettings.SentencesEditorLocationSize
             If .Width > 0 AndAlso .Height > 0 Then
                 StartPosition = FormStartPosition.Manual

@@ -65,6 +65,11 @@ Partial Public Class WordlistEditor
         ' Mono leaves no room for the text of a cell with padding in a row of the usual height.
         If Type.GetType("Mono.Runtime") IsNot Nothing Then DataGridView1.DefaultCellStyle.Padding = Padding.Empty
         DataGridView1.Font = New Font(FormWorkspace.AppSettings.DefaultEditorFont.Name, FormWorkspace.AppSettings.DefaultEditorFont.Size, FormWorkspace.AppSettings.DefaultEditorFont.Style)
+        ' Mono's columns don't inherit the grid's cell style, and printing draws each heading in
+        ' its column's font: the one the cells show.
+        For Each column As DataGridViewColumn In DataGridView1.Columns
+            column.DefaultCellStyle.Font = DataGridView1.DefaultCellStyle.Font
+        Next
         With FormWorkspace.AppSettings.WordlistEditorLocationSize
             If .Width > 0 AndAlso .Height > 0 Then
                 StartPosition = FormStartPosition.Manual
