@@ -45,6 +45,11 @@ Public Class FormPrintDialog
             ' If reading the printer fails, MyPrinterSettings keeps its initial new
             ' PrinterSettings, so it is never Nothing.
             MyPrinterSettings = CType(DeepClone(printDocument.PrinterSettings), PrinterSettings) 'clones the printer settings passed for reference
+            ' Mono's copy starts the page limits afresh, so the range check below would pass anything.
+            MyPrinterSettings.MinimumPage = printDocument.PrinterSettings.MinimumPage
+            MyPrinterSettings.MaximumPage = printDocument.PrinterSettings.MaximumPage
+            MyPrinterSettings.FromPage = printDocument.PrinterSettings.FromPage
+            MyPrinterSettings.ToPage = printDocument.PrinterSettings.ToPage
         Catch ex As System.ComponentModel.Win32Exception
             'user does not have access to printers
         End Try
