@@ -485,6 +485,10 @@ Namespace Components
                     Dim labelFormat As StringFormat = CType(myStringFormat.Clone(), StringFormat)
                     labelFormat.Alignment = Alignment
                     labelFormat.LineAlignment = LineAlignment
+                    ' The box is the full-size width times the zoom, but under Mono the zoomed text is
+                    ' not (its letters keep whole-pixel widths): text that fits on one line at full
+                    ' size stays on one line, or it wraps and its end is hidden.
+                    If Utilities.GetStringWidth(Me.Text, Me.Font) <= Me.Width Then labelFormat.FormatFlags = labelFormat.FormatFlags Or StringFormatFlags.NoWrap
 
                     ' A key-only label shows its text only in key output, in KeyColor. Hints are
                     ' skipped here and drawn below.
