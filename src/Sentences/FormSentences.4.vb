@@ -44,13 +44,23 @@ Partial Public Class FormSentences
 
 #Region "Form"
 
+    ''' <summary>
+    ''' The columns take the grid's font: the designer's cell font would win over it otherwise, and
+    ''' printing draws each heading in its column's font (Mono's columns don't inherit the grid's).
+    ''' </summary>
+    Private Sub ApplyGridFont()
+        For Each column As DataGridViewColumn In DataGridView1.Columns
+            column.DefaultCellStyle.Font = DataGridView1.Font
+        Next
+    End Sub
+
     Private Sub FormSentences_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Mono fits a row to its text but draws the text in 4 pixels less, and drops a line that doesn't fit.
         If Type.GetType("Mono.Runtime") IsNot Nothing Then DataGridView1.DefaultCellStyle.Padding = New Padding(0, 0, 0, -4)
         m_sentences = New TCollection(Of Sentence)
         GetNewContextMenuStrip()
         DataGridView1.Font = New Font(FormWorkspace.AppSettings.DefaultEditorFont.Name, FormWorkspace.AppSettings.DefaultEditorFont.Size, FormWorkspace.AppSettings.DefaultEditorFont.Style)
-        DataGridView1.DefaultCellStyle.Font = DataGridView1.Font
+        ApplyGridFont()
         With FormWorkspace.AppSettings.SentencesEditorLocationSize
             If .Width > 0 AndAlso .Height > 0 Then
                 StartPosition = FormStartPosition.Manual
@@ -262,7 +272,7 @@ Partial Public Class FormSentences
             dlgOptions.MyFont = DataGridView1.Font
             If dlgOptions.ShowDialog() = DialogResult.OK Then
                 DataGridView1.Font = New Font(dlgOptions.MyFont.Name, dlgOptions.MyFont.Size, dlgOptions.MyFont.Style)
-                DataGridView1.DefaultCellStyle.Font = DataGridView1.Font
+                ApplyGridFont()
                 DataGridView1.AutoResizeRows(DataGridViewAutoSizeRowsMode.AllCellsExceptHeaders)
                 SpellingSetup()
             End If
