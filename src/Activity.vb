@@ -536,7 +536,8 @@ Public MustInherit Class Activity
             order.Sort(Function(a, b) ((a Mod columnCount) * Items.Count + a).CompareTo((b Mod columnCount) * Items.Count + b))
         End If
         For i As Integer = 0 To Items.Count - 1
-            Dim text As String = If(order.IndexOf(i) < numbers.Count, numbers(order.IndexOf(i)), String.Empty)
+            Dim position As Integer = order.IndexOf(i)
+            Dim text As String = If(position < numbers.Count, numbers(position), String.Empty)
             Items(i).SetExerciseNumber(text, drawInCircle)
             If numberingFont IsNot Nothing Then
                 Items(i).RefreshExerciseNumber(numberingFont, Numbering.MyColor)
