@@ -299,14 +299,12 @@ PropertyValueDisplayedAsAttribute(New String() {"Lowercase", "Uppercase", "Origi
             If myExercise.AcquireWordLabelWidth > myMaxWordWidth Then myMaxWordWidth = myExercise.AcquireWordLabelWidth
         Next
 
-        ' Columns is compared as the string "1"; any other value takes the halved width.
+        ' columnWidth is one item column's width; with more than one column 8 more is taken off.
+        ' Example: column 400, widest word 80 gives 400 - 80 - 4 = 316 in one column and 308 in two.
         If Appearance.Columns = "1" Then
             myClueWidth = columnWidth - myMaxWordWidth - 4
         Else
-            ' Integer division halves the column, then 8 more is taken off. Example: column 400,
-            ' widest word 80 gives 200 - 80 - 4 - 8 = 108 in two columns and 400 - 80 - 4 = 316 in
-            ' one.
-            myClueWidth = columnWidth \ 2 - myMaxWordWidth - 4 - 8
+            myClueWidth = columnWidth - myMaxWordWidth - 4 - 8
         End If
 
         For Each myExercise As MatchingExercise In Items

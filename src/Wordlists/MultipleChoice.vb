@@ -494,8 +494,8 @@ Namespace Wordlists
 #Region "Override Text Format"
     ''' <summary>
     ''' M is the widest answer label over all items, and N is the width left for the question text.
-    ''' For example, with a column width of 400 and M = 30, one column gives 400 - 30 - 4 = 366. Two
-    ''' columns give 200 - 30 - 12 = 158.
+    ''' For example, with an item column width of 400 and M = 30, one column gives 400 - 30 - 4 = 366.
+    ''' Two columns give 400 - 30 - 12 = 358.
     ''' </summary>
     Public Overrides Sub AdjustQuestionsToFitColumnWidth(ByVal columnWidth As Integer)
       Dim M As Integer, N As Integer
@@ -508,7 +508,7 @@ Namespace Wordlists
       If Appearance.Columns = "1" Then
         N = columnWidth - M - 4
       Else
-        N = columnWidth \ 2 - M - 4 - 8
+        N = columnWidth - M - 4 - 8
       End If
       For Each Item As MultipleChoiceExercise In Items
         Item.RecalculateDimensions(N, M)

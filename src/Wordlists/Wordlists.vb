@@ -396,7 +396,7 @@ Namespace Wordlists
             If Appearance.Columns = "1" Then
                 maxWidth = columnWidth - wordLabelWidth - 4
             Else
-                maxWidth = (columnWidth \ 2) - wordLabelWidth - 4 - 8
+                maxWidth = columnWidth - wordLabelWidth - 4 - 8
             End If
 
             For Each sheetMaker In Items

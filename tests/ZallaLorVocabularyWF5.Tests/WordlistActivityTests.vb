@@ -131,6 +131,12 @@ Public Class WordlistActivityTests
         If className = "Wordlists.SecretTrails" Then Return
         Assert.Equal(0, TestDocument.DifferenceCount(sheet, TestDocument.DrawPage(reopened, 0, False)))
         Assert.Equal(0, TestDocument.DifferenceCount(key, TestDocument.DrawPage(reopened, 0, True)))
+        If {"Wordlists.Matching", "Wordlists.MultipleChoice", "Wordlists.StudySheet"}.Contains(className) Then
+            ' In two columns each item fills its own column, wider than a fifth of the page.
+            activity.Appearance.Columns = "2"
+            doc.RefreshActiveElementAndBuild()
+            Assert.All(activity.Items.Cast(Of Items.ActivityItem), Sub(item) Assert.True(item.InnerWidth > doc.DocumentPages.PageWidth \ 5, className & " item " & item.InnerWidth))
+        End If
     End Sub
 
 #End Region
