@@ -1159,7 +1159,6 @@ Namespace DevComponents.DotNetBar
 
     ''' <summary>Raises the Click of a button item whose shortcut key is pressed anywhere on the form holding it.</summary>
     Friend Module ShortcutDispatcher
-        Private ReadOnly s_hosts As New Dictionary(Of Form, List(Of Control))
         Private s_filter As KeyFilter
 
         ''' <summary>Sees each key before the focused control does; under Mono a cell's editor keeps keys from the form's KeyPreview.</summary>
@@ -1172,20 +1171,9 @@ Namespace DevComponents.DotNetBar
         End Class
 
         Friend Sub Register(ByVal host As Control, ByVal items As IList(Of BaseItem))
-            If Not HasShortcuts(items) Then Return
-            Dim f As Form = host.FindForm()
-            If f Is Nothing Then Return
-            Dim list As List(Of Control) = Nothing
-            If Not s_hosts.TryGetValue(f, list) Then
-                list = New List(Of Control)
-                s_hosts(f) = list
-                AddHandler f.Disposed, AddressOf Form_Disposed
-            End If
-            If s_filter Is Nothing Then
-                s_filter = New KeyFilter
-                Application.AddMessageFilter(s_filter)
-            End If
-            If Not list.Contains(host) Then list.Add(host)
+            If s_filter IsNot Nothing OrElse Not HasShortcuts(items) Then Return
+            s_filter = New KeyFilter
+            Application.AddMessageFilter(s_filter)
         End Sub
 
         Private Function HasShortcuts(ByVal items As IList(Of BaseItem)) As Boolean
@@ -1217,27 +1205,23 @@ Namespace DevComponents.DotNetBar
             Return False
         End Function
 
-        ''' <summary>True when the key was a shortcut of an item on the focused control's form.</summary>
+        ''' <summary>True when the key was a shortcut of an item on the focused control's form, on any ribbon tab.</summary>
         Private Function Dispatch(ByVal focused As Control, ByVal key As Keys) As Boolean
             Dim f As Form = focused.FindForm()
-            Dim list As List(Of Control) = Nothing
-            If f Is Nothing OrElse Not s_hosts.TryGetValue(f, list) OrElse TextBoxKeeps(focused, key) Then Return False
-            For Each host As Control In list.ToArray()
-                If host.IsDisposed OrElse Not host.Visible Then Continue For
-                Dim items As IList(Of BaseItem) = If(TypeOf host Is ItemControl, CType(host, ItemControl).Items, Nothing)
-                If items Is Nothing Then Continue For
-                Dim b As ButtonItem = Find(items, CType(key, eShortcut))
-                If b IsNot Nothing Then
-                    b.RaiseClick()
-                    Return True
-                End If
-            Next
-            Return False
+            If f Is Nothing OrElse TextBoxKeeps(focused, key) Then Return False
+            Dim b As ButtonItem = FindIn(f, CType(key, eShortcut))
+            If b IsNot Nothing Then b.RaiseClick()
+            Return b IsNot Nothing
         End Function
 
-        Private Sub Form_Disposed(ByVal sender As Object, ByVal e As EventArgs)
-            s_hosts.Remove(CType(sender, Form))
-        End Sub
+        ''' <summary>The first button with the shortcut in the item controls within parent, shown or not.</summary>
+        Private Function FindIn(ByVal parent As Control, ByVal key As eShortcut) As ButtonItem
+            For Each c As Control In parent.Controls
+                Dim b As ButtonItem = If(TypeOf c Is ItemControl, Find(CType(c, ItemControl).Items, key), FindIn(c, key))
+                If b IsNot Nothing Then Return b
+            Next
+            Return Nothing
+        End Function
     End Module
 #End Region
 
