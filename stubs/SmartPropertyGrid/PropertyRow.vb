@@ -13,6 +13,7 @@ Namespace VisualHint.SmartPropertyGrid
 
     Friend Class PropertyRow
         Inherits Panel
+        Implements IMessageFilter
 
         Private Enum RowKind
             Category
@@ -147,7 +148,11 @@ Namespace VisualHint.SmartPropertyGrid
                         m_text.ScrollBars = ScrollBars.Vertical
                     End If
                     AddHandler m_text.KeyDown, AddressOf TextKeyDown
-                    AddHandler m_text.Leave, Sub(s, e) CommitText()
+                    AddHandler m_text.Enter, Sub(s, e) Application.AddMessageFilter(Me)
+                    AddHandler m_text.Leave, Sub(s, e)
+                                                 Application.RemoveMessageFilter(Me)
+                                                 CommitText()
+                                             End Sub
                     AddControl(m_text)
                     If kind = RowKind.UpDown Then
                         m_up = NewButton("up", Sub(s, e) m_prop.Grid.PerformUpDown(m_prop.Enumerator, 0))
@@ -309,10 +314,23 @@ Namespace VisualHint.SmartPropertyGrid
             Commit([Enum].ToObject(v.Info.PropertyType, If(isSet, current Or flag, current And Not flag)))
         End Sub
 
-        Private Sub CommitText()
+        Friend Sub CommitText()
             If m_updating OrElse m_prop.Grid.Clearing OrElse Parent Is Nothing OrElse IsDisposed OrElse m_text Is Nothing OrElse m_text.ReadOnly Then Return
-            If m_text.Text <> m_shownText Then Commit(m_text.Text)
+            If m_text.Text = m_shownText Then Return
+            m_shownText = m_text.Text ' a grid cleared by this commit finds nothing more to commit
+            Commit(m_text.Text)
         End Sub
+
+        ''' <summary>
+        ''' A mouse button pressed outside the text box being edited commits its text before the
+        ''' click is handled: the page selects another element without taking the focus.
+        ''' </summary>
+        Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            If m.Msg <> &H201 AndAlso m.Msg <> &H204 OrElse IsDisposed OrElse m_text Is Nothing Then Return False ' WM_LBUTTONDOWN, WM_RBUTTONDOWN
+            Dim target As Control = Control.FromHandle(m.HWnd)
+            If target IsNot m_text AndAlso Not m_text.Contains(target) Then CommitText()
+            Return False
+        End Function
 
         Private Sub TextKeyDown(sender As Object, e As KeyEventArgs)
             Select Case e.KeyCode
