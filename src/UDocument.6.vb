@@ -252,6 +252,20 @@ Partial Public Class UDocument
     End Sub
 
     ''' <summary>
+    ''' The menu's shortcut keys act only while the page has the focus, as on Windows; Mono offers
+    ''' them to every control of the window, so a text box would lose Ctrl+V to Paste After.
+    ''' </summary>
+    Private Sub PanelDocumentViewDocumentBase_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PanelDocumentViewDocumentBase.Enter
+        ContextMenuStripDisplay.Enabled = True
+        PasteToolStripMenuItem.DropDown.Enabled = True
+    End Sub
+
+    Private Sub PanelDocumentViewDocumentBase_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PanelDocumentViewDocumentBase.Leave
+        ContextMenuStripDisplay.Enabled = False
+        PasteToolStripMenuItem.DropDown.Enabled = False
+    End Sub
+
+    ''' <summary>
     ''' Item states are refreshed whenever the menu shows or hides, so they match the document when
     ''' it opens.
     ''' </summary>
