@@ -356,7 +356,6 @@ Partial Class FormPrintDialog
         '
         Me.ButtonPrint.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.ButtonPrint.ColorTable = DevComponents.DotNetBar.eButtonColor.Flat
-        Me.ButtonPrint.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.ButtonPrint.Image = My.Resources.Resources.Print
         Me.ButtonPrint.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.ButtonPrint.Location = New System.Drawing.Point(262, 20)

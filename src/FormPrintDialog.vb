@@ -142,8 +142,7 @@ Public Class FormPrintDialog
                 If TextBoxItemPagesTo.Text.Trim <> String.Empty Then toPage = CInt(TextBoxItemPagesTo.Text)
                 If fromPage < minPage Or fromPage > maxPage Or toPage < minPage Or toPage > maxPage Then
                     ShowWarningMessage("Custom page range is not within the existing page range. Please enter a value between " & CStr(minPage) & " and " & CStr(maxPage) & ".")
-                    ' ButtonPrint has DialogResult OK, so resetting to None keeps the dialog open.
-                    ' Returning here leaves FromPage and ToPage unchanged.
+                    ' Returning here keeps the dialog open and leaves FromPage and ToPage unchanged.
                     Me.DialogResult = System.Windows.Forms.DialogResult.None
                     Return
                 End If
@@ -160,6 +159,8 @@ Public Class FormPrintDialog
         End Select
         MyPrinterSettings.FromPage = fromPage
         MyPrinterSettings.ToPage = toPage
+        ' Set only here: under Mono a DialogResult set before the check closes the dialog at once.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub LabelItemPrinterProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelItemPrinterProperties.Click
