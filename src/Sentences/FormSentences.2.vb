@@ -221,7 +221,9 @@ Namespace Sentences
             Dim cellText As String = String.Empty
             For Each gridRow As DataGridViewRow In DataGridView1.Rows
                 Try
-                    If gridRow.IsNewRow Then Continue For
+                    ' Under Mono a row typed into the new-entry row is still that row until its edit
+                    ' has ended, and its cells read Nothing; a copy of the row gives its values.
+                    If gridRow.IsNewRow Then gridRow = CType(gridRow.Clone, DataGridViewRow)
 
                     If gridRow.Cells(2).Value Is Nothing Then Continue For
                     cellText = CStr(gridRow.Cells(2).Value)
@@ -380,8 +382,11 @@ Namespace Sentences
                 NewRowUpdate(m_newRowIndex)
             ElseIf DataGridView1.Rows(e.RowIndex).Cells(0).Value Is Nothing Then
                 ' Mono raises no RowsAdded for a row typed into the new-entry row; here it is still
-                ' that row.
+                ' that row. Its undo step is recorded once it is numbered and active.
                 NewRowUpdate(e.RowIndex + 1)
+                m_blockGridEvents = True
+                AddUndo()
+                m_blockGridEvents = False
             End If
         End Sub
 
@@ -389,6 +394,8 @@ Namespace Sentences
                                                   ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
                                                   Handles DataGridView1.CellValueChanged
             If m_blockGridEvents Then Return
+            ' Under Mono the row typed into the new-entry row records its step in CellEndEdit.
+            If DataGridView1.Rows(e.RowIndex).IsNewRow Then Return
 
             'update document change indicator
             m_documentChanged = True

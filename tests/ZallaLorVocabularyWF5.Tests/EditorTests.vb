@@ -401,7 +401,8 @@ Public Class EditorTests
 
     ''' <summary>
     ''' Insert puts an empty active row above the current one and renumbers; activation and
-    ''' undo/redo work on the whole collection.
+    ''' undo/redo work on the whole collection. A sentence typed into the new-entry row is one
+    ''' undo step, and undoing a later step keeps it.
     ''' </summary>
     <Fact>
     Public Sub InsertActivateAndUndoFollowTheEditorRules()
@@ -422,6 +423,13 @@ Public Class EditorTests
             Assert.Equal(0, ActiveCount(grid))
             Click(editor, "ButtonItemActivateAll_Click")
             Assert.Equal(3, ActiveCount(grid))
+            TypeNewRow(grid, 2, "Five.")
+            Click(editor, "ButtonItemInsertRow_Click")
+            Click(editor, "ButtonItemUndo_Click")
+            Assert.Equal(New Object() {"One.", "Two.", "Three.", "Five."}, Column(grid, 2).ToArray)
+            Assert.Equal(4, ActiveCount(grid))
+            Click(editor, "ButtonItemUndo_Click")
+            Assert.Equal(New Object() {"One.", "Two.", "Three."}, Column(grid, 2).ToArray)
         End Using
     End Sub
 
