@@ -534,9 +534,12 @@ Partial Public Class WordlistEditor
 
         For Each row As DataGridViewRow In DataGridView1.Rows
             Try
-                If row.IsNewRow Then
+                ' Under Mono a row typed into the new-entry row is still that row while its edit ends,
+                ' and its cells read Nothing; a copy of the row gives its values.
+                If row.IsNewRow AndAlso Not (DataGridView1.IsCurrentCellInEditMode AndAlso row.Index = DataGridView1.CurrentCellAddress.Y) Then
                     'do nothing
                 Else
+                    If row.IsNewRow Then row = CType(row.Clone, DataGridViewRow)
                     word = New WordItem
                     ' An empty cell leaves that WordItem property at its default instead of
                     ' storing Nothing.

@@ -264,6 +264,7 @@ Public Class EditorTests
     ''' <summary>
     ''' Undo brings back the grid before a change, redo the grid after it. Fill Down on a column
     ''' range selected from the top (current cell at the bottom) copies the top cell into the range.
+    ''' A word typed into the new-entry row is one undo step, and undoing a later step keeps it.
     ''' </summary>
     <Fact>
     Public Sub WordListUndoAndRedoStepThroughChanges()
@@ -281,6 +282,13 @@ Public Class EditorTests
             grid.Rows(0).Cells(2).Selected = True
             Click(editor, "ButtonItemFillDown_Click")
             Assert.Equal(New Object() {"one", "one", "six"}, Column(grid, 2).ToArray)
+            Click(editor, "ButtonItemUndo_Click")
+            Assert.Equal(New Object() {"one", "two", "six"}, Column(grid, 2).ToArray)
+            TypeNewRow(grid, 2, "ten")
+            Click(editor, "ButtonItemInsertRow_Click")
+            Click(editor, "ButtonItemUndo_Click")
+            Assert.Equal(New Object() {"one", "two", "six", "ten"}, Column(grid, 2).ToArray)
+            Assert.Equal(1, ActiveCount(grid))
             Click(editor, "ButtonItemUndo_Click")
             Assert.Equal(New Object() {"one", "two", "six"}, Column(grid, 2).ToArray)
         End Using
