@@ -437,6 +437,15 @@ Namespace Sentences
             End If
         End Sub
 
+        Private Sub DataGridView1_UserAddedRow(ByVal sender As Object, _
+            ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) _
+            Handles DataGridView1.UserAddedRow
+
+            ' Mono raises this once a row typed into the new-entry row has become a row of its own,
+            ' the first time its text can be read, so that row is fitted to its text here.
+            If e.Row.Index > 0 Then DataGridView1.AutoResizeRow(e.Row.Index - 1, DataGridViewAutoSizeRowMode.AllCellsExceptHeader)
+        End Sub
+
         Private Sub DataGridView1_RowsRemoved(ByVal sender As Object, _
             ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) _
             Handles DataGridView1.RowsRemoved

@@ -238,6 +238,8 @@ Partial Public Class FormSentences
         m_blockGridEvents = True
         UpdateIndexing()
         m_blockGridEvents = False
+        ' The inserted row has the default height, too short for a larger font; fitted once numbered.
+        DataGridView1.AutoResizeRows(DataGridViewAutoSizeRowsMode.AllCellsExceptHeaders)
         AddUndo()
         EnableSaveMenu(True)
     End Sub

@@ -410,7 +410,8 @@ Public Class EditorTests
     ''' <summary>
     ''' Insert puts an empty active row above the current one and renumbers; activation and
     ''' undo/redo work on the whole collection. A sentence typed into the new-entry row is one
-    ''' undo step, and undoing a later step keeps it.
+    ''' undo step, and undoing a later step keeps it. After a larger font (as Options sets it),
+    ''' typed and inserted rows are as tall as the rows fitted to it.
     ''' </summary>
     <Fact>
     Public Sub InsertActivateAndUndoFollowTheEditorRules()
@@ -438,6 +439,16 @@ Public Class EditorTests
             Assert.Equal(4, ActiveCount(grid))
             Click(editor, "ButtonItemUndo_Click")
             Assert.Equal(New Object() {"One.", "Two.", "Three."}, Column(grid, 2).ToArray)
+
+            grid.Font = New Drawing.Font(grid.Font.FontFamily, 18)
+            Run(editor, "ApplyGridFont")
+            grid.AutoResizeRows(DataGridViewAutoSizeRowsMode.AllCellsExceptHeaders)
+            TypeNewRow(grid, 2, "Six.")
+            Assert.Equal(grid.Rows(0).Height, grid.Rows(3).Height)
+            grid.CurrentCell = grid.Rows(1).Cells(2)
+            Click(editor, "ButtonItemInsertRow_Click")
+            TypeCell(grid, 1, 2, "Seven.")
+            Assert.Equal(grid.Rows(0).Height, grid.Rows(1).Height)
         End Using
     End Sub
 
