@@ -264,6 +264,7 @@ Public Class EditorTests
     ''' <summary>
     ''' Undo brings back the grid before a change, redo the grid after it. Fill Down on a column
     ''' range selected from the top (current cell at the bottom) copies the top cell into the range.
+    ''' A word typed into the new-entry row is one undo step, and undoing a later step keeps it.
     ''' </summary>
     <Fact>
     Public Sub WordListUndoAndRedoStepThroughChanges()
@@ -281,6 +282,13 @@ Public Class EditorTests
             grid.Rows(0).Cells(2).Selected = True
             Click(editor, "ButtonItemFillDown_Click")
             Assert.Equal(New Object() {"one", "one", "six"}, Column(grid, 2).ToArray)
+            Click(editor, "ButtonItemUndo_Click")
+            Assert.Equal(New Object() {"one", "two", "six"}, Column(grid, 2).ToArray)
+            TypeNewRow(grid, 2, "ten")
+            Click(editor, "ButtonItemInsertRow_Click")
+            Click(editor, "ButtonItemUndo_Click")
+            Assert.Equal(New Object() {"one", "two", "six", "ten"}, Column(grid, 2).ToArray)
+            Assert.Equal(1, ActiveCount(grid))
             Click(editor, "ButtonItemUndo_Click")
             Assert.Equal(New Object() {"one", "two", "six"}, Column(grid, 2).ToArray)
         End Using
@@ -401,7 +409,9 @@ Public Class EditorTests
 
     ''' <summary>
     ''' Insert puts an empty active row above the current one and renumbers; activation and
-    ''' undo/redo work on the whole collection.
+    ''' undo/redo work on the whole collection. A sentence typed into the new-entry row is one
+    ''' undo step, and undoing a later step keeps it. After a larger font (as Options sets it),
+    ''' typed and inserted rows are as tall as the rows fitted to it.
     ''' </summary>
     <Fact>
     Public Sub InsertActivateAndUndoFollowTheEditorRules()
@@ -422,6 +432,23 @@ Public Class EditorTests
             Assert.Equal(0, ActiveCount(grid))
             Click(editor, "ButtonItemActivateAll_Click")
             Assert.Equal(3, ActiveCount(grid))
+            TypeNewRow(grid, 2, "Five.")
+            Click(editor, "ButtonItemInsertRow_Click")
+            Click(editor, "ButtonItemUndo_Click")
+            Assert.Equal(New Object() {"One.", "Two.", "Three.", "Five."}, Column(grid, 2).ToArray)
+            Assert.Equal(4, ActiveCount(grid))
+            Click(editor, "ButtonItemUndo_Click")
+            Assert.Equal(New Object() {"One.", "Two.", "Three."}, Column(grid, 2).ToArray)
+
+            grid.Font = New Drawing.Font(grid.Font.FontFamily, 18)
+            Run(editor, "ApplyGridFont")
+            grid.AutoResizeRows(DataGridViewAutoSizeRowsMode.AllCellsExceptHeaders)
+            TypeNewRow(grid, 2, "Six.")
+            Assert.Equal(grid.Rows(0).Height, grid.Rows(3).Height)
+            grid.CurrentCell = grid.Rows(1).Cells(2)
+            Click(editor, "ButtonItemInsertRow_Click")
+            TypeCell(grid, 1, 2, "Seven.")
+            Assert.Equal(grid.Rows(0).Height, grid.Rows(1).Height)
         End Using
     End Sub
 
