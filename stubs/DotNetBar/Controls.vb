@@ -86,7 +86,7 @@ Namespace DevComponents.DotNetBar
 
         Friend Overridable Sub OnItemsChanged() Implements IItemOwner.OnItemsChanged
             ItemLayout.SyncViews(Me, ShownItems(), m_hosted)
-            If IsHandleCreated Then ShortcutDispatcher.Register(Me, m_items)
+            If IsHandleCreated Then ShortcutDispatcher.Register(m_items)
         End Sub
 
         Friend Function MeasureItems() As Size
@@ -100,7 +100,7 @@ Namespace DevComponents.DotNetBar
 
         Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
             MyBase.OnHandleCreated(e)
-            ShortcutDispatcher.Register(Me, m_items)
+            ShortcutDispatcher.Register(m_items)
         End Sub
 
         Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)

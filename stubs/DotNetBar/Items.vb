@@ -1170,7 +1170,7 @@ Namespace DevComponents.DotNetBar
             End Function
         End Class
 
-        Friend Sub Register(ByVal host As Control, ByVal items As IList(Of BaseItem))
+        Friend Sub Register(ByVal items As IList(Of BaseItem))
             If s_filter IsNot Nothing OrElse Not HasShortcuts(items) Then Return
             s_filter = New KeyFilter
             Application.AddMessageFilter(s_filter)

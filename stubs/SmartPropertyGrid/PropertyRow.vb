@@ -314,10 +314,10 @@ Namespace VisualHint.SmartPropertyGrid
             Commit([Enum].ToObject(v.Info.PropertyType, If(isSet, current Or flag, current And Not flag)))
         End Sub
 
-        Friend Sub CommitText()
+        Private Sub CommitText()
             If m_updating OrElse m_prop.Grid.Clearing OrElse Parent Is Nothing OrElse IsDisposed OrElse m_text Is Nothing OrElse m_text.ReadOnly Then Return
             If m_text.Text = m_shownText Then Return
-            m_shownText = m_text.Text ' a grid cleared by this commit finds nothing more to commit
+            m_shownText = m_text.Text ' the Leave after a click's commit finds nothing more to commit
             Commit(m_text.Text)
         End Sub
 
