@@ -171,6 +171,7 @@ Public Class FormWorkspace
         tab.AttachedControl.Controls.Add(doc)
         tab.Tooltip = doc.FilePath
         TabControlDocuments.SelectedTab = tab
+        doc.PanelDocumentViewDocumentBase.Focus() ' keys act on the document that is shown
         UpdateAllButtons()
     End Sub
 

@@ -18,6 +18,7 @@ Partial Public Class UDocument
     Private Sub UDocument_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadDocking()
         m_isLoading = False
+        PasteToolStripMenuItem.DropDown.Enabled = False
     End Sub
 #End Region
 

@@ -252,18 +252,30 @@ Partial Public Class UDocument
     End Sub
 
     ''' <summary>
-    ''' The menu's shortcut keys act only while the page has the focus, as on Windows; Mono offers
-    ''' them to every control of the window, so a text box would lose Ctrl+V to Paste After.
+    ''' The menu's keys act only while the page has the focus, as on Windows, and do once what a
+    ''' click on their item does: Mono keeps only the Paste keys of this menu and raises no
+    ''' ItemClicked for a key.
     ''' </summary>
-    Private Sub PanelDocumentViewDocumentBase_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PanelDocumentViewDocumentBase.Enter
-        ContextMenuStripDisplay.Enabled = True
-        PasteToolStripMenuItem.DropDown.Enabled = True
-    End Sub
-
-    Private Sub PanelDocumentViewDocumentBase_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PanelDocumentViewDocumentBase.Leave
-        ContextMenuStripDisplay.Enabled = False
-        PasteToolStripMenuItem.DropDown.Enabled = False
-    End Sub
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If PanelDocumentViewDocumentBase.ContainsFocus Then
+            UpdateSaveButton()
+            UpdateEditButtons()
+            For Each item As ToolStripItem In ContextMenuStripDisplay.Items
+                If TypeOf item Is ToolStripMenuItem AndAlso item.Enabled AndAlso CType(item, ToolStripMenuItem).ShortcutKeys = keyData Then
+                    ContextMenuStripDisplay_ItemClicked(ContextMenuStripDisplay, New ToolStripItemClickedEventArgs(item))
+                    Return True
+                End If
+            Next
+            If PasteToolStripMenuItem.Enabled AndAlso keyData = PasteAfterToolStripMenuItem.ShortcutKeys Then
+                PasteAfterToolStripMenuItem_Click(PasteAfterToolStripMenuItem, System.EventArgs.Empty)
+                Return True
+            ElseIf PasteToolStripMenuItem.Enabled AndAlso keyData = PasteBeforeToolStripMenuItem.ShortcutKeys Then
+                PasteBeforeToolStripMenuItem_Click(PasteBeforeToolStripMenuItem, System.EventArgs.Empty)
+                Return True
+            End If
+        End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
 
     ''' <summary>
     ''' Item states are refreshed whenever the menu shows or hides, so they match the document when
@@ -272,6 +284,13 @@ Partial Public Class UDocument
     Private Sub ContextMenuStripDisplay_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContextMenuStripDisplay.VisibleChanged
         UpdateSaveButton()
         UpdateEditButtons()
+        ' Mono offers the Paste keys to every control of the window, so the Paste items are on
+        ' only while the menu shows, and go off once a click on one of them has run.
+        If ContextMenuStripDisplay.Visible Then
+            PasteToolStripMenuItem.DropDown.Enabled = True
+        Else
+            BeginInvoke(New MethodInvoker(Sub() PasteToolStripMenuItem.DropDown.Enabled = False))
+        End If
     End Sub
 
     Private Sub UpdateSaveButton()
