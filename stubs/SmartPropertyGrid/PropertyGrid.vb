@@ -404,10 +404,17 @@ Namespace VisualHint.SmartPropertyGrid
             LayoutRows()
         End Sub
 
+        ''' <summary>
+        ''' Text typed into a row goes to its target first, so no refresh takes it back: the program's
+        ''' after a shortcut, or Mono's when a dialog disables the window.
+        ''' </summary>
         Private Sub RefreshValues()
-            For Each c As Control In m_rowsPanel.Controls
-                Dim row As PropertyRow = TryCast(c, PropertyRow)
-                If row IsNot Nothing AndAlso Not row.IsDisposed Then row.UpdateFromValue()
+            Dim rows As New List(Of PropertyRow)(m_rowsPanel.Controls.OfType(Of PropertyRow)())
+            For Each row As PropertyRow In rows
+                If Not row.IsDisposed Then row.CommitText()
+            Next
+            For Each row As PropertyRow In rows
+                If Not row.IsDisposed Then row.UpdateFromValue()
             Next
         End Sub
 

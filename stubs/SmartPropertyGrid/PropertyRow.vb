@@ -48,6 +48,12 @@ Namespace VisualHint.SmartPropertyGrid
             DoubleBuffered = True
             SetStyle(ControlStyles.ResizeRedraw, True)
             ApplyColors()
+            Application.AddMessageFilter(Me)
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            Application.RemoveMessageFilter(Me)
+            MyBase.Dispose(disposing)
         End Sub
 
         ''' <summary>The text in the row's edit box (or the value's text where there is none).</summary>
@@ -148,11 +154,7 @@ Namespace VisualHint.SmartPropertyGrid
                         m_text.ScrollBars = ScrollBars.Vertical
                     End If
                     AddHandler m_text.KeyDown, AddressOf TextKeyDown
-                    AddHandler m_text.Enter, Sub(s, e) Application.AddMessageFilter(Me)
-                    AddHandler m_text.Leave, Sub(s, e)
-                                                 Application.RemoveMessageFilter(Me)
-                                                 CommitText()
-                                             End Sub
+                    AddHandler m_text.Leave, Sub(s, e) CommitText()
                     AddControl(m_text)
                     If kind = RowKind.UpDown Then
                         m_up = NewButton("up", Sub(s, e) m_prop.Grid.PerformUpDown(m_prop.Enumerator, 0))
@@ -314,7 +316,7 @@ Namespace VisualHint.SmartPropertyGrid
             Commit([Enum].ToObject(v.Info.PropertyType, If(isSet, current Or flag, current And Not flag)))
         End Sub
 
-        Private Sub CommitText()
+        Friend Sub CommitText()
             If m_updating OrElse m_prop.Grid.Clearing OrElse Parent Is Nothing OrElse IsDisposed OrElse m_text Is Nothing OrElse m_text.ReadOnly Then Return
             If m_text.Text = m_shownText Then Return
             m_shownText = m_text.Text ' the Leave after a click's commit finds nothing more to commit
@@ -322,8 +324,9 @@ Namespace VisualHint.SmartPropertyGrid
         End Sub
 
         ''' <summary>
-        ''' A mouse button pressed outside the text box being edited commits its text before the
-        ''' click is handled: the page selects another element without taking the focus.
+        ''' A mouse button pressed outside the text box commits the text typed into it before the
+        ''' click is handled: the page selects another element without taking the focus, and Mono
+        ''' raises no Enter or Leave for a box that had the focus when a dialog opened.
         ''' </summary>
         Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
             If m.Msg <> &H201 AndAlso m.Msg <> &H204 OrElse IsDisposed OrElse m_text Is Nothing Then Return False ' WM_LBUTTONDOWN, WM_RBUTTONDOWN
