@@ -365,7 +365,7 @@ Public MustInherit Class Activity
     ''' </summary>
     Protected Overridable Sub ShowWarnings()
         If IsDuplicates AndAlso ShowDuplicateWarning Then
-            Utilities.ShowWarningMessage(Name & ": the word list does not hold enough different items for this activity, so " & CStr(DuplicateCount) & " item(s) are repeated. Add items to the list or lower the number of questions.")
+            Utilities.ShowWarningMessage(Name & ": the list does not hold enough different items for this activity, so " & CStr(DuplicateCount) & " item(s) are repeated. Add items to the list or lower the number of questions.")
         End If
         IsDuplicates = False
 
