@@ -21,8 +21,9 @@ Partial Public Class FormSentences
     End Property
 
     ''' <summary>
-    ''' In: the activity's sentences, shown when the editor opens. Out, after OK: the active
-    ''' sentences (200 at most).
+    ''' In: the activity's sentences, shown when the editor opens unless FilePath names a file that
+    ''' is there: that is opened instead, so Save keeps its inactive sentences. Out, after OK: the
+    ''' active sentences (200 at most).
     ''' </summary>
     Public Property SentencePool() As TCollection(Of Sentence)
         Get
@@ -69,11 +70,11 @@ Partial Public Class FormSentences
         End With
         SpellingSetup()
 
-        If _sentencePool IsNot Nothing AndAlso _sentencePool.Count > 0 Then
+        If IO.File.Exists(FilePath) Then
+            OpenSentenceCollection(FilePath, False)
+        ElseIf _sentencePool IsNot Nothing AndAlso _sentencePool.Count > 0 Then
             CollectionToGrid(_sentencePool, False)
             UpdateFileInfo(If(FilePath = String.Empty, "Activity", FilePath))
-        ElseIf FilePath <> String.Empty Then
-            OpenSentenceCollection(FilePath, False)
         Else
             UpdateFileInfo("New")
         End If

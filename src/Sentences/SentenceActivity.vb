@@ -85,7 +85,8 @@ Namespace Sentences
 #Region " Sentence Editing "
 
         ''' <summary>
-        ''' Opens the sentence editor on the activity's pool. On OK the activity takes the edited
+        ''' Opens the sentence editor on the activity's collection (its file while that is there,
+        ''' else its pool). On OK the activity takes the edited
         ''' sentences and generates again; the result tells the document whether to apply them to
         ''' the other sentence activities too.
         ''' </summary>

@@ -289,7 +289,8 @@ Namespace Wordlists
 #Region " Word List Editing "
 
         ''' <summary>
-        ''' Opens the word list editor on the activity's pool. On OK the activity takes the
+        ''' Opens the word list editor on the activity's list (its file while that is there, else
+        ''' its pool). On OK the activity takes the
         ''' edited list and generates again; the result tells the document whether to apply the
         ''' list to the other word list activities too.
         ''' </summary>

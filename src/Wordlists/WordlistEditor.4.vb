@@ -33,8 +33,9 @@ Partial Public Class WordlistEditor
     End Property
 
     ''' <summary>
-    ''' In: the activity's words, shown when the editor opens. Out, after OK: the active words
-    ''' (200 at most).
+    ''' In: the activity's words, shown when the editor opens unless FilePath names a file that is
+    ''' there: that is opened instead, so Save keeps its unticked words. Out, after OK: the active
+    ''' words (200 at most).
     ''' </summary>
     Public Property WordPool() As TCollection(Of WordItem)
         Get
@@ -80,11 +81,11 @@ Partial Public Class WordlistEditor
         GetNewContextMenuStrip()
         SpellingSetup()
 
-        If _wordPool IsNot Nothing AndAlso _wordPool.Count > 0 Then
+        If File.Exists(FilePath) Then
+            OpenWordList(FilePath, False)
+        ElseIf _wordPool IsNot Nothing AndAlso _wordPool.Count > 0 Then
             CollectionToGrid(_wordPool, False)
             UpdateFileInfo(If(FilePath = String.Empty, "Activity", FilePath))
-        ElseIf FilePath <> String.Empty Then
-            OpenWordList(FilePath, False)
         Else
             UpdateFileInfo("New")
         End If

@@ -115,7 +115,8 @@ Public Class EditorTests
 
     ''' <summary>
     ''' Save writes what WordListUtilities.OpenWordList reads: every field and the active flag
-    ''' come back, and an editor opened on the file shows the list under its name.
+    ''' come back, and an editor opened on the file shows the list under its name, unticked
+    ''' words too when given an activity's ticked words as EditWordList hands them.
     ''' </summary>
     <Fact>
     Public Sub SavedWordListOpensWithTheSameWords()
@@ -143,6 +144,7 @@ Public Class EditorTests
 
             Using reopened As New WordlistEditor
                 reopened.FilePath = listPath
+                reopened.WordPool = Words("cat|1|Pets|Says <miaow> & purrs.")
                 reopened.Show()
                 Assert.Equal("Word List:  " & Path.GetFileNameWithoutExtension(listPath), reopened.Text)
                 Assert.Equal(New Object() {"cat", "owl"}, Column(reopened.DataGridView1, 2).ToArray)
@@ -381,7 +383,8 @@ Public Class EditorTests
 
     ''' <summary>
     ''' Save writes what SentenceUtilities.OpenSentences reads, active flags included, and an
-    ''' editor opened on the file shows the collection under its name.
+    ''' editor opened on the file shows the collection under its name, inactive sentences too when
+    ''' given an activity's active ones as EditSentenceCollection hands them.
     ''' </summary>
     <Fact>
     Public Sub SavedSentenceCollectionOpensAgain()
@@ -398,6 +401,7 @@ Public Class EditorTests
 
             Using reopened As New FormSentences
                 reopened.FilePath = collectionPath
+                reopened.SentencePool = New TCollection(Of Sentence) From {New Sentence With {.OriginalText = "Fish swim.", .IsActive = True}}
                 reopened.Show()
                 Assert.Equal("Sentences:  " & Path.GetFileNameWithoutExtension(collectionPath), reopened.Text)
                 Assert.Equal(New Object() {True, False}, Column(reopened.DataGridView1, 1).ToArray)
