@@ -261,17 +261,15 @@ Partial Public Class UDocument
             UpdateSaveButton()
             UpdateEditButtons()
             For Each item As ToolStripItem In ContextMenuStripDisplay.Items
-                If TypeOf item Is ToolStripMenuItem AndAlso item.Enabled AndAlso CType(item, ToolStripMenuItem).ShortcutKeys = keyData Then
+                Dim menuItem As ToolStripMenuItem = TryCast(item, ToolStripMenuItem)
+                If menuItem IsNot Nothing AndAlso menuItem.Enabled AndAlso menuItem.ShortcutKeys = keyData Then
                     ContextMenuStripDisplay_ItemClicked(ContextMenuStripDisplay, New ToolStripItemClickedEventArgs(item))
                     Return True
                 End If
             Next
-            If PasteToolStripMenuItem.Enabled AndAlso keyData = PasteAfterToolStripMenuItem.ShortcutKeys Then
-                PasteAfterToolStripMenuItem_Click(PasteAfterToolStripMenuItem, System.EventArgs.Empty)
-                Return True
-            ElseIf PasteToolStripMenuItem.Enabled AndAlso keyData = PasteBeforeToolStripMenuItem.ShortcutKeys Then
-                PasteBeforeToolStripMenuItem_Click(PasteBeforeToolStripMenuItem, System.EventArgs.Empty)
-                Return True
+            If PasteToolStripMenuItem.Enabled Then
+                If keyData = PasteAfterToolStripMenuItem.ShortcutKeys Then PasteAfterToolStripMenuItem_Click(PasteAfterToolStripMenuItem, System.EventArgs.Empty) : Return True
+                If keyData = PasteBeforeToolStripMenuItem.ShortcutKeys Then PasteBeforeToolStripMenuItem_Click(PasteBeforeToolStripMenuItem, System.EventArgs.Empty) : Return True
             End If
         End If
         Return MyBase.ProcessCmdKey(msg, keyData)

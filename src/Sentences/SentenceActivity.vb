@@ -86,9 +86,8 @@ Namespace Sentences
 
         ''' <summary>
         ''' Opens the sentence editor on the activity's collection (its file while that is there,
-        ''' else its pool). On OK the activity takes the edited
-        ''' sentences and generates again; the result tells the document whether to apply them to
-        ''' the other sentence activities too.
+        ''' else its pool). On OK the activity takes the edited sentences and generates again; the
+        ''' result tells the document whether to apply them to the other sentence activities too.
         ''' </summary>
         Public Function EditSentenceCollection(ByVal allowAllDocOption As Boolean) As SentencesFileInfoArg
             Dim result As New SentencesFileInfoArg

@@ -290,9 +290,8 @@ Namespace Wordlists
 
         ''' <summary>
         ''' Opens the word list editor on the activity's list (its file while that is there, else
-        ''' its pool). On OK the activity takes the
-        ''' edited list and generates again; the result tells the document whether to apply the
-        ''' list to the other word list activities too.
+        ''' its pool). On OK the activity takes the edited list and generates again; the result
+        ''' tells the document whether to apply the list to the other word list activities too.
         ''' </summary>
         Public Function EditWordList(ByVal allowAllDocOption As Boolean) As WordListFileInfoArg
             Dim result As New WordListFileInfoArg
