@@ -167,6 +167,7 @@ Partial Public Class UDocument
     ''' renaming an item in the designer stops its case from running.
     ''' </summary>
     Private Sub ContextMenuStripDisplay_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenuStripDisplay.ItemClicked
+        If e.ClickedItem Is PasteToolStripMenuItem Then Return ' a click on Paste opens its sub-menu
         ContextMenuStripDisplay.Hide()
         Utilities.PauseForEvents(50)
         Select Case e.ClickedItem.Name

@@ -1161,6 +1161,9 @@ Namespace DevComponents.DotNetBar
     Friend Module ShortcutDispatcher
         Private s_filter As KeyFilter
 
+        ''' <summary>Raised when a key is an item's shortcut, before the item acts, so text typed into an edit box reaches its value first.</summary>
+        Friend Event ShortcutPressing()
+
         ''' <summary>Sees each key before the focused control does; under Mono a cell's editor keeps keys from the form's KeyPreview.</summary>
         Private Class KeyFilter
             Implements IMessageFilter
@@ -1187,7 +1190,7 @@ Namespace DevComponents.DotNetBar
         Private Function Find(ByVal items As IList(Of BaseItem), ByVal key As eShortcut) As ButtonItem
             For Each item As BaseItem In items
                 Dim b As ButtonItem = TryCast(item, ButtonItem)
-                If b IsNot Nothing AndAlso b.Shortcuts.Contains(key) AndAlso b.Enabled AndAlso b.HasClickHandlers Then Return b
+                If b IsNot Nothing AndAlso b.Shortcuts.Contains(key) AndAlso b.HasClickHandlers Then Return b
                 Dim inner As ButtonItem = Find(item.SubItems, key)
                 If inner IsNot Nothing Then Return inner
             Next
@@ -1205,13 +1208,15 @@ Namespace DevComponents.DotNetBar
             Return False
         End Function
 
-        ''' <summary>True when the key was a shortcut of an item on the focused control's form, on any ribbon tab.</summary>
+        ''' <summary>True when the key was a shortcut of an enabled item on the focused control's form, on any ribbon tab.</summary>
         Private Function Dispatch(ByVal focused As Control, ByVal key As Keys) As Boolean
             Dim f As Form = focused.FindForm()
             If f Is Nothing OrElse TextBoxKeeps(focused, key) Then Return False
             Dim b As ButtonItem = FindIn(f, CType(key, eShortcut))
-            If b IsNot Nothing Then b.RaiseClick()
-            Return b IsNot Nothing
+            If b Is Nothing Then Return False
+            RaiseEvent ShortcutPressing() ' the typed text may be what enables the item
+            If b.Enabled Then b.RaiseClick()
+            Return b.Enabled
         End Function
 
         ''' <summary>The first button with the shortcut in the item controls within parent, shown or not.</summary>

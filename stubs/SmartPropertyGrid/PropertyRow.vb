@@ -49,10 +49,12 @@ Namespace VisualHint.SmartPropertyGrid
             SetStyle(ControlStyles.ResizeRedraw, True)
             ApplyColors()
             Application.AddMessageFilter(Me)
+            AddHandler DevComponents.DotNetBar.ShortcutDispatcher.ShortcutPressing, AddressOf CommitText
         End Sub
 
         Protected Overrides Sub Dispose(disposing As Boolean)
             Application.RemoveMessageFilter(Me)
+            RemoveHandler DevComponents.DotNetBar.ShortcutDispatcher.ShortcutPressing, AddressOf CommitText
             MyBase.Dispose(disposing)
         End Sub
 
