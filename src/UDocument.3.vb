@@ -19,6 +19,9 @@ Partial Public Class UDocument
         LoadDocking()
         m_isLoading = False
         PasteToolStripMenuItem.DropDown.Enabled = False
+        ' A click outside the menus closes them all; Mono closes only the Paste sub-menu.
+        AddHandler PasteToolStripMenuItem.DropDown.Closed, Sub(s, a) If a.CloseReason = ToolStripDropDownCloseReason.AppClicked AndAlso
+            Not ContextMenuStripDisplay.Bounds.Contains(Control.MousePosition) Then ContextMenuStripDisplay.Close()
     End Sub
 #End Region
 
