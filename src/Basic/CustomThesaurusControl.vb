@@ -70,6 +70,10 @@ Partial Public Class CustomThesaurusControl
         Timer1.Enabled = True
     End Sub
 
+    Private Sub TextBoxSearchTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxSearch.TextChanged
+        Timer1.Enabled = True
+    End Sub
+
     ''' <summary>
     ''' Runs once per start, because the timer switches itself off first. With no Interval set, it
     ''' fires after the default 100 ms.
