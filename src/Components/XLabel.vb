@@ -405,7 +405,7 @@ Namespace Components
             ' 4 is FontStyle.Underline; the font name and size are kept. This Font constructor
             ' uses points as its unit. The replaced Font is not disposed here, because clones made
             ' with Clone hold the same Font object.
-            Dim newStyle As FontStyle = CType(CInt(Me.Font.Style) + 4, FontStyle)
+            Dim newStyle As FontStyle = Me.Font.Style Or FontStyle.Underline
             Dim newfont As New Font(Me.Font.Name, Me.Font.Size, newStyle)
             Me.Font = newfont
         End Sub ' ChangeFontToUnderlineStyle
@@ -459,6 +459,7 @@ Namespace Components
                 Dim myPen As Pen = Nothing
                 Dim keyPen As Pen = Nothing
                 Dim scaledFont As Font = Nothing
+                Dim labelFormat As StringFormat = Nothing
 
                 Try
                     myBrush = New SolidBrush(Me.Color)
@@ -482,7 +483,7 @@ Namespace Components
 
                     ' The caller's format is cloned so that this label's alignment does not change
                     ' it for other labels.
-                    Dim labelFormat As StringFormat = CType(myStringFormat.Clone(), StringFormat)
+                    labelFormat = CType(myStringFormat.Clone(), StringFormat)
                     labelFormat.Alignment = Alignment
                     labelFormat.LineAlignment = LineAlignment
                     ' The box is the full-size width times the zoom, but under Mono the zoomed text is
@@ -546,6 +547,9 @@ Namespace Components
                     If Not (scaledFont Is Nothing) Then
                         scaledFont.Dispose()
                     End If
+                    If Not (labelFormat Is Nothing) Then
+                        labelFormat.Dispose()
+                    End If
                 End Try
             End If
         End Sub
@@ -592,6 +596,7 @@ Namespace Components
                 Dim myBrush As SolidBrush = Nothing
                 Dim myPen As Pen = Nothing
                 Dim scaledFont As Font = Nothing
+                Dim labelFormat As StringFormat = Nothing
 
                 Dim csRectangle As RectangleF
 
@@ -620,7 +625,7 @@ Namespace Components
                     zoomedHeight = CSng(Me.Height * zoom)
 
                     csRectangle = New RectangleF(zoomedLeft, zoomedTop, zoomedWidth, zoomedHeight)
-                    Dim labelFormat As StringFormat = CType(myStringFormat.Clone(), StringFormat)
+                    labelFormat = CType(myStringFormat.Clone(), StringFormat)
                     labelFormat.Alignment = StringAlignment.Center
                     labelFormat.LineAlignment = StringAlignment.Center
                     graphics.DrawString(Me.Text, scaledFont, myBrush, csRectangle, labelFormat)
@@ -634,6 +639,9 @@ Namespace Components
                     End If
                     If Not (scaledFont Is Nothing) Then
                         scaledFont.Dispose()
+                    End If
+                    If Not (labelFormat Is Nothing) Then
+                        labelFormat.Dispose()
                     End If
                 End Try
             End If
