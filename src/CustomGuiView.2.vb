@@ -203,7 +203,9 @@ Public Partial Class CustomGuiView
         ' Applying the highlight format to the caret or selection makes newly typed characters use
         ' the same colour and style as the word.
         queryWordPane.SelectionColor = HighlightFontColor
-        queryWordPane.SelectionFont = New Font(queryWordPane.SelectionFont, HighlightFontStyle)
+        If queryWordPane.SelectionFont.Style <> HighlightFontStyle Then
+            queryWordPane.SelectionFont = New Font(queryWordPane.SelectionFont, HighlightFontStyle)
+        End If
 
     End Sub
 
@@ -429,7 +431,7 @@ Public Partial Class CustomGuiView
 
     'SuggestionsListClear
     Public Sub SuggestionsListClear() Implements IDialogView.SuggestionsListClear
-        suggestionsList.SelectedItem = -1
+        suggestionsList.DataSource = Nothing
     End Sub
 
     'SuggestionsListSelectedItem
