@@ -187,7 +187,7 @@ Public Class CustomGuiView
         queryWordPane.SelectionColor = Me.HighlightFontColor
         ' SelectionFont is Nothing when the selection covers more than one font, and the Font
         ' constructor cannot take that.
-        If queryWordPane.SelectionFont IsNot Nothing Then
+        If queryWordPane.SelectionFont IsNot Nothing AndAlso queryWordPane.SelectionFont.Style <> Me.HighlightFontStyle Then
             queryWordPane.SelectionFont = New Font(queryWordPane.SelectionFont, Me.HighlightFontStyle)
         End If
     End Sub
@@ -362,7 +362,7 @@ Public Class CustomGuiView
         ignoreButton.Select()
     End Sub
     Sub SuggestionsListClear() Implements Keyoti.RapidSpell.DialogViews.IDialogView.SuggestionsListClear
-        suggestionsList.SelectedItem = -1
+        suggestionsList.DataSource = Nothing
     End Sub
     ReadOnly Property SuggestionsListSelectedItem() As String Implements Keyoti.RapidSpell.DialogViews.IDialogView.SuggestionsListSelectedItem
         Get
