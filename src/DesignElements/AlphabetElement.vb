@@ -272,12 +272,14 @@ Public Class AlphabetElement
 
     ''' <summary>
     ''' MemberwiseClone shares reference members. Border and Padding are replaced with copies so the
-    ''' clone can be edited separately, while MyAlphabet and MyFont remain shared with the original.
+    ''' clone can be edited separately, and MyAlphabet is a new table that is built at layout. MyFont
+    ''' remains shared with the original.
     ''' </summary>
     Public Overrides Function Clone() As Object
         Dim element As AlphabetElement = CType(MemberwiseClone(), AlphabetElement)
         element.Border = CType(Me.Border.Clone(), ZallaLor.VocabularyWF5.Properties.Common.BorderProperties)
         element.Padding = CType(Me.Padding.Clone(), ZallaLor.VocabularyWF5.Properties.Common.PaddingProperties)
+        element.MyAlphabet = New AlphabetTable()
         Return element
     End Function
 
