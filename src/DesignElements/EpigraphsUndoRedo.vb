@@ -45,11 +45,11 @@ Public Class EpigraphsUndoRedo
 
     Public Function UndoPull() As Global.ZallaLor.VocabularyWF5.MyCollections.TCollection(Of Epigraph)
         ' Returns Nothing when there is nothing to undo.
-        RedoStack.Add(CurrentData)
-
         If (UndoStack.Count = 0) Then
             Return Nothing
         End If
+
+        RedoStack.Add(CurrentData)
 
         Dim Data As TCollection(Of Epigraph) = CType(UndoStack(UndoStack.Count - 1), MyCollections.TCollection(Of Epigraph))
         _currentData = Data
