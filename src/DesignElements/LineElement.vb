@@ -61,9 +61,9 @@ Namespace DesignElements
 
         'LineWidth Property
         '-------------------------------------------------
-        Private _lineWidth As Integer
+        Private _lineWidth As Integer = 1
         ''' <summary>
-        ''' LineWidth has no initializer, so it starts at 0. The 1 to 10 range is applied only by
+        ''' LineWidth starts at 1, the lowest valid value. The 1 to 10 range is applied only by
         ''' the grid validator. The value sets both the drawn thickness and the stack height.
         ''' </summary>
         <Browsable(True), PropertyValidator(GetType(PropertyValidatorMinMax), 1, 10)> _
