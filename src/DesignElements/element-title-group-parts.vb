@@ -323,7 +323,7 @@ Namespace DesignElements
                     ' The invariant culture fixes the decimal mark, so Arial 10.5 bold gives
                     ' "Arial, 10.5, Bold" on any locale.
                     EditMyFont = String.Format(CultureInfo.InvariantCulture, "{0}, {1}, {2}", _
-                    _myFont.Name, CStr(_myFont.Size), _myFont.Style)
+                    _myFont.Name, _myFont.Size, _myFont.Style)
                 Else
                     EditMyFont = String.Empty
                 End If
