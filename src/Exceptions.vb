@@ -129,6 +129,39 @@ Public Module Exceptions
             Return String.Empty
         End Try
 
+        'Handle Nested Inner Exceptions
+        Dim inException As Exception = ex.InnerException
+        Dim counterInner As Integer
+        Dim outerMessage As String = String.Empty
+        While Not (inException Is Nothing)
+            ' Levels are numbered from 1, outermost cause first.
+            counterInner += 1
+            outerMessage &= String.Format(System.Globalization.CultureInfo.InvariantCulture, "INNER EXCEPTION {0}: {1}{2}", CStr(counterInner), inException.GetType(), vbCrLf)
+            outerMessage &= String.Format(System.Globalization.CultureInfo.InvariantCulture, "INNER EXCEPTION MESSAGE: {0}{1}", inException.Message, vbCrLf)
+            outerMessage &= String.Format(System.Globalization.CultureInfo.InvariantCulture, "INNER EXCEPTION SOURCE: {0}{1}", inException.Source, vbCrLf)
+            outerMessage &= String.Format(System.Globalization.CultureInfo.InvariantCulture, "INNER EXCEPTION STACK: {0}{1}{1}", CleanStack(inException), vbCrLf)
+            inException = inException.InnerException
+            ' The chain stops after 10 levels, and deeper causes are left out of the report.
+            If counterInner = 10 Then
+                Exit While
+            End If
+        End While
+
+        Return outerMessage
+
+    End Function
+
+    ''' <summary>
+    ''' The stack of one inner exception with the Windows paths of its frames taken out.
+    ''' </summary>
+    Private Function CleanStack(ByVal inner As Exception) As String
+        Dim stackInner As String = String.Empty
+        Try
+            stackInner = inner.StackTrace
+        Catch ex1 As AccessViolationException
+            Return "AccessViolationException"
+        End Try
+
         Dim cleanInnerStack As New Text.StringBuilder
         Dim a As Integer
         Dim b As Integer
@@ -155,34 +188,13 @@ Public Module Exceptions
                 Loop Until stackInner.IndexOfAny("\") <= 0
             Catch ex1 As ArgumentNullException
                 cleanInnerStack.Length = 0 'Clear
-                cleanInnerStack.Append(ex.InnerException.StackTrace)
+                cleanInnerStack.Append(inner.StackTrace)
             Catch ex1 As ArgumentOutOfRangeException
                 cleanInnerStack.Length = 0 'Clear
-                cleanInnerStack.Append(ex.InnerException.StackTrace)
+                cleanInnerStack.Append(inner.StackTrace)
             End Try
         End If
-
-
-        'Handle Nested Inner Exceptions
-        Dim inException As Exception = ex.InnerException
-        Dim counterInner As Integer
-        Dim outerMessage As String = String.Empty
-        While Not (inException Is Nothing)
-            ' Levels are numbered from 1, outermost cause first.
-            counterInner += 1
-            outerMessage &= String.Format(System.Globalization.CultureInfo.InvariantCulture, "INNER EXCEPTION {0}: {1}{2}", CStr(counterInner), inException.GetType(), vbCrLf)
-            outerMessage &= String.Format(System.Globalization.CultureInfo.InvariantCulture, "INNER EXCEPTION MESSAGE: {0}{1}", inException.Message, vbCrLf)
-            outerMessage &= String.Format(System.Globalization.CultureInfo.InvariantCulture, "INNER EXCEPTION SOURCE: {0}{1}", inException.Source, vbCrLf)
-            outerMessage &= String.Format(System.Globalization.CultureInfo.InvariantCulture, "INNER EXCEPTION STACK: {0}{1}{1}", cleanInnerStack, vbCrLf)
-            inException = inException.InnerException
-            ' The chain stops after 10 levels, and deeper causes are left out of the report.
-            If counterInner = 10 Then
-                Exit While
-            End If
-        End While
-
-        Return outerMessage
-
+        Return cleanInnerStack.ToString
     End Function
 
 End Module
