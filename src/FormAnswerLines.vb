@@ -172,15 +172,26 @@ Public Class FormAnswerLines
 
                 m_graphics.DrawLine(pntAnswerLine, x1, y1, x2, y2)
 
-                ' This repaints the picture box, because the bitmap was changed in place.
-                PictureBox1.Refresh()
-
 
             Finally
                 If Not pntAnswerLine Is Nothing Then
                     pntAnswerLine.Dispose()
                 End If
             End Try
+        End If
+
+        ' This repaints the picture box, because the bitmap was changed in place.
+        PictureBox1.Refresh()
+    End Sub
+
+    Private Sub FormAnswerLines_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If m_graphics IsNot Nothing Then
+            m_graphics.Dispose()
+            m_graphics = Nothing
+        End If
+        If PictureBox1.Image IsNot Nothing Then
+            PictureBox1.Image.Dispose()
+            PictureBox1.Image = Nothing
         End If
     End Sub
 End Class
