@@ -157,14 +157,13 @@ Public Class FormBackground
                 End If
                 ' Else we check for image data copied from another source 
             Else
-                ' When the clipboard holds both an enhanced metafile and a bitmap, the bitmap is
-                ' taken. The metafile is converted only when no bitmap is offered.
+                ' When the clipboard holds both an enhanced metafile and a bitmap, the metafile is
+                ' converted. The bitmap is taken only when the metafile cannot be read.
                 If clipboard.GetDataPresent(DataFormats.EnhancedMetafile) Then
                     ' Need to keep metafiles in their original vector format, or they will print at low dpi
-                    If System.Windows.Forms.Clipboard.ContainsImage Then
+                    img = GetMetaFileImage()
+                    If img Is Nothing AndAlso System.Windows.Forms.Clipboard.ContainsImage Then
                         img = System.Windows.Forms.Clipboard.GetImage
-                    Else
-                        img = GetMetaFileImage()
                     End If
                 Else
                     If System.Windows.Forms.Clipboard.ContainsImage Then
@@ -206,9 +205,9 @@ Public Class FormBackground
                     NativeMethods.CloseClipboard()
                     'see if we have any luck loading the handle into a metafile
                     Try
-                        ' With True the Metafile owns the handle, so disposing it in Finally
-                        ' releases the handle too.
-                        metafile = New System.Drawing.Imaging.Metafile(MetafileHandle, True)
+                        ' With False the handle stays with the clipboard, so disposing the Metafile
+                        ' in Finally does not delete it.
+                        metafile = New System.Drawing.Imaging.Metafile(MetafileHandle, False)
                     Catch ex As System.ArgumentException
                         Utilities.ShowInfoMessage(Me, "Cannot convert the current clipboard data to an image.")
                         Return Nothing
@@ -223,7 +222,7 @@ Public Class FormBackground
                     ' No alpha channel, and the White clear turns transparent areas white, which
                     ' CropImageWhiteSpace then trims.
                     bmp = New System.Drawing.Bitmap(nWidth, nHeight, Imaging.PixelFormat.Format32bppRgb)
-                    Dim g As Graphics = Graphics.FromImage(bmp)
+                    Using g As Graphics = Graphics.FromImage(bmp)
                     g.Clear(Color.White) 'Clear the background to white
                     'Copy the metafile to the bitmap with high quality
                     Dim srcrect As New Rectangle(0, 0, oWidth, oHeight)
@@ -232,12 +231,16 @@ Public Class FormBackground
                     g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                     g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                     g.DrawImage(metafile, destrect, srcrect, GraphicsUnit.Pixel)
+                    End Using
                     'set resolution, trim whitespace, and scale image
                     bmp.SetResolution(1200, 1200)
                     Trimmed = ImageUtilities.CropImageWhiteSpace(bmp)
                     scaled = ImageUtilities.ScaleImage(Trimmed, Trimmed.Size.Width \ 6, Trimmed.Size.Height \ 6, False)
+                Else
+                    NativeMethods.CloseClipboard()
                 End If
             End If
+            If scaled Is Nothing Then Return Nothing
             ' A clone is returned because Finally disposes scaled and every other intermediate
             ' image.
             Return scaled.Clone
