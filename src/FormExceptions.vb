@@ -135,6 +135,7 @@ Partial Friend Class FormExceptions
 
             myReport.Submit()
         Catch ex As FogBugz.BugReportSubmitException
+            Utilities.ShowInfoMessage(Me, "Error report could not be sent.")
         End Try
 
     End Sub
