@@ -81,9 +81,9 @@ Public Class FormFontColorFormat
         If Me.DialogResult = DialogResult.OK Then
             FormWorkspace.AppSettings.DefaultDocumentColor = Me.ColorPickerButton1.SelectedColor
 
-            ' All is stored beside the element flags. With All checked, every flag is also saved
-            ' as True.
-            FormWorkspace.AppSettings.MyColorActivations.All = Me.CheckBoxAll.Checked
+            ' All is stored beside the element flags. All is saved as True only when every
+            ' element box is also checked.
+            FormWorkspace.AppSettings.MyColorActivations.All = Me.CheckBoxAll.Checked AndAlso AllElementsChecked()
 
             FormWorkspace.AppSettings.MyColorActivations.Activities = Me.CheckBoxActivities.Checked
             FormWorkspace.AppSettings.MyColorActivations.Clues = Me.CheckBoxClues.Checked
@@ -98,6 +98,13 @@ Public Class FormFontColorFormat
             FormWorkspace.AppSettings.MyColorActivations.Alphabet = Me.CheckBoxAlphabet.Checked
         End If
     End Sub
+
+    Private Function AllElementsChecked() As Boolean
+        For Each box As CheckBox In m_arrayCheckBoxes
+            If Not box.Checked Then Return False
+        Next
+        Return True
+    End Function
 
     Private Sub ColorPickerButton1_SelectedColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColorPickerButton1.SelectedColorChanged
         LabelSampleText.ForeColor = ColorPickerButton1.SelectedColor
