@@ -69,15 +69,17 @@ Public Class FormFontDialog
         ComboBoxExStyles.Text = MyFont.Style.ToString
 
         GetFontSizes()
-        ' CInt rounds half to even, so a 10.5 pt font shows as "10", and the first preview then
-        ' stores 10 pt.
+        ' CInt rounds half to even, so a 10.5 pt font shows as "10"; the opening preview keeps
+        ' MyFont as given.
         ComboBoxExSizes.Text = CStr(CInt(MyFont.Size))
         Try
             ColorPickerButton1.SelectedColor = MyColor
         Catch ex As ArgumentException
         End Try
 
+        Dim loadedFont As System.Drawing.Font = MyFont
         ShowSample()
+        MyFont = loadedFont
 
         m_blockOnFormLoad = False
     End Sub
@@ -164,8 +166,8 @@ Public Class FormFontDialog
             sampleFont = FontUtilities.GetInitialDefaultFont(fontSize)
         End Try
         Me.LabelSampleText.Font = sampleFont
-        ' MyFont follows every valid preview, so the caller reads the last previewed font after
-        ' OK; nothing else commits it.
+        ' MyFont follows every valid preview after Load, so the caller reads the last previewed
+        ' font after OK; nothing else commits it.
         Me.MyFont = sampleFont
         Me.LabelSampleText.ForeColor = Me.MyColor
     End Sub
