@@ -5,6 +5,7 @@ Public Class FormFontFormat
 
     Private m_blockEvents As Boolean
     Private m_arrayCheckBoxes As CheckBox()
+    Private m_sampleFont As Font
 
 #End Region
 
@@ -112,6 +113,7 @@ Public Class FormFontFormat
             If Me.FontSizeOk = False Then
 
                 e.Cancel = True
+                Exit Sub
 
             End If
 
@@ -120,7 +122,7 @@ Public Class FormFontFormat
             FormWorkspace.AppSettings.DefaultDocumentFont = CType(Me.LabelSampleText.Font.Clone(), Font)
 
             With FormWorkspace.AppSettings.MyFontActivations
-                .All = Me.CheckBoxAll.Checked
+                .All = Me.CheckBoxAll.Checked AndAlso Array.TrueForAll(Me.m_arrayCheckBoxes, Function(box) box.Checked)
                 .Activities = Me.CheckBoxActivities.Checked
                 .Clues = Me.CheckBoxClues.Checked
                 .Epigraphs = Me.CheckBoxEpigraphs.Checked
@@ -245,6 +247,10 @@ Public Class FormFontFormat
 
 
             Me.LabelSampleText.Font = fntNew
+            ' The label keeps its old instance when the new font is equal to it, so only a font
+            ' it no longer shows is disposed.
+            If m_sampleFont IsNot Nothing AndAlso m_sampleFont IsNot Me.LabelSampleText.Font Then m_sampleFont.Dispose()
+            m_sampleFont = Me.LabelSampleText.Font
         End If
 
     End Sub
