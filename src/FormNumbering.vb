@@ -122,7 +122,10 @@ Public Class FormNumbering
         If Me.DialogResult = Windows.Forms.DialogResult.OK Then
             ' Cancelling keeps the dialog open. FontSizeOk has already warned and moved focus to
             ' the size box.
-            If Not Me.FontSizeOk() Then e.Cancel = True
+            If Not Me.FontSizeOk() Then
+                e.Cancel = True
+                Return
+            End If
             ' The saved font is the one last applied to the sample by ShowSample, not one rebuilt
             ' from the combo box text.
             _numbering.MyFont = Me.LabelSampleText.Font
