@@ -115,7 +115,7 @@ Public Class FormPrintDialog
                 If strPrinter = MyPrinterSettings.PrinterName Then ComboBoxItemPrinters.SelectedItem = comboItemPrinter
             Next
         Finally
-            If comboItemPrinter IsNot Nothing Then comboItemPrinter.Dispose()
+            If comboItemPrinter IsNot Nothing AndAlso Not ComboBoxItemPrinters.Items.Contains(comboItemPrinter) Then comboItemPrinter.Dispose()
         End Try
     End Sub
 
@@ -138,8 +138,8 @@ Public Class FormPrintDialog
                 toPage = maxPage
             Case 1
                 'Custom pages
-                If TextBoxItemPagesFrom.Text.Trim <> String.Empty Then fromPage = CInt(TextBoxItemPagesFrom.Text)
-                If TextBoxItemPagesTo.Text.Trim <> String.Empty Then toPage = CInt(TextBoxItemPagesTo.Text)
+                If TextBoxItemPagesFrom.Text.Trim <> String.Empty AndAlso Not Integer.TryParse(TextBoxItemPagesFrom.Text, fromPage) Then fromPage = -1
+                If TextBoxItemPagesTo.Text.Trim <> String.Empty AndAlso Not Integer.TryParse(TextBoxItemPagesTo.Text, toPage) Then toPage = -1
                 If fromPage < minPage Or fromPage > maxPage Or toPage < minPage Or toPage > maxPage Then
                     ShowWarningMessage("Custom page range is not within the existing page range. Please enter a value between " & CStr(minPage) & " and " & CStr(maxPage) & ".")
                     ' Returning here keeps the dialog open and leaves FromPage and ToPage unchanged.
