@@ -47,6 +47,8 @@ Public Class FormThesaurus
                 ix = myTerm.Value.IndexOf("]", StringComparison.OrdinalIgnoreCase) + 2
                 If ix < myTerm.Value.Length() Then
                     myString = myTerm.Value.Substring(ix) & " (" & myTerm.WordType.ToLower(System.Globalization.CultureInfo.CurrentCulture) & ")"
+                Else
+                    myString = " (" & myTerm.WordType.ToLower(System.Globalization.CultureInfo.CurrentCulture) & ")"
                 End If
             Else
                 myString = myTerm.Value & " (" & myTerm.WordType.ToLower(System.Globalization.CultureInfo.CurrentCulture) & ")"
