@@ -25,9 +25,10 @@ Public Class FormUpdate
         Try
             Using client As New System.Net.WebClient()
                 Dim url As New Uri(FormWorkspace.AppSettings.UpdateVersionUrl)
-                Dim stream As New System.IO.StreamReader(client.OpenRead(url))
-                Dim version As String = stream.ReadToEnd()
-                stream.Close()
+                Dim version As String
+                Using stream As New System.IO.StreamReader(client.OpenRead(url))
+                    version = stream.ReadToEnd()
+                End Using
 
                 If version <> "" Then
                     ' The reply is read as four dot-separated version numbers followed by the
@@ -69,7 +70,7 @@ Public Class FormUpdate
                 End If
             End Using
 
-        Catch ex As System.Net.WebException
+        Catch ex As Exception When TypeOf ex Is System.Net.WebException OrElse TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException OrElse TypeOf ex Is IndexOutOfRangeException OrElse TypeOf ex Is System.IO.IOException
             Me.LabelUpdateAvailable.Text = String.Empty
             Me.LabelLatestVersion.Text = "Unable to retrieve version information."
         Finally
