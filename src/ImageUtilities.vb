@@ -564,6 +564,7 @@ Module ImageUtilities
             docthumbfinal = New Bitmap(targetWidth, targetHeight)
 
             'Set center point
+            g.Dispose()
             g = Graphics.FromImage(docthumbfinal)
             g.Clear(Color.White)
 
@@ -661,6 +662,7 @@ Module ImageUtilities
             docthumbfinal = New Bitmap(targetWidth, targetHeight)
 
             'Set center point
+            g.Dispose()
             g = Graphics.FromImage(docthumbfinal)
             g.Clear(Color.White)
 
@@ -797,11 +799,15 @@ Module ImageUtilities
                         ' Together the two checks scale any width other than targetWidth to
                         ' exactly targetWidth, keeping the aspect ratio. The second never fires
                         ' after the first, because the result already matches.
-                        tn = ScaleImageToWidth(tn, targetWidth)
+                        Dim scaled As Image = ScaleImageToWidth(tn, targetWidth)
+                        tn.Dispose()
+                        tn = scaled
                     End If
 
                     If tn.Width < targetWidth Then
-                        tn = ScaleImageToWidth(tn, targetWidth)
+                        Dim scaled As Image = ScaleImageToWidth(tn, targetWidth)
+                        tn.Dispose()
+                        tn = scaled
                     End If
 
                 End If
