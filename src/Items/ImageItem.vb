@@ -108,8 +108,14 @@ Namespace Items
 
         Public Overrides Function Clone() As Object
             Dim thisClone As ImageItem
-            ' MemberwiseClone leaves the copy sharing the same XPicture as the original.
+            ' MemberwiseClone is followed by a separate XPicture so the copy can be placed on its own.
             thisClone = CType(Me.MemberwiseClone, ImageItem)
+            thisClone.Picture = New XPicture
+            thisClone.Picture.Image = Picture.Image
+            thisClone.Picture.Width = Picture.Width
+            thisClone.Picture.Height = Picture.Height
+            thisClone.Picture.Left = Picture.Left
+            thisClone.Picture.Top = Picture.Top
             Return thisClone
         End Function
 
