@@ -121,8 +121,8 @@ Namespace Miscellaneous
                 rowHeight += AcquireRowHeight(0, columnCount - 1)
 
                 ' The instructions share the first stack with the first row, so that row's item
-                ' height includes the instructions height. The stack is added to the element only
-                ' when an item closes it.
+                ' height includes the instructions height. The stack is added to the element when
+                ' an item closes it, or after the loop when there are no items.
                 For Each activityItem As ActivityItem In Items
 
                     'if the row is full, get the height for the next row
@@ -183,6 +183,12 @@ Namespace Miscellaneous
                     End If
 
                 Next
+
+                If Items.Count = 0 Then
+                    stack.Height += verticalSpacing
+                    displayElement.Height += stack.Height
+                    displayElement.DisplayStacks.Add(stack)
+                End If
 
                 If HasAnswerBank Then
                     AnswerBank.AddToDisplayElement(displayElement)
