@@ -153,6 +153,7 @@ Public Class MyPropertyGridCollection
             End If
 
             Me.Clear()
+            CurrentObject = Nothing
 
             Refresh()
 
@@ -426,7 +427,7 @@ Public Class MyPropertyGridCollection
         RaiseEvent OnEdit(Me, New EditEventArgs(CType(e.PropertyEnum.Property.Id, PropertyIdEnumeration)))
 
         ' A font button also raises the font update, after the edit event.
-        If e.PropertyEnum.Property.Tag.ToString = PropertyTagEnumeration.RichTextFontUpdate.ToString Then
+        If e.PropertyEnum.Property.Tag IsNot Nothing AndAlso e.PropertyEnum.Property.Tag.ToString = PropertyTagEnumeration.RichTextFontUpdate.ToString Then
             DoRichTextFontUpdate()
         End If
         MyBase.OnPropertyButtonClicked(e)
