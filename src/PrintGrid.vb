@@ -39,6 +39,7 @@ Public Class PrintGrid
     ''' more than once.
     ''' </summary>
     Public Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        If m_StringFormat IsNot Nothing Then m_StringFormat.Dispose()
         m_StringFormat = New StringFormat
         m_StringFormat.Alignment = StringAlignment.Near
         m_StringFormat.LineAlignment = StringAlignment.Near
@@ -121,7 +122,11 @@ Public Class PrintGrid
                     ' Check box cells do not add to the row height.
                     If oType.Name = "DataGridViewCheckBoxCell" Then Continue For
 
-                    strValue = CType(myRow.Cells(index).Value, String)
+                    If TypeOf myRow.Cells(index).Value Is DBNull Then
+                        strValue = Nothing
+                    Else
+                        strValue = CType(myRow.Cells(index).Value, String)
+                    End If
                     ' Example: text that wraps to 3 lines of 15 in its column gives 45 plus
                     ' 15, a row height of 60. Widths are looked up by cell index, which
                     ' follows column order.
@@ -152,7 +157,7 @@ Public Class PrintGrid
                     'Read the File data while there is data and while 
                     'the next row would fit before the bottom margin 
 
-                    If CellTop + CellHeight >= e.MarginBounds.Height + e.MarginBounds.Top Then
+                    If Not m_IsNewPage AndAlso CellTop + CellHeight >= e.MarginBounds.Height + e.MarginBounds.Top Then
                         ' Print Footer
                         DrawFooter(e)
                         ' The row that did not fit is not counted, so it opens the next page.
@@ -187,6 +192,7 @@ Public Class PrintGrid
 
                         For Each myColumn As DataGridViewColumn In Me.m_dataGrid.Columns
                             If myColumn.Visible Then
+                                count = myColumn.Index
                                 Try
                                     'fill rectangles behind column  
                                     e.Graphics.FillRectangle(HeaderBackColorBrush, New Rectangle(myArray(count), CellTop, myWidthArray(count), CellHeight))
@@ -219,6 +225,7 @@ Public Class PrintGrid
                         'which do not show on the datagrid. If true it reports "yes" 
                         'if no, it reports "no" 
                         If cell.Visible Then
+                            count = cell.ColumnIndex
                             If cell.Value IsNot Nothing Then
                                 Try
                                     Dim strVal As String = cell.Value.ToString
