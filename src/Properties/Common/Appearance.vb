@@ -102,7 +102,7 @@ Namespace Properties.Common
                 End If
 
                 ' Update property grid
-                _editMyFont = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, CStr(_myFont.Size), _myFont.Style)
+                _editMyFont = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, _myFont.Size, _myFont.Style)
             End Set
         End Property
 
@@ -119,7 +119,7 @@ Namespace Properties.Common
                 ' format as the EditMyFont setter, so the two formats must change together.
                 _myFont = value
                 If _myFont IsNot Nothing Then
-                    _editMyFont = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, CStr(_myFont.Size), _myFont.Style)
+                    _editMyFont = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, _myFont.Size, _myFont.Style)
                 Else
                     ' A Nothing font shows as an empty Font row in the grid.
                     _editMyFont = String.Empty
@@ -662,7 +662,7 @@ Namespace Properties.Common
         ' EditMyFont
         Private _editMyFont As String = String.Empty
         ''' <summary>
-        ''' Setting this text does not change MyFont. Only the MyFont setter keeps the two in step.
+        ''' Setting this text also updates MyFont when the text parses as a font.
         ''' </summary>
         Public Property EditMyFont() As String
             Get
@@ -670,6 +670,10 @@ Namespace Properties.Common
             End Get
             Set(ByVal value As String)
                 _editMyFont = value
+                Dim tempFont As Font = FontUtilities.GetFontFromString(_editMyFont)
+                If tempFont IsNot Nothing Then
+                    _myFont = CType(tempFont.Clone, Font)
+                End If
             End Set
         End Property
 
@@ -686,9 +690,9 @@ Namespace Properties.Common
                 If _myFont IsNot Nothing Then
                     ' Builds "Name, Size, Style" from the font. A 9-point regular font gives
                     ' "<name>, 9, Regular".
-                    EditMyFont = _myFont.Name & ", " & _myFont.Size & ", " & _myFont.Style.ToString
+                    _editMyFont = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, _myFont.Size, _myFont.Style)
                 Else
-                    EditMyFont = String.Empty
+                    _editMyFont = String.Empty
                 End If
             End Set
         End Property
