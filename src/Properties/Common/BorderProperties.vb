@@ -98,6 +98,9 @@ Namespace Properties.Common
             End Get
             Set(ByVal Value As Boolean)
                 _top = Value
+                If Not Value Then
+                    _all = False
+                End If
             End Set
         End Property
         <System.ComponentModel.Browsable(True)> _
@@ -108,6 +111,9 @@ Namespace Properties.Common
             End Get
             Set(ByVal Value As Boolean)
                 _bottom = Value
+                If Not Value Then
+                    _all = False
+                End If
             End Set
         End Property
         <System.ComponentModel.Browsable(True)> _
