@@ -48,6 +48,7 @@ Partial Public Class FormSentences
                 writer.WriteEndDocument()
                 writer.Flush()
             End Using
+            ButtonItemSave.Enabled = False
             Return True
         Catch ioEx As IOException
             Utilities.ShowWarningMessage("File could not be saved. Reason: " & ioEx.Message)
@@ -60,8 +61,6 @@ Partial Public Class FormSentences
                 End If
             Catch ex As Exception
             End Try
-            ' This runs whether the save succeeded, failed or threw.
-            ButtonItemSave.Enabled = False
             GC.Collect()
         End Try
     End Function
