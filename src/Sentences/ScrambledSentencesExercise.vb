@@ -127,9 +127,10 @@ Namespace Sentences
         End Sub
         Private Sub CalculateInnerHeight()
             Dim height As Integer = m_labels("scrambled").Height
-            ' Needs at least one key line, because every ruled line takes the height of the first
-            ' one.
-            Dim lineHeight As Integer = m_answerTextLines(0).Height
+            ' Every ruled line takes the height of the first key line, or none when there is no key
+            ' line.
+            Dim lineHeight As Integer = 0
+            If m_answerTextLines.Count > 0 Then lineHeight = m_answerTextLines(0).Height
             ' Height is the label height plus count × (lineHeight + spacing). For example, 20 + 3
             ' × (16 + 4) = 80.
             For index As Integer = 0 To m_lines.Count - 1
