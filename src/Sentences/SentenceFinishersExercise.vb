@@ -146,7 +146,8 @@ Namespace Sentences
 
         Private Sub CalculateInnerHeight()
             Dim myHeight As Integer = m_labels.Item("unfinished").Height
-            Dim mySingleLineHeight As Integer = m_answerTextLines(0).Height
+            Dim mySingleLineHeight As Integer = 0
+            If m_answerTextLines.Count > 0 Then mySingleLineHeight = m_answerTextLines(0).Height
 
             For i As Integer = 0 To m_lines.Count - 1
                 myHeight += mySingleLineHeight
