@@ -516,7 +516,7 @@ Namespace Sentences
 
                 matchLabel = New XLabel
                 matchLabel.Alignment = StringAlignment.Center
-                answerLabel.DrawInRectangle = True
+                matchLabel.DrawInRectangle = True
                 Me.m_labels.Add(matchLabel, "match")
 
                 endingLabel = New XLabel
