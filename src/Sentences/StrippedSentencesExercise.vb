@@ -135,7 +135,7 @@ Namespace Sentences
             ' Every answer row uses the first wrapped line's height, so rules and key text stay
             ' evenly spaced. Rows are counted whether or not they are visible, so hiding the lines
             ' does not change the height.
-            Dim answerLineHeight As Integer = m_answerTextLines.Item(0).Height
+            Dim answerLineHeight As Integer = If(m_answerTextLines.Count > 0, m_answerTextLines.Item(0).Height, 0)
             For i As Integer = 0 To m_lines.Count - 1
                 height += answerLineHeight
                 height += m_lineSpacing
