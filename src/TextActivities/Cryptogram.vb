@@ -268,17 +268,19 @@ Public Class Cryptogram
             Return 0
         End If
 
-        Dim myRtb As New RichTextBox()
-
         Dim myCount As Integer
         Dim myText As String
 
-        myRtb.Rtf = m_WorksheetTextBlock.RtfText
+        Using myRtb As New RichTextBox()
 
-        If (myRtb.Text.Trim() <> String.Empty) Then
-            myText = myRtb.Text
-            myCount = Utilities.BadWordsInText(myText, True)
-        End If
+            myRtb.Rtf = m_WorksheetTextBlock.RtfText
+
+            If (myRtb.Text.Trim() <> String.Empty) Then
+                myText = myRtb.Text
+                myCount = Utilities.BadWordsInText(myText, True)
+            End If
+
+        End Using
 
         ' The decoder rows are checked with the commas removed, since adjacent letters in the
         ' printed decoder can read as words.
@@ -579,10 +581,18 @@ Public Class Cryptogram
     End Sub
 
     Public Overrides Function Clone() As Object
-        ' MemberwiseClone is shallow, so the private decoder list, hints and text block are shared
-        ' with the original. Only Decoder is replaced below, with the result of its own Clone.
+        ' MemberwiseClone is shallow, so the private decoder list, hints and text block are given
+        ' their own copies below, and Decoder is replaced with the result of its own Clone.
         Dim newCryptogram As Cryptogram = DirectCast(Me.MemberwiseClone(), Cryptogram)
         newCryptogram = DirectCast(MyBase.CloneBase(newCryptogram), Cryptogram)
+
+        newCryptogram.m_myDecoder = New TCollection(Of DecoderItem)
+        For Each item As DecoderItem In m_myDecoder
+            newCryptogram.m_myDecoder.Add(item)
+        Next
+        newCryptogram.m_myHints = DirectCast(m_myHints.Clone(), MySystem.Hints)
+        newCryptogram.m_WorksheetTextBlock = New RichTextBlock
+        newCryptogram.m_WorksheetTextBlock.RtfText = m_WorksheetTextBlock.RtfText
 
         newCryptogram.Decoder = DirectCast(Me.Decoder.Clone, DecodingTable)
 
