@@ -36,7 +36,7 @@ Namespace TextActivities
                 _decoderFont = value
                 If _decoderFont IsNot Nothing Then
                     ' Example: a 12 point bold Arial font gives "Arial, 12, Bold".
-                    EditDecoderFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _decoderFont.Name, CStr(_decoderFont.Size), _decoderFont.Style)
+                    EditDecoderFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _decoderFont.Name, _decoderFont.Size, _decoderFont.Style)
                 Else
                     ' Clearing the font also clears the text, so the two never disagree.
                     EditDecoderFont = String.Empty
