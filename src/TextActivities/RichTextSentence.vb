@@ -96,10 +96,13 @@ Public Class RichTextSentence
 
         Dim rtbToRtf As System.Windows.Forms.RichTextBox = Nothing
         Dim rtbFont As System.Drawing.Font = Nothing
+        ' Mono's box keeps the fonts it is given, so each one is disposed only after the box.
+        Dim boxFonts As New List(Of Drawing.Font)
 
         Try
             rtbToRtf = New System.Windows.Forms.RichTextBox
             rtbFont = FontUtilities.GetFullStyleSansSerifFont(12)
+            boxFonts.Add(rtbFont)
             rtbToRtf.Text = Me.AcquireText()
 
             Dim rtc As RichTextCharacter
@@ -115,9 +118,9 @@ Public Class RichTextSentence
                     ' one object.
                     If rtbFont.Equals(rtc.Font) = False Then
                         rtbFont = CType(rtc.Font.Clone, Drawing.Font)
+                        boxFonts.Add(rtbFont)
                     End If
-                    ' The box gets its own copy, because rtbFont is disposed in Finally.
-                    rtbToRtf.SelectionFont = CType(rtbFont.Clone, Drawing.Font)
+                    rtbToRtf.SelectionFont = rtbFont
                     ' The underscore flag travels in the RTF as protected text, and
                     ' ConvertRtfToCharacters reads it back the same way.
                     rtbToRtf.SelectionProtected = rtc.Underscore
@@ -130,9 +133,9 @@ Public Class RichTextSentence
             If Not rtbToRtf Is Nothing Then
                 rtbToRtf.Dispose()
             End If
-            If Not rtbFont Is Nothing Then
-                rtbFont.Dispose()
-            End If
+            For Each boxFont As Drawing.Font In boxFonts
+                boxFont.Dispose()
+            Next
         End Try
     End Function
 
@@ -164,7 +167,9 @@ Public Class RichTextSentence
                     ' If the selection font is Nothing, the Clone call throws and the catch drops
                     ' the character. Characters can then end up shorter than the text.
                     If rtbFont.Equals(rtbText.SelectionFont) = False Then
-                        rtbFont = CType(rtbText.SelectionFont.Clone, Drawing.Font)
+                        Dim newFont As Drawing.Font = CType(rtbText.SelectionFont.Clone, Drawing.Font)
+                        rtbFont.Dispose()
+                        rtbFont = newFont
                     End If
                     rtc.Font = CType(rtbFont.Clone, Drawing.Font)
                     rtc.Color = rtbText.SelectionColor
