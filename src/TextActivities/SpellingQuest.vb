@@ -24,7 +24,7 @@ Public Class SpellingQuest
 	''' </summary>
 	Private m_isGenerated As Boolean
 	''' <summary>
-	''' These three hold the appearance as it was at the last generate or open; any difference
+	''' These three hold the appearance as it was at the last generate, open or layout; any difference
 	''' forces the lines to be split and the words to be picked again.
 	''' </summary>
 	Private m_currentKerningValue As Integer
@@ -139,6 +139,9 @@ Public Class SpellingQuest
 
 				MyPaddedElementWidth = spaceForText
 				m_isGenerated = False
+				m_currentKerningValue = appearance.Kerning
+				m_currentTextColor = appearance.MyColor
+				m_currentFont = appearance.MyFont
 			End If
 
 
