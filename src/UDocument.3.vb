@@ -291,6 +291,8 @@ Partial Public Class UDocument
             fs.Close()
 
             Return False
+        Finally
+            fs.Close()
         End Try
 
         xNav = xmlDoc.CreateNavigator()
@@ -354,9 +356,13 @@ Partial Public Class UDocument
             newSection = New DocData.OneColumnSection()
             newSection.ReadElement(parameters)
 
-            ' Elements are looked up only under the first namespace URI, unlike Properties and
-            ' Sections.
+            ' Elements are looked up under the first namespace URI, then the second, like Properties
+            ' and Sections.
             dataElements = parameters.Current.SelectDescendants("Elements", "http://www.zallalor.com", True)
+
+            If (dataElements.Count = 0) Then
+                dataElements = parameters.Current.SelectDescendants("Elements", "Schoolhouse Technologies", True)
+            End If
             dataElements.MoveNext()
             dataElements = dataElements.Current.SelectChildren(XPathNodeType.Element)
 
@@ -418,7 +424,7 @@ Partial Public Class UDocument
             If (Not newElement Is Nothing) Then
                 ' With matchSelf True the descendant search includes the current element itself,
                 ' so ReadElement sees the node and any nested nodes of the same name.
-                parameters = myIterator.Current.SelectDescendants(elementName, "http://www.zallalor.com", True)
+                parameters = myIterator.Current.SelectDescendants(elementName, myIterator.Current.NamespaceURI, True)
                 newElement.ReadElement(parameters)
 
                 newSection.DataElements.Add(newElement)
@@ -472,7 +478,10 @@ Partial Public Class UDocument
         ' The element name read from the file becomes the class name, e.g. "X" gives
         ' "ZallaLor.VocabularyWF5.X".
         Dim fullClassName As String = "ZallaLor.VocabularyWF5." & className
-        Dim newSet As DocData.Element = DirectCast(Utilities.CreateInstance(fullClassName), DocData.Element)
+        Dim newSet As DocData.Element = TryCast(Utilities.CreateInstance(fullClassName), DocData.Element)
+        If (newSet Is Nothing) Then
+            Return Nothing
+        End If
         ' Each new exercise set takes its numbering from the document's current numbering
         ' properties.
         newSet.Numbering = DirectCast(DocumentData.Properties.Numbering.Clone(), NumberingProperties)
@@ -580,7 +589,9 @@ Partial Public Class UDocument
             fs = FileUtilities.OpenFileStreamWrite(newFilePath, True)
 
             If (Not fs Is Nothing) Then
-                SaveDocument(fs)
+                If (Not SaveDocument(fs)) Then
+                    Return False
+                End If
                 ' Path, title and recent list change only after the stream was opened and written.
                 Me.FilePath = newFilePath
                 Me.Title = Path.GetFileName(Me.FilePath)
@@ -626,8 +637,7 @@ Partial Public Class UDocument
                         fs = FileUtilities.OpenFileStreamWrite(templatePath, True)
 
                         If (Not fs Is Nothing) Then
-                            SaveDocument(fs)
-                            Return True
+                            Return SaveDocument(fs)
                         Else
                             Return False
                         End If
