@@ -36,7 +36,7 @@ Partial Public Class UDocument
         For Each sectionSegment As PageSectionSegment In DocumentPages.Pages(page).SectionSegments
             If sectionSegment.SectionIndex = section.Index Then
                 For Each dataElementSegment As PageElementSegment In sectionSegment.ElementSegments
-                    If dataElementSegment.DataElementIndex = dataElement.Index Then
+                    If dataElement IsNot Nothing AndAlso dataElementSegment.DataElementIndex = dataElement.Index Then
                         top = dataElementSegment.Top
                         left = dataElementSegment.Left
                         Width = dataElementSegment.Width
@@ -172,8 +172,8 @@ Partial Public Class UDocument
 
 
     ''' <summary>
-    ''' Draws a dotted frame around one section segment and coloured corner marks that show its
-    ''' selection state.
+    ''' Draws a dotted frame around one section segment and, in the left page margin, a coloured
+    ''' bracket spanning the segment's height that shows its selection state.
     ''' </summary>
     Friend Sub DrawSectionIndicator _
                 (ByVal graphics As Graphics, _
@@ -588,10 +588,7 @@ Partial Public Class UDocument
                     Case Else
 
 
-                        If dataElement.EditElement1() Then
-                            Me.Focus()
-                            RefreshActiveElementAndBuild()
-                        End If
+                        dataElement.EditElement1()
 
 
                 End Select
