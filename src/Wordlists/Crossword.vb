@@ -482,6 +482,10 @@ Namespace Wordlists
                 CurrentPageHeight = FormWorkspace.CurrentPageHeight
                 If CurrentPageHeight < MyTable.Height + 100 Then
                     GenerateNewData()
+                    CreateWordBank()
+                    WordBank.Create(WordBankWords)
+                    CreateCluesBankItems()
+                    CrosswordCluesBank.Create(CluesBankItems1, CluesBankItems2)
                 End If
             End If
             ' Redraws the grid with the current look settings. This runs whether or not the grid
@@ -682,9 +686,17 @@ Namespace Wordlists
         End Sub
 
         Public Overrides Function Clone() As Object
-            ' MemberwiseClone shares references. The table and clue bank are cloned here, but the
-            ' word and clue collections are not cloned in this method.
+            ' MemberwiseClone shares references. The table, clue bank and clue lists are copied
+            ' here; the word collections are replaced, not refilled, on each build.
             Dim my As Crossword = CType(MemberwiseClone(), Crossword)
+            my._cluesBankItems1 = New ZallaLor.VocabularyWF5.MyCollections.TCollection(Of CrosswordCluesItem)
+            my._cluesBankItems2 = New ZallaLor.VocabularyWF5.MyCollections.TCollection(Of CrosswordCluesItem)
+            For i As Integer = 0 To CluesBankItems1.Count - 1
+                my._cluesBankItems1.Add(CluesBankItems1(i))
+            Next
+            For i As Integer = 0 To CluesBankItems2.Count - 1
+                my._cluesBankItems2.Add(CluesBankItems2(i))
+            Next
             my.MyTable = CType(MyTable.Clone, CrosswordTable)
             my.CrosswordCluesBank = CType(CrosswordCluesBank.Clone, DocData.CrosswordCluesBank)
             my = CType(CloneBase(my), Crossword)
