@@ -391,7 +391,7 @@ Public Class CrosswordTable
                 If squareAbove And squareBelow And squareLeft And squareRight Then
                     ' ToArgb is -1 for opaque white. On a white background enclosed blanks get
                     ' orphanedSquareColor; on any other background they take the background color.
-                    Select Case backgroundColor.ToArgb.ToString(System.Globalization.CultureInfo.CurrentCulture)
+                    Select Case backgroundColor.ToArgb.ToString(System.Globalization.CultureInfo.InvariantCulture)
                         Case "-1"
                             m_cells(i).BackgroundColor = orphanedSquareColor
                         Case Else
@@ -764,6 +764,7 @@ Public Class CrosswordTable
                 ' The background fills every square, and letter squares are then painted over with
                 ' SquareColor.
                 If Me.Labels.Item(1).Text <> String.Empty Then
+                    bkgrndBrush.Dispose()
                     bkgrndBrush = New SolidBrush(SquareColor)
                     graphics.FillRectangle(bkgrndBrush, myRectangleF)
                 End If
