@@ -773,13 +773,18 @@ Namespace Wordlists
         End Sub
 #End Region
         ''' <summary>
-        ''' MemberwiseClone is shallow, so ValueSets and Decoder are copied here so that the clone
-        ''' does not share them. m_myDecoder and m_myHints are not copied here.
+        ''' MemberwiseClone is shallow, so ValueSets, Decoder, m_myDecoder and m_myHints are copied
+        ''' here so that the clone does not share them.
         ''' </summary>
         Public Overrides Function Clone() As Object
             Dim wordlist As Decoding = CType(MemberwiseClone(), Decoding)
             wordlist._valueSets = CType(ValueSets.Clone, TCollection(Of DecodingValueSet))
             wordlist.Decoder = CType(Decoder.Clone, DecodingTable)
+            wordlist.m_myDecoder = New TCollection(Of DecoderItem)
+            For Each dItem As DecoderItem In m_myDecoder
+                wordlist.m_myDecoder.Add(dItem)
+            Next
+            wordlist.m_myHints = CType(m_myHints.Clone, Hints)
             wordlist = CType(WordlistActivity.CloneBase(wordlist), Decoding)
             Return wordlist
         End Function
