@@ -180,6 +180,7 @@ Public Class FormDictionaryClues
                         row.CreateCells(Me.DataGridView1)
                         row.Cells(0).Value = strDefinitions(i)
                         Me.DataGridView1.Rows.Add(row)
+                        row = Nothing
                     End If
                 Next
             Finally
