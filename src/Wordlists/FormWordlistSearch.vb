@@ -221,8 +221,8 @@ ByVal e As System.ComponentModel.CancelEventArgs) _
         Dim m_retrieveDataTable As DataTable
         Dim m_retrieveDataRow As DataRow
 
-        Dim category As String = TextBoxClassification.Text.Trim
-        Dim level As String = TextBoxLevel.Text.Trim
+        Dim category As String = TextBoxClassification.Text.Trim.Replace("'", "''")
+        Dim level As String = TextBoxLevel.Text.Trim.Replace("'", "''")
         Dim word As String = TextBoxWord.Text.Trim
         Dim complexSearch As Boolean
         Dim delimiter As String = "%"
@@ -260,14 +260,14 @@ ByVal e As System.ComponentModel.CancelEventArgs) _
             ' parts and is passed unchanged, so Select rejects it and the invalid-pattern warning
             ' is shown.
             If words.Length = 2 Then
-                wordLike = "Word" & " LIKE '" & words(0) & delimiter & "'"
-                wordLike = wordLike & " AND Word LIKE '" & delimiter & words(1) & "'"
+                wordLike = "Word" & " LIKE '" & words(0).Replace("'", "''") & delimiter & "'"
+                wordLike = wordLike & " AND Word LIKE '" & delimiter & words(1).Replace("'", "''") & "'"
             Else
-                wordLike = "Word" & " LIKE '" & word & "'"
+                wordLike = "Word" & " LIKE '" & word.Replace("'", "''") & "'"
             End If
         Else
             ' It's a simple search.
-            wordLike = "Word" & " LIKE '" & word & "'"
+            wordLike = "Word" & " LIKE '" & word.Replace("'", "''") & "'"
         End If
 
 
