@@ -393,6 +393,8 @@ Namespace Wordlists
                 CurrentPageHeight = My.Forms.FormWorkspace.CurrentPageHeight
                 If CurrentPageHeight < MyTable.Height + 100 Then
                     GenerateNewData()
+                    CreateWordBankItems()
+                    CreateWordBank()
                 End If
             End If
             ' Both tables are re-laid out on every call, with the current appearance and the given
