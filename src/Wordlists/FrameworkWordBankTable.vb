@@ -95,6 +95,9 @@ Public Class FrameworkWordBankTable
 
     'Add the items
     index = 0
+    If m_myItems.Count = 0 Then
+      Exit Sub
+    End If
     ' index walks the item list separately from the cell position, because headers are skipped and
     ' titles are held back.
     Dim itemIndex As Integer
@@ -470,6 +473,7 @@ Public Class Cell
     Dim brushColor As SolidBrush = Nothing
     Dim brushKeyColor As SolidBrush = Nothing
     Dim myFont As Font = Nothing
+    Dim discountStringFormat As StringFormat = Nothing
     Try
       brushColor = New SolidBrush(Me.Color)
       ' Font size scales with zoom; the scaled font is disposed after drawing.
@@ -482,7 +486,7 @@ Public Class Cell
       area = New RectangleF(x, y, width, height)
 
       ' The copy is aligned to the top left so the caller's format is not changed.
-      Dim discountStringFormat = CType(myStringFormat.Clone, StringFormat)
+      discountStringFormat = CType(myStringFormat.Clone, StringFormat)
       discountStringFormat.Alignment = StringAlignment.Near
       discountStringFormat.LineAlignment = StringAlignment.Near
 
@@ -491,6 +495,7 @@ Public Class Cell
       If Not IsNothing(brushColor) Then brushColor.Dispose()
       If Not IsNothing(brushKeyColor) Then brushKeyColor.Dispose()
       If Not IsNothing(myFont) Then myFont.Dispose()
+      If Not IsNothing(discountStringFormat) Then discountStringFormat.Dispose()
     End Try
   End Sub
 
