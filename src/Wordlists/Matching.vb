@@ -65,7 +65,7 @@ PropertyValueDisplayedAsAttribute(New String() {"Lowercase", "Uppercase", "Origi
             If Not _cluesFont Is Nothing Then
                 ' Keeps the grid text in step with the font. Example: Arial 12 Bold gives "Arial,
                 ' 12, Bold"; setting Nothing clears it.
-                EditCluesFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _cluesFont.Name, CStr(_cluesFont.Size), _cluesFont.Style)
+                EditCluesFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _cluesFont.Name, _cluesFont.Size, _cluesFont.Style)
             Else
                 EditCluesFont = String.Empty
             End If
