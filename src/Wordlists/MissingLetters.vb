@@ -297,9 +297,9 @@ Namespace Wordlists
                                         ' Entries are applied in list order on the
                                         ' already-modified text, so an earlier entry takes
                                         ' precedence over a later one that overlaps it.
-                                        ' String.Replace is case-sensitive, and GetCustomLetters
-                                        ' lowercases each entry.
-                                        modified = modified.Replace(letter, rStr)
+                                        ' Matching ignores case, so uppercase letters in the word
+                                        ' are hidden as well.
+                                        modified = Replace(modified, letter, rStr, 1, -1, CompareMethod.Text)
                                     End If
                                 Next
 
@@ -308,7 +308,8 @@ Namespace Wordlists
                                     ' Scanning from the end removes every marker whose right
                                     ' neighbour was also a marker, leaving one marker per run.
                                     ' Adjacent runs from different custom entries merge as well.
-                                    ' Only one-character markers are compared here.
+                                    ' Only one-character markers are compared here; longer
+                                    ' markers are merged after this loop.
                                     For i = modified.Length - 1 To 0 Step -1
                                         If modified.Substring(i, 1) = marker Then
                                             If skip Then modified = modified.Remove(i, 1)
@@ -317,6 +318,11 @@ Namespace Wordlists
                                             skip = False
                                         End If
                                     Next
+                                    If marker.Length > 1 Then
+                                        Do While modified.Contains(marker & marker)
+                                            modified = modified.Replace(marker & marker, marker)
+                                        Loop
+                                    End If
                                 End If
 
                             Case MissingLettersEnumeration.Vowels
