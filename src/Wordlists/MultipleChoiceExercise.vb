@@ -140,10 +140,10 @@ Namespace Wordlists
             ' The clue and choices fill the rest of the item width. Setting the width and then
             ' calling CalculateHeight lets the text wrap to the new width before the inner height
             ' is summed.
-            m_labels("clue").Width = newWidth - ExerciseNumberingAreaWidth
+            m_labels("clue").Width = newWidth - ExerciseNumberingAreaWidth - 8
             m_labels("clue").CalculateHeight()
 
-            m_labels("choices").Width = newWidth - ExerciseNumberingAreaWidth
+            m_labels("choices").Width = newWidth - ExerciseNumberingAreaWidth - 8
             m_labels("choices").CalculateHeight()
 
             ' the exercise is always horizontal orientation (the clue and choices are stacked vertically)
