@@ -402,7 +402,7 @@ Namespace Wordlists
                 ' The line starts at the horizontal centre of the 10-wide column 2, which is 5
                 ' units in.
                 line.X1 = cell1.Left + cell1.Width \ 2
-                line.Y1 = cell1.Top + cell1.Labels(0).Height
+                line.Y1 = cell1.Top + cell1.Labels(0).Height \ 2
                 'find the other end of the line 
                 For index2 = 0 To m_rows.Count - 1
                     ' Column 4 is the right dot cell. Its horizontal centre is 10 units into its
