@@ -56,7 +56,11 @@ Namespace Wordlists
             If propsIterator.Count = 0 Then propsIterator = root.SelectDescendants("WordList", "http://www.zallalor.com", False)
             ' Only the first matching list element is read. Each of its child elements is one word
             ' entry.
-            propsIterator.MoveNext()
+            If Not propsIterator.MoveNext() Then
+                Dim result As DialogResult = FileCannotBeOpened()
+                If result = Windows.Forms.DialogResult.Yes Then wordList = GetDefaultWordList()
+                Return wordList
+            End If
             propsIterator = propsIterator.Current.SelectChildren(Xml.XPath.XPathNodeType.Element)
             While propsIterator.MoveNext()
                 Dim newItem As New WordItem
