@@ -588,6 +588,7 @@ Namespace Wordlists
             c = CType(MyBase.MemberwiseClone, WordMaze)
             ' now clone the reference types that require clones
             c = CType(MyBase.CloneBase(c), WordMaze)
+            c.MyTable = CType(MyTable.Clone, WordMazeTable)
 
             Return c
 
