@@ -76,6 +76,7 @@ Partial Public Class WordlistEditor
                 End If
             Else
                 e.Cancel = True
+                Exit Sub
             End If
         End If
 
