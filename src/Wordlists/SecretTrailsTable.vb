@@ -1192,6 +1192,7 @@ Namespace Wordlists
                     Else
                         graphics.DrawString(Text, zoomedFont, brush, drawingLayout, customStringFormat)
                     End If
+                    customStringFormat.Dispose()
                     If Me.IsFirstLetter AndAlso Me.ShowFirstLetter Then
                         ' Inset by one unit on each side at the zoomed scale so the circle sits
                         ' inside the cell's grid lines.

@@ -1230,6 +1230,7 @@ Namespace Wordlists
                     stringFormat.LineAlignment = StringAlignment.Center
 
                     graphics.DrawString(Me.Text, drawFont, brush, rect, stringFormat)
+                    stringFormat.Dispose()
                     ' The start circle is drawn whether or not drawKey is set, inset 1 unit on
                     ' each side.
                     If Me.IsFirstLetter Then
