@@ -46,15 +46,15 @@ Public Class UndoRedo
     End Sub
 
     ''' <summary>
-    ''' On an empty undo stack the current state is still pushed to redo and Nothing is returned,
-    ''' with CurrentDocData left unchanged.
+    ''' On an empty undo stack Nothing is returned, and both stacks and CurrentDocData are left
+    ''' unchanged.
     ''' </summary>
     Public Function UndoPull() As DocData.DocumentData
-        'Push the current doc data to the redo stack
-        RedoStack.Add(CurrentDocData)
-
         'It is possible that if another object is undone to the list, then the list no longer has this one. This could occur when using auto formulation.
         If UndoStack.Count = 0 Then Return Nothing
+
+        'Push the current doc data to the redo stack
+        RedoStack.Add(CurrentDocData)
 
         Dim previousData As DocData.DocumentData = UndoStack(UndoStack.Count - 1)
         CurrentDocData = previousData

@@ -60,11 +60,10 @@ Public Class UndoRedoList
     ''' CurrentList then stays unchanged.
     ''' </summary>
     Public Function UndoPull() As ArrayList
-        RedoStack.Add(CType(Me.CurrentList.Clone(), ArrayList))
-
         If UndoStack.Count = 0 Then
             Return Nothing
         End If
+        RedoStack.Add(CType(Me.CurrentList.Clone(), ArrayList))
         Dim undoList As ArrayList = UndoStack.Item(UndoStack.Count - 1)
         ' The stored state and the returned list are separate copies, so the caller can modify the
         ' result freely.

@@ -58,11 +58,11 @@ Public Class UndoRedoText
     ''' Returns Nothing when there is no undo state, and CurrentText then stays unchanged.
     ''' </summary>
     Public Function UndoPull() As String
-        RedoStack.Add(Me.CurrentText)
-
         If UndoStack.Count = 0 Then
             Return Nothing
         End If
+
+        RedoStack.Add(Me.CurrentText)
 
         Dim undoText As String = UndoStack.Item(UndoStack.Count - 1)
         CurrentText = undoText

@@ -43,12 +43,12 @@ Namespace Sentences
             RemoveStackBottom()
         End Sub
         Public Function UndoPull() As MyCollections.TCollection(Of Sentence)
-            ' The current snapshot moves to redo even when there is nothing to undo. In that case
-            ' Nothing is returned and the current snapshot stays as it was.
-            RedoStack.Add(CurrentData)
+            ' With nothing to undo, Nothing is returned and both stacks and the current snapshot
+            ' stay as they were.
             If UndoStack.Count = 0 Then
                 Return Nothing
             End If
+            RedoStack.Add(CurrentData)
             Dim value As ZallaLor.VocabularyWF5.MyCollections.TCollection(Of Sentence) = DirectCast(UndoStack.Item(UndoStack.Count - 1), ZallaLor.VocabularyWF5.MyCollections.TCollection(Of Sentence))
             _currentData = value
             ' Callers get a clone, so their edits can't alter the stored snapshot.
