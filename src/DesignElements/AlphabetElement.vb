@@ -40,7 +40,7 @@ Public Class AlphabetElement
             If _myFont IsNot Nothing Then
                 ' Gives text such as "Arial, 12, Bold". CStr uses the current culture, so a size
                 ' of 10.5 may appear as "10,5".
-                EditMyFont = String.Format("{0}, {1}, {2}", _myFont.Name, CStr(_myFont.Size), _myFont.Style)
+                EditMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, _myFont.Size, _myFont.Style)
             Else
                 EditMyFont = String.Empty
             End If

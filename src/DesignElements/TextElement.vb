@@ -86,7 +86,7 @@ Namespace DesignElements
                 ' row. Setting it to Nothing clears that text.
                 _myFont = value
                 If _myFont IsNot Nothing Then
-                    EditMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, CStr(_myFont.Size), _myFont.Style)
+                    EditMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, _myFont.Size, _myFont.Style)
                 Else
                     EditMyFont = String.Empty
                 End If

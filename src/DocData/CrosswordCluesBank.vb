@@ -56,7 +56,7 @@ Namespace DocData
             Set(ByVal value As Font)
                 _myFont = value
                 If _myFont IsNot Nothing Then
-                    _editMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, CStr(_myFont.Size), _myFont.Style)
+                    _editMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, _myFont.Size, _myFont.Style)
                 Else
                     _editMyFont = String.Empty
                 End If
@@ -143,7 +143,7 @@ Namespace DocData
             Set(ByVal value As Font)
                 _myFont = value
                 If _myFont IsNot Nothing Then
-                    _editMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, CStr(_myFont.Size), _myFont.Style)
+                    _editMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, _myFont.Size, _myFont.Style)
                 Else
                     _editMyFont = String.Empty
                 End If

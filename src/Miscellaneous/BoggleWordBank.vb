@@ -54,7 +54,7 @@ Namespace Miscellaneous
             Set(ByVal value As Font)
                 _myFont = value
                 If _myFont IsNot Nothing Then
-                    EditMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, CStr(_myFont.Size), _myFont.Style)
+                    EditMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, _myFont.Size, _myFont.Style)
                 Else
                     EditMyFont = String.Empty
                 End If

@@ -221,7 +221,7 @@ Namespace Wordlists
                     ' Builds "Name, Size, Style"; for example, Arial 9 Regular gives "Arial, 9,
                     ' Regular".
                     EditNumberingFont = String.Format(CultureInfo.InvariantCulture, "{0}, {1}, {2}", _numberingFont.Name,
-                                                      CStr(_numberingFont.Size), _numberingFont.Style)
+                                                      _numberingFont.Size, _numberingFont.Style)
                 Else
                     ' A Nothing font shows as an empty entry rather than failing.
                     EditNumberingFont = String.Empty

@@ -93,7 +93,7 @@ Namespace Wordlists
         ' empty string.
         If _cluesFont IsNot Nothing Then
           EditCluesFont = String.Format(System.Globalization.CultureInfo.InvariantCulture, _
-                         "{0}, {1}, {2}", _cluesFont.Name, CStr(_cluesFont.Size), _cluesFont.Style)
+                         "{0}, {1}, {2}", _cluesFont.Name, _cluesFont.Size, _cluesFont.Style)
         Else
           EditCluesFont = String.Empty
         End If

@@ -130,7 +130,7 @@ Namespace Wordlists
                     EditCluesFont = String.Format(CultureInfo.InvariantCulture, _
                                                    "{0}, {1}, {2}", _
                                                    _cluesFont.Name, _
-                                                   CStr(_cluesFont.Size), _
+                                                   _cluesFont.Size, _
                                                    _cluesFont.Style)
                 Else
                     EditCluesFont = String.Empty

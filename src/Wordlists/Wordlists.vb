@@ -95,7 +95,7 @@ Namespace Wordlists
                 ' must be rebuilt whenever the font changes. Example: "Arial, 12, Bold". Setting
                 ' EditCluesFont does not change CluesFont.
                 If _cluesFont IsNot Nothing Then
-                    EditCluesFont = String.Format(CultureInfo.InvariantCulture, "{0}, {1}, {2}", _cluesFont.Name, CStr(_cluesFont.Size), _cluesFont.Style)
+                    EditCluesFont = String.Format(CultureInfo.InvariantCulture, "{0}, {1}, {2}", _cluesFont.Name, _cluesFont.Size, _cluesFont.Style)
                 Else
                     EditCluesFont = String.Empty
                 End If
