@@ -696,7 +696,8 @@ Public Class FormPictureEditor
 
     ''' <summary>
     ''' A file-drop list takes precedence, and only its first file is used. For a metafile, a bitmap
-    ''' on the clipboard is preferred over rendering. The name is set even when nothing was pasted.
+    ''' on the clipboard is taken only when the metafile can't be rendered. The name is set even when
+    ''' nothing was pasted.
     ''' </summary>
     Private Sub PasteImage()
         Try
@@ -720,11 +721,9 @@ Public Class FormPictureEditor
                 If iData.GetDataPresent(DataFormats.EnhancedMetafile) Then
 
 
-                    If Clipboard.ContainsImage Then
+                    tempImage = GetMetaFileImage()
+                    If tempImage Is Nothing AndAlso Clipboard.ContainsImage Then
                         tempImage = System.Windows.Forms.Clipboard.GetImage()
-
-                    Else
-                        tempImage = GetMetaFileImage()
                     End If
 
                 Else
@@ -780,9 +779,9 @@ Public Class FormPictureEditor
                 h = NativeMethods.GetClipboardData(14)
                 NativeMethods.CloseClipboard()
                 Try
-                    ' True makes the Metafile own the handle, so disposing it also deletes the
-                    ' handle.
-                    clipboardMetafile = New Imaging.Metafile(h, True)
+                    ' With False the handle stays with the clipboard, so disposing the Metafile
+                    ' does not delete it.
+                    clipboardMetafile = New Imaging.Metafile(h, False)
                 Catch argEx As ArgumentException
                     Utilities.ShowInfoMessage(Me, "Cannot convert the current clipboard data to an image.")
                     Return Nothing
@@ -805,6 +804,7 @@ Public Class FormPictureEditor
                 g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                 g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                 g.DrawImage(clipboardMetafile, destImageSize, sourceImageSize, GraphicsUnit.Pixel)
+                g.Dispose()
 
                 ' Only the resolution metadata changes; the pixel count stays the same.
                 clipboardBitmap.SetResolution(1200, 1200)
@@ -813,8 +813,11 @@ Public Class FormPictureEditor
                 ' For example, a cropped 1200 x 600 bitmap becomes 200 x 100.
                 img = ImageUtilities.ScaleImage(croppedImage, croppedImage.Size.Width \ 6, croppedImage.Size.Height \ 6, False)
 
+            Else
+                NativeMethods.CloseClipboard()
             End If
         End If
+        If img Is Nothing Then Return Nothing
 
         Dim returnImage As Image
 
