@@ -577,14 +577,14 @@ Namespace Wordlists
         End Sub
 
         ''' <summary>
-        ''' MemberwiseClone shares reference fields. Only the two tables are replaced with clones
-        ''' here; m_myFrameworks, m_activeWords and MyWordBankItems are not reassigned by this
-        ''' method.
+        ''' MemberwiseClone shares reference fields. The two tables and MyWordBankItems are replaced
+        ''' with clones here; m_myFrameworks and m_activeWords are not reassigned by this method.
         ''' </summary>
         Public Overrides Function Clone() As Object
             Dim tmp As Framework = CType(MemberwiseClone(), Framework)
             tmp.MyTable = CType(MyTable.Clone, FrameworkTable)
             tmp.MyWordBankTable = CType(MyWordBankTable.Clone, FrameworkWordBankTable)
+            tmp._myWordBankItems = CType(MyWordBankItems.Clone, TCollection(Of FrameworkItem))
             tmp = CType(CloneBase(tmp), Framework)
             Return tmp
         End Function
