@@ -33,4 +33,23 @@ Public Class DocumentTests
         Assert.Equal(0, TestDocument.DifferenceCount(sheet, TestDocument.DrawPage(reopened, 0, False)))
     End Sub
 
+    ''' <summary>
+    ''' An element named after a class of the program that is no element, or that can't be made,
+    ''' is left out when the file is opened.
+    ''' </summary>
+    <Fact>
+    Public Sub OpenLeavesOutAnElementThatCantBeMade()
+        Dim doc As UDocument = TestDocument.NewDocument()
+        TestDocument.AddActivity(doc, "Wordlists.Matching")
+        Dim path As String = TestDocument.SaveAndReopen(doc).FilePath
+        Dim text As String = IO.File.ReadAllText(path)
+        For Each className As String In {"DocData.WordBank", "Utilities", "DocData.Element"}
+            IO.File.WriteAllText(path, text.Replace("Wordlists.Matching>", className & ">"))
+            Dim reopened As New UDocument
+            reopened.FormSetup()
+            Assert.True(reopened.Open(path, False), className)
+            Assert.Empty(TestDocument.Elements(reopened))
+        Next
+    End Sub
+
 End Class

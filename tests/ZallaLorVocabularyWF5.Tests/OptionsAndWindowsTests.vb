@@ -122,10 +122,28 @@ Public Class OptionsAndWindowsTests
 
     ''' <summary>
     ''' The error report shown for an unhandled error names the method that failed: a stack
-    ''' without Windows paths (as Mono writes it) is kept whole.
+    ''' without Windows paths (as Mono writes it) is kept whole, at each level of inner errors.
     ''' </summary>
     <Fact>
     Public Sub ErrorReportKeepsTheFrameThatFailed()
+        Dim report As String = ReportOf(AddressOf FailHere)
+        Assert.NotNull(report)
+        Assert.Contains("DESCRIPTION: The list ran out.", report)
+        Assert.Matches("STACK: +at [^\r\n]*FailHere", report)
+
+        report = ReportOf(Sub()
+                              Try
+                                  FailAround()
+                              Catch ex As ArgumentException
+                                  Throw New InvalidOperationException("The sheet was not made.", ex)
+                              End Try
+                          End Sub)
+        Assert.Matches("INNER EXCEPTION 1:[^\r\n]*\r\n[^\r\n]*\r\n[^\r\n]*\r\nINNER EXCEPTION STACK: +at [^\r\n]*FailAround", report)
+        Assert.Matches("INNER EXCEPTION 2:[^\r\n]*\r\n[^\r\n]*\r\n[^\r\n]*\r\nINNER EXCEPTION STACK: +at [^\r\n]*FailHere", report)
+    End Sub
+
+    ''' <summary>The report that the error window shows for the error that fail throws.</summary>
+    Private Shared Function ReportOf(ByVal fail As Action) As String
         Dim report As String = Nothing
         Using closer As New System.Windows.Forms.Timer
             closer.Interval = 100
@@ -142,19 +160,26 @@ Public Class OptionsAndWindowsTests
                                     End Sub
             closer.Start()
             Try
-                FailHere()
+                fail()
             Catch ex As InvalidOperationException
                 Exceptions.Handle(ex)
             End Try
         End Using
-        Assert.NotNull(report)
-        Assert.Contains("DESCRIPTION: The list ran out.", report)
-        Assert.Matches("STACK: +at [^\r\n]*FailHere", report)
-    End Sub
+        Return report
+    End Function
 
     <MethodImpl(MethodImplOptions.NoInlining)>
     Private Shared Sub FailHere()
         Throw New InvalidOperationException("The list ran out.")
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Private Shared Sub FailAround()
+        Try
+            FailHere()
+        Catch ex As InvalidOperationException
+            Throw New ArgumentException("No list.", ex)
+        End Try
     End Sub
 
 End Class

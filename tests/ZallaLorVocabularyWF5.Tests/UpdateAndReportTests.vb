@@ -39,6 +39,10 @@ Public Class UpdateAndReportTests
             Assert.Equal("You have the latest version.", older.LabelUpdateAvailable.Text)
             Assert.False(older.ButtonGetUpdate.Visible)
         End Using
+        ' a reply that is no version, such as an error page, is reported, not thrown
+        Using broken As FormUpdate = CheckForUpdates("<html>Not found</html>")
+            Assert.Equal("Unable to retrieve version information.", broken.LabelLatestVersion.Text)
+        End Using
     End Sub
 
     <Fact>

@@ -139,6 +139,42 @@ Public Class WordlistActivityTests
         End If
     End Sub
 
+    ''' <summary>
+    ''' A pasted copy writes the same data after the original is generated again: the lists and
+    ''' tables that a generation fills in place are the copy's own.
+    ''' </summary>
+    <Theory>
+    <InlineData("Wordlists.Crossword")>
+    <InlineData("Wordlists.Framework")>
+    <InlineData("Wordlists.WordMaze")>
+    Public Sub PastedCopyKeepsItsDataWhenTheOriginalIsGeneratedAgain(ByVal className As String)
+        Dim doc As UDocument = TestDocument.NewDocument()
+        Dim original As WordlistActivity = QuietActivity(className)
+        doc.AddElement(original)
+        doc.PasteObject(doc.CopyActiveObject(), PastePositionEnumeration.PasteAfter)
+        Dim copy As Element = TestDocument.Elements(doc)(1)
+        Dim written As String = TableXml(Function(writer) copy.WriteElement(writer)).OuterXml
+        original.ExerciseSetGenerate()
+        Assert.Equal(written, TableXml(Function(writer) copy.WriteElement(writer)).OuterXml)
+    End Sub
+
+    ''' <summary>
+    ''' A Framework whose only word is too long for its word bank lays out and draws.
+    ''' </summary>
+    <Fact>
+    Public Sub FrameworkWithAWordTooLongForTheBankLaysOut()
+        Dim doc As UDocument = TestDocument.NewDocument()
+        Dim framework As Framework = DirectCast(QuietActivity("Wordlists.Framework"), Framework)
+        Dim word As New WordItem
+        word.Word = "pneumonoultramicroscopicsilicovolcanoconiosis"
+        word.IsActive = True
+        framework.WordPool = New TCollection(Of WordItem) From {word}
+        framework.NumberOfQuestions = 1
+        doc.AddElement(framework)
+        Assert.Equal(0, framework.MyWordBankItems.Count)
+        Assert.True(TestDocument.InkCount(TestDocument.DrawPage(doc, 0, False)) > 0)
+    End Sub
+
 #End Region
 
 #Region " Placement rules "
