@@ -182,6 +182,38 @@ Public Class SentenceTextMiscTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' A pasted cryptogram that is generated again leaves the original's code as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub PastedCryptogramGeneratedAgainLeavesTheOriginalsCode()
+        Dim doc As UDocument = TestDocument.NewDocument()
+        Dim original As Cryptogram = DirectCast(TestDocument.AddActivity(doc, "TextActivities.Cryptogram"), Cryptogram)
+        doc.PasteObject(doc.CopyActiveObject(), Enumerations.PastePositionEnumeration.PasteAfter)
+        Dim pasted As Cryptogram = DirectCast(doc.DocumentData.SelectedObject, Cryptogram)
+        Do
+            pasted.ExerciseSetGenerate()
+        Loop While pasted.DecoderScript = original.DecoderScript
+        doc.RefreshAllElementsAndBuild()
+        Dim key As Bitmap = TestDocument.DrawPage(doc, 0, True)
+        Assert.Equal(0, TestDocument.DifferenceCount(key, TestDocument.DrawPage(TestDocument.SaveAndReopen(doc), 0, True)))
+    End Sub
+
+    ''' <summary>
+    ''' After a colour change, Spelling Quest keeps the words it picked when the page is laid out
+    ''' again, so the sheet stays as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub SpellingQuestKeepsItsWordsAcrossLayoutsAfterAColourChange()
+        Dim doc As UDocument = TestDocument.NewDocument()
+        Dim quest As SpellingQuest = DirectCast(TestDocument.AddActivity(doc, "TextActivities.SpellingQuest"), SpellingQuest)
+        quest.Appearance.MyColor = Color.Blue
+        doc.RefreshActiveElementAndBuild()
+        Dim sheet As Bitmap = TestDocument.DrawPage(doc, 0, False)
+        doc.RefreshNoElementsAndBuild()
+        Assert.Equal(0, TestDocument.DifferenceCount(sheet, TestDocument.DrawPage(doc, 0, False)))
+    End Sub
+
     Private Shared Function SortedLetters(ByVal letters As IEnumerable(Of Char)) As List(Of Char)
         Dim sorted As New List(Of Char)(letters)
         sorted.Sort()
