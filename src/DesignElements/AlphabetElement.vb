@@ -40,7 +40,7 @@ Public Class AlphabetElement
             If _myFont IsNot Nothing Then
                 ' Gives text such as "Arial, 12, Bold". CStr uses the current culture, so a size
                 ' of 10.5 may appear as "10,5".
-                EditMyFont = String.Format("{0}, {1}, {2}", _myFont.Name, CStr(_myFont.Size), _myFont.Style)
+                EditMyFont = String.Format(Globalization.CultureInfo.InvariantCulture, "{0}, {1}, {2}", _myFont.Name, _myFont.Size, _myFont.Style)
             Else
                 EditMyFont = String.Empty
             End If
@@ -272,12 +272,14 @@ Public Class AlphabetElement
 
     ''' <summary>
     ''' MemberwiseClone shares reference members. Border and Padding are replaced with copies so the
-    ''' clone can be edited separately, while MyAlphabet and MyFont remain shared with the original.
+    ''' clone can be edited separately, and MyAlphabet is a new table that is built at layout. MyFont
+    ''' remains shared with the original.
     ''' </summary>
     Public Overrides Function Clone() As Object
         Dim element As AlphabetElement = CType(MemberwiseClone(), AlphabetElement)
         element.Border = CType(Me.Border.Clone(), ZallaLor.VocabularyWF5.Properties.Common.BorderProperties)
         element.Padding = CType(Me.Padding.Clone(), ZallaLor.VocabularyWF5.Properties.Common.PaddingProperties)
+        element.MyAlphabet = New AlphabetTable()
         Return element
     End Function
 
