@@ -41,7 +41,7 @@ Partial Public Class FormOptions
     ''' controls are being filled.
     ''' </summary>
     Private m_blockClickEvents As Boolean = True
-    Private Sub FPreferences_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'General Preferences
         ComboBoxBackupInterval.Items.Add("No Reminder")
         ComboBoxBackupInterval.Items.Add("5 Minutes")

@@ -123,15 +123,15 @@ Partial Public Class UDocument
         DockContainerItem1.Width = FormWorkspace.AppSettings.BarOptionsWidth + 6
     End Sub
 
-    Private Sub Bar1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BarOptions.GotFocus
+    Private Sub BarOptions_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BarOptions.GotFocus
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 
-    Private Sub Bar1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles BarOptions.MouseDown
+    Private Sub BarOptions_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles BarOptions.MouseDown
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 
-    Private Sub Bar1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles BarOptions.Resize
+    Private Sub BarOptions_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles BarOptions.Resize
         ' Width is saved only outside loading, so resizes while loading do not overwrite the
         ' setting.
         If (Not m_isLoading) Then

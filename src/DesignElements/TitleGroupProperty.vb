@@ -339,41 +339,41 @@ Namespace DesignElements
                 Throw New System.ArgumentNullException("propGrid")
             End If
 
-            Dim vbVenum As PropertyEnumerator = Nothing
+            Dim subCategory As PropertyEnumerator = Nothing
             Dim mainEnum As PropertyEnumerator = Nothing
 
             ' Every row below goes into this subcategory, and the categoryEnum passed in decides
             ' where the subcategory appears.
-            vbVenum = propGrid.AppendSubCategory(categoryEnum, 1, "Fields")
+            subCategory = propGrid.AppendSubCategory(categoryEnum, 1, "Fields")
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 1, "Top Left", Me, "Field1", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 1, "Top Left", Me, "Field1", "")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the text for the top left field. Use the <d> tag or <D> tag to add an auto date. Example: <d> = 06/06/2013  <D> = June 6, 2013"
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 1, "Top Right", Me, "Field2", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 1, "Top Right", Me, "Field2", "")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the text for the top left field. Use the <d> tag or <D> tag to add an auto date. Example: <d> = 06/06/2013  <D> = June 6, 2013"
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 1, "Bottom Left", Me, "Field3", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 1, "Bottom Left", Me, "Field3", "")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the text for the top left field. Use the <d> tag or <D> tag to add an auto date. Example: <d> = 06/06/2013  <D> = June 6, 2013"
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 1, "Bottom Right", Me, "Field4", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 1, "Bottom Right", Me, "Field4", "")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the text for the top left field. Use the <d> tag or <D> tag to add an auto date. Example: <d> = 06/06/2013  <D> = June 6, 2013"
 
             ' The row is bound to the EditMyFont text, not to MyFont. Its edit button shows the
             ' font text, while the Font object itself is set through MyFont.
-            mainEnum = propGrid.AppendProperty(vbVenum, 13, "Font", Me, "EditMyFont", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 13, "Font", Me, "EditMyFont", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "The font used to display the fields. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 1, "Color", Me, "FieldsColor", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 1, "Color", Me, "FieldsColor", "")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Specify the color used to display the fields. Press the ellipsis button to display the color selection dialog."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 5, "Bottom Padding", Me, "BottomPadding", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 5, "Bottom Padding", Me, "BottomPadding", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the padding below the fields in 100ths of an inch (25 = 1/4 inch, 40 = 1 cm). Valid range: 0 to 100."
@@ -498,34 +498,34 @@ Namespace DesignElements
                 Throw New System.ArgumentNullException("propGrid")
             End If
 
-            Dim vbVenum As PropertyEnumerator = Nothing
+            Dim subCategory As PropertyEnumerator = Nothing
             Dim mainEnum As PropertyEnumerator = Nothing
             ' The rows appear in the grid in the order they are appended here.
-            vbVenum = propGrid.AppendSubCategory(categoryEnum, 1, "Title")
-            mainEnum = propGrid.AppendProperty(vbVenum, 1, "Title Text", Me, "MyText", "")
+            subCategory = propGrid.AppendSubCategory(categoryEnum, 1, "Title")
+            mainEnum = propGrid.AppendProperty(subCategory, 1, "Title Text", Me, "MyText", "")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the text for the title field."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 14, "Font", Me, "EditMyFont", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 14, "Font", Me, "EditMyFont", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "The font used to display the title. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 1, "Color", Me, "TitleColor", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 1, "Color", Me, "TitleColor", "")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Specify the color used to display the title. Press the ellipsis button to display the color selection dialog."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 1, "Text Alignment", Me, "TextAlignment", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 1, "Text Alignment", Me, "TextAlignment", "")
             mainEnum.Property.Value.ForeColor = Color.MidnightBlue
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Determine the alignment for the text."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 5, "Top Padding", Me, "TopPadding", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 5, "Top Padding", Me, "TopPadding", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the padding above the title in 100ths of an inch (25 = 1/4 inch, 40 = 1 cm). Valid range: 0 to 100."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 5, "Bottom Padding", Me, "BottomPadding", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 5, "Bottom Padding", Me, "BottomPadding", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the padding below the title in 100ths of an inch (25 = 1/4 inch, 40 = 1 cm). Valid range: 0 to 100."
@@ -603,24 +603,24 @@ Namespace DesignElements
                 Throw New System.ArgumentNullException("propGrid")
             End If
 
-            Dim vbVenum As PropertyEnumerator = Nothing
+            Dim subCategory As PropertyEnumerator = Nothing
 
             Dim mainEnum As PropertyEnumerator = Nothing
 
             ' The rows appear in the grid in the order they are appended here.
-            vbVenum = propGrid.AppendSubCategory(categoryEnum, 1, "Lines")
+            subCategory = propGrid.AppendSubCategory(categoryEnum, 1, "Lines")
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 2, "Visible", Me, "LineVisible", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 2, "Visible", Me, "LineVisible", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
             mainEnum.Property.Value.Look = New PropertyCheckboxLook
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Determine whether lines are visible under the fields and title."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 1, "Color", Me, "LineColor", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 1, "Color", Me, "LineColor", "")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Specify the color used to display the lines. Press the ellipsis button to display the color selection dialog."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 4, "Width", Me, "LineWidth", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 4, "Width", Me, "LineWidth", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the width of the lines."
@@ -727,25 +727,25 @@ Namespace DesignElements
                 Throw New System.ArgumentNullException("propGrid")
             End If
 
-            Dim vbVenum As PropertyEnumerator = Nothing
+            Dim subCategory As PropertyEnumerator = Nothing
 
             Dim mainEnum As PropertyEnumerator = Nothing
 
             ' The rows appear in the grid in the order they are appended here.
-            vbVenum = propGrid.AppendSubCategory(categoryEnum, 1, "Picture")
+            subCategory = propGrid.AppendSubCategory(categoryEnum, 1, "Picture")
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 2, "Visible", Me, "PictureVisible", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 2, "Visible", Me, "PictureVisible", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
             mainEnum.Property.Value.Look = New PropertyCheckboxLook
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Determine whether the picture is displayed in the title groupo."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 18, "Picture", Me, "MyPicture", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 18, "Picture", Me, "MyPicture", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "To select or modify a picture, click the ellipsis button to display the Picture Editor."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 3, "Alignment", Me, "PictureAlign", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 3, "Alignment", Me, "PictureAlign", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
             mainEnum.Property.Value.Look = New PropertyRadioButtonLook
             ' There is one radio button per displayed value. With the two values from
@@ -755,7 +755,7 @@ Namespace DesignElements
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
 
             'Frame height property
-            mainEnum = propGrid.AppendProperty(vbVenum, 5, "Size Adjustment", Me, "FrameHeight", "")
+            mainEnum = propGrid.AppendProperty(subCategory, 5, "Size Adjustment", Me, "FrameHeight", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Adjusts the height of the picture in 100ths of an inch (25 = 1/4 inch, 40 = 1 cm). The picture width is automatically adjusted to maintain the image's aspect ratio. This setting is only an adjustment and does not change the actual size of the image. Valid range is 10 to 800."

@@ -29,10 +29,10 @@ Namespace Miscellaneous
             If propGrid Is Nothing Then Throw New ArgumentNullException("propGrid")
             Dim catParent As PropertyEnumerator = GetInitialProperties(propGrid)
 
-            Dim foo As PropertyEnumerator = propGrid.AppendProperty(catParent, 4, "Number of Patterns", Me, "NumberOfQuestions", "")
-            foo.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            foo.Property.Tag = PropertyTagEnumeration.ActivityGenerate
-            foo.Property.Comment = "Set the number of letter patterns in the activity. Range 1 to 100."
+            Dim propEnum As PropertyEnumerator = propGrid.AppendProperty(catParent, 4, "Number of Patterns", Me, "NumberOfQuestions", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
+            propEnum.Property.Tag = PropertyTagEnumeration.ActivityGenerate
+            propEnum.Property.Comment = "Set the number of letter patterns in the activity. Range 1 to 100."
 
             GetFinalProperties(propGrid)
         End Sub

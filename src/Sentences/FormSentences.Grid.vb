@@ -244,7 +244,7 @@ Namespace Sentences
 
 #End Region
 
-#Region " Retrieve Conversation Pool Collection "
+#Region " Retrieve Sentence Pool Collection "
 
         Private Sub GridToSentencePoolCollection()
             DataGridView1.Update()

@@ -260,16 +260,16 @@ Namespace Sentences
         Public Overrides Function Clone() As Object
             ' MemberwiseClone shares references, so each collection and the value set are cloned
             ' to keep later layout changes from reaching the original.
-            Dim clon As StrippedSentencesExercise = DirectCast(MyBase.MemberwiseClone, StrippedSentencesExercise)
+            Dim copy As StrippedSentencesExercise = DirectCast(MyBase.MemberwiseClone, StrippedSentencesExercise)
 
-            'clon work area
-            clon.m_valueSet = DirectCast(m_valueSet.Clone, StrippedSentencesValueSet)
-            clon.m_labels = DirectCast(m_labels.Clone, XLabelCollection)
-            clon.m_answerTextLines = DirectCast(m_answerTextLines.Clone, XLabelCollection)
-            clon.m_lines = DirectCast(m_lines.Clone, XLineCollection)
-            clon.ExerciseNumber = DirectCast(Me.ExerciseNumber.Clone, XLabel)
+            'copy work area
+            copy.m_valueSet = DirectCast(m_valueSet.Clone, StrippedSentencesValueSet)
+            copy.m_labels = DirectCast(m_labels.Clone, XLabelCollection)
+            copy.m_answerTextLines = DirectCast(m_answerTextLines.Clone, XLabelCollection)
+            copy.m_lines = DirectCast(m_lines.Clone, XLineCollection)
+            copy.ExerciseNumber = DirectCast(Me.ExerciseNumber.Clone, XLabel)
 
-            Return clon
+            Return copy
         End Function
 
         Friend Overrides Sub Draw(ByVal graphics As System.Drawing.Graphics, ByVal offsetLeft As Integer, ByVal offsetTop As Integer, ByVal zoom As Single, ByVal myStringFormat As System.Drawing.StringFormat, ByVal drawKey As Boolean)
@@ -323,8 +323,8 @@ Namespace Sentences
 
         Public Function Clone() As Object Implements System.ICloneable.Clone
             ' A shallow copy is enough because both properties are immutable strings.
-            Dim clon As StrippedSentencesValueSet = DirectCast(Me.MemberwiseClone, StrippedSentencesValueSet)
-            Return clon
+            Dim copy As StrippedSentencesValueSet = DirectCast(Me.MemberwiseClone, StrippedSentencesValueSet)
+            Return copy
         End Function
     End Class
 

@@ -65,15 +65,15 @@ Public Class RichTextSentence
     End Sub
 
     Public Sub RefreshColors(ByVal color As System.Drawing.Color, ByVal keyColor As System.Drawing.Color)
-        For Each chrtxtntry As RichTextCharacter In Me.Characters
-            chrtxtntry.Color = color
-            chrtxtntry.KeyColor = keyColor
+        For Each character As RichTextCharacter In Me.Characters
+            character.Color = color
+            character.KeyColor = keyColor
         Next
     End Sub
 
     Public Sub MakeAllKey()
-        For Each chrtxtntry As RichTextCharacter In Me.Characters
-            chrtxtntry.KeyCharacter = True
+        For Each character As RichTextCharacter In Me.Characters
+            character.KeyCharacter = True
         Next
     End Sub
 

@@ -226,63 +226,63 @@ Namespace Wordlists
                                  ByVal categoryEnum As VisualHint.SmartPropertyGrid.PropertyEnumerator)
             ' Only propGrid is checked here. categoryEnum is passed straight to AppendSubCategory.
             If propGrid Is Nothing Then Throw New ArgumentNullException("propGrid")
-            Dim e1 As VisualHint.SmartPropertyGrid.PropertyEnumerator = Nothing
-            Dim e2 As VisualHint.SmartPropertyGrid.PropertyEnumerator = Nothing
-            e1 = propGrid.AppendSubCategory(categoryEnum, 1, "Decoder")
+            Dim decoderEnum As VisualHint.SmartPropertyGrid.PropertyEnumerator = Nothing
+            Dim propEnum As VisualHint.SmartPropertyGrid.PropertyEnumerator = Nothing
+            decoderEnum = propGrid.AppendSubCategory(categoryEnum, 1, "Decoder")
 
 
-            e2 = propGrid.AppendProperty(e1, 2, "Visible", Me, "Visible", "")
-            e2.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            e2.Property.Value.Look = New VisualHint.SmartPropertyGrid.PropertyCheckboxLook
-            e2.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
-            e2.Property.Comment = "Determine whether the decoder is displayed at the top of the activity."
+            propEnum = propGrid.AppendProperty(decoderEnum, 2, "Visible", Me, "Visible", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New VisualHint.SmartPropertyGrid.PropertyCheckboxLook
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
+            propEnum.Property.Comment = "Determine whether the decoder is displayed at the top of the activity."
 
 
-            e2 = propGrid.AppendProperty(e1, 1, "Decoder Type", Me, "DecoderType", "")
-            e2.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
-            e2.Property.Comment = "Specify the type of decoder."
+            propEnum = propGrid.AppendProperty(decoderEnum, 1, "Decoder Type", Me, "DecoderType", "")
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
+            propEnum.Property.Comment = "Specify the type of decoder."
 
 
             ' This binds to the text form of the font, not to DecoderFont itself. The two stay
             ' matched only through the DecoderFont setter.
-            e2 = propGrid.AppendProperty(e1, 16, "Decoder Font", Me, "EditDecoderFont", "")
-            e2.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
-            e2.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
-            e2.Property.Comment = _
+            propEnum = propGrid.AppendProperty(decoderEnum, 16, "Decoder Font", Me, "EditDecoderFont", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
+            propEnum.Property.Comment = _
                 "The font used to display the decoder letters. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."
 
-            e2 = propGrid.AppendProperty(e1, 1, "Decoder Color", Me, "DecoderColor", "")
-            e2.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
-            e2.Property.Comment = _
+            propEnum = propGrid.AppendProperty(decoderEnum, 1, "Decoder Color", Me, "DecoderColor", "")
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
+            propEnum.Property.Comment = _
                 "The color used to display the decoder letters. Press the ellipsis button to display the color selection dialog."
 
-            e2 = propGrid.AppendProperty(e1, 3, "Decoder Case", Me, "DecoderCase", "")
-            e2.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
-            e2.Property.Value.Look = New VisualHint.SmartPropertyGrid.PropertyRadioButtonLook
+            propEnum = propGrid.AppendProperty(decoderEnum, 3, "Decoder Case", Me, "DecoderCase", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
+            propEnum.Property.Value.Look = New VisualHint.SmartPropertyGrid.PropertyRadioButtonLook
             ' Sets one row per displayed value so each radio button has its own line. The two
             ' values in PropertyValueDisplayedAs give a height of 2.
-            e2.Property.HeightMultiplier = e2.Property.Value.GetDisplayedValues().Length
-            e2.Property.Comment = "Specify the case the decoder key (bottom row) is displayed in."
-            e2.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
+            propEnum.Property.HeightMultiplier = propEnum.Property.Value.GetDisplayedValues().Length
+            propEnum.Property.Comment = "Specify the case the decoder key (bottom row) is displayed in."
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
 
 
-            e2 = propGrid.AppendProperty(e1, 1, "Decoder Hints", Me, "DecodingHints", "")
-            e2.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityUpdate
-            e2.Property.Comment = "Specify how many decoder solution hints to show."
+            propEnum = propGrid.AppendProperty(decoderEnum, 1, "Decoder Hints", Me, "DecodingHints", "")
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityUpdate
+            propEnum.Property.Comment = "Specify how many decoder solution hints to show."
 
-            e2 = propGrid.AppendProperty(e1, 3, "Solution Case", Me, "SolutionCase", "")
-            e2.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
-            e2.Property.Value.Look = New VisualHint.SmartPropertyGrid.PropertyRadioButtonLook
+            propEnum = propGrid.AppendProperty(decoderEnum, 3, "Solution Case", Me, "SolutionCase", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
+            propEnum.Property.Value.Look = New VisualHint.SmartPropertyGrid.PropertyRadioButtonLook
             ' Set the same way as Decoder Case: two displayed values give two rows.
-            e2.Property.HeightMultiplier = e2.Property.Value.GetDisplayedValues().Length
-            e2.Property.Comment = "Specify the case the decoder solution (top row) is displayed in."
-            e2.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
+            propEnum.Property.HeightMultiplier = propEnum.Property.Value.GetDisplayedValues().Length
+            propEnum.Property.Comment = "Specify the case the decoder solution (top row) is displayed in."
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
 
 
-            e2 = propGrid.AppendProperty(e1, 5, "Bottom Padding", Me, "BottomPadding", "")
-            e2.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            e2.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
-            e2.Property.Comment = _
+            propEnum = propGrid.AppendProperty(decoderEnum, 5, "Bottom Padding", Me, "BottomPadding", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
+            propEnum.Property.Comment = _
                 "Set the padding between the decoder and the text in hundredths of an inch. Valid values: 0 to 100."
 
         End Sub

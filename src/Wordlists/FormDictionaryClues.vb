@@ -197,14 +197,14 @@ Public Class FormDictionaryClues
         Dim m As Integer
         Dim j As Integer
         Dim n As Integer
-        Dim Bel As Integer
+        Dim foundIndex As Integer
         Dim found As Boolean
 
         ' This is a binary search, so m_Dictionary must be sorted ascending by column 0 under the
         ' same string comparison that "<" uses here.
         n = UBound(m_Dictionary)
         j = 0
-        Bel = -1 ' Assume item not found
+        foundIndex = -1 ' Assume item not found
         Do
             If item = m_Dictionary(j)(0) Then found = True
             If j = n Then found = True
@@ -223,9 +223,9 @@ Public Class FormDictionaryClues
             End If
         Loop Until found = True
         If found Then
-            If item = m_Dictionary(j)(0) Then Bel = j
+            If item = m_Dictionary(j)(0) Then foundIndex = j
         End If
-        FindItem = Bel
+        FindItem = foundIndex
 
     End Function
 

@@ -48,33 +48,33 @@ Namespace Wordlists
         Friend Overrides Sub GetProperties(ByVal propGrid As PropertyGrid)
             If propGrid Is Nothing Then Throw New ArgumentNullException("propGrid")
 
-            Dim catParent, foo As PropertyEnumerator
+            Dim catParent, propEnum As PropertyEnumerator
             catParent = GetInitialProperties(propGrid)
 
-            foo = propGrid.AppendProperty(catParent, 4, "Number of Words", Me, "NumberOfQuestions", "")
-            foo.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            foo.Property.Tag = PropertyTagEnumeration.ActivityGenerate
-            foo.Property.Comment = "Set the number of questions in the activity. Range 1 to 100."
+            propEnum = propGrid.AppendProperty(catParent, 4, "Number of Words", Me, "NumberOfQuestions", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
+            propEnum.Property.Tag = PropertyTagEnumeration.ActivityGenerate
+            propEnum.Property.Comment = "Set the number of questions in the activity. Range 1 to 100."
 
-            foo = propGrid.AppendProperty(catParent, 2, "Show Duplicate Warnings", Me, "ShowDuplicateWarning", "")
-            foo.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            foo.Property.Value.Look = New PropertyCheckboxLook
-            foo.Property.Tag = PropertyTagEnumeration.DocumentRefresh
-            foo.Property.Comment = "Determine whether a duplicate warning will be shown when there are duplicate items."
+            propEnum = propGrid.AppendProperty(catParent, 2, "Show Duplicate Warnings", Me, "ShowDuplicateWarning", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New PropertyCheckboxLook
+            propEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
+            propEnum.Property.Comment = "Determine whether a duplicate warning will be shown when there are duplicate items."
 
-            foo = propGrid.AppendProperty(catParent, 2, "Randomized", Me, "Randomized", "")
-            foo.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            foo.Property.Value.Look = New PropertyCheckboxLook
-            foo.Property.Tag = PropertyTagEnumeration.ActivityGenerate
-            foo.Property.Comment = "Determine whether the words in the activity are randomized or in the original order."
+            propEnum = propGrid.AppendProperty(catParent, 2, "Randomized", Me, "Randomized", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New PropertyCheckboxLook
+            propEnum.Property.Tag = PropertyTagEnumeration.ActivityGenerate
+            propEnum.Property.Comment = "Determine whether the words in the activity are randomized or in the original order."
 
-            foo = propGrid.AppendProperty(catParent, 3, "Text Case", Me, "TextCase", "")
-            foo.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
-            foo.Property.Value.Look = New PropertyRadioButtonLook
-            foo.Property.HeightMultiplier = foo.Property.Value.GetDisplayedValues.Length
-            foo.Property.Comment = "Specify the case the activity text is displayed in."
+            propEnum = propGrid.AppendProperty(catParent, 3, "Text Case", Me, "TextCase", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
+            propEnum.Property.Value.Look = New PropertyRadioButtonLook
+            propEnum.Property.HeightMultiplier = propEnum.Property.Value.GetDisplayedValues.Length
+            propEnum.Property.Comment = "Specify the case the activity text is displayed in."
             ' RefreshStructure reapplies the case to the existing value sets.
-            foo.Property.Tag = PropertyTagEnumeration.ActivityUpdate
+            propEnum.Property.Tag = PropertyTagEnumeration.ActivityUpdate
 
             ' The Filter row of this sub-category has the id of the word bank filter button, which
             ' EditBadWordsWordBank answers.

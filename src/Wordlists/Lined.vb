@@ -73,49 +73,49 @@ Namespace Wordlists
         Friend Overrides Sub GetProperties(propGrid As PropertyGrid)
             If propGrid Is Nothing Then Throw New ArgumentNullException("propGrid")
 
-            Dim property1 As PropertyEnumerator = Nothing, Property2 As PropertyEnumerator = Nothing
+            Dim catParent As PropertyEnumerator = Nothing, propEnum As PropertyEnumerator = Nothing
 
             'Get the inital properties
-            property1 = GetInitialProperties(propGrid)
+            catParent = GetInitialProperties(propGrid)
 
-            Property2 = propGrid.AppendProperty(property1, 4, "Number of Words", Me, "NumberOfQuestions")
-            Property2.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            Property2.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
-            Property2.Property.Comment = "Set the number of questions in the activity. Range 1 to 100."
+            propEnum = propGrid.AppendProperty(catParent, 4, "Number of Words", Me, "NumberOfQuestions")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
+            propEnum.Property.Comment = "Set the number of questions in the activity. Range 1 to 100."
 
-            Property2 = propGrid.AppendProperty(Property1, 2, "Show Duplicate Warnings", Me, "ShowDuplicateWarning")
-            Property2.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            Property2.Property.Value.Look = New PropertyCheckboxLook()
-            Property2.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
-            Property2.Property.Comment = "Determine whether a duplicate warning will be shown when there are duplicate items."
+            propEnum = propGrid.AppendProperty(catParent, 2, "Show Duplicate Warnings", Me, "ShowDuplicateWarning")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New PropertyCheckboxLook()
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            propEnum.Property.Comment = "Determine whether a duplicate warning will be shown when there are duplicate items."
 
-            Property2 = propGrid.AppendProperty(Property1, 2, "Randomized", Me, "Randomized")
-            Property2.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            Property2.Property.Value.Look = New PropertyCheckboxLook()
-            Property2.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
-            Property2.Property.Comment = "Determine whether the words in the activity are randomized or in the original order."
+            propEnum = propGrid.AppendProperty(catParent, 2, "Randomized", Me, "Randomized")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New PropertyCheckboxLook()
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
+            propEnum.Property.Comment = "Determine whether the words in the activity are randomized or in the original order."
 
             'Add the text case option values
-            Property2 = propGrid.AppendProperty(Property1, 3, "Text Case", Me, "TextCase")
-            Property2.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
-            Property2.Property.Value.Look = New PropertyRadioButtonLook()
-            Property2.Property.HeightMultiplier = Property2.Property.Value.GetDisplayedValues().Length
-            Property2.Property.Comment = "Specify the case the activity text is displayed in."
+            propEnum = propGrid.AppendProperty(catParent, 3, "Text Case", Me, "TextCase")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
+            propEnum.Property.Value.Look = New PropertyRadioButtonLook()
+            propEnum.Property.HeightMultiplier = propEnum.Property.Value.GetDisplayedValues().Length
+            propEnum.Property.Comment = "Specify the case the activity text is displayed in."
             ' Tagged activityupdate because RefreshStructure reapplies the case to the existing
             ' value sets without choosing new words.
-            Property2.Property.Tag = Enumerations.PropertyTagEnumeration.activityupdate
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activityupdate
 
-            Property2 = propGrid.AppendProperty(Property1, 2, "Remove Punctuation", Me, "RemovePunctuation")
-            Property2.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            Property2.Property.Value.Look = New PropertyCheckboxLook()
-            Property2.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
-            Property2.Property.Comment = "Determine whether any punctuation in the words is removed."
+            propEnum = propGrid.AppendProperty(catParent, 2, "Remove Punctuation", Me, "RemovePunctuation")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New PropertyCheckboxLook()
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
+            propEnum.Property.Comment = "Determine whether any punctuation in the words is removed."
 
-            Property2 = propGrid.AppendProperty(Property1, 2, "Show Words", Me, "ShowWords")
-            Property2.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            Property2.Property.Value.Look = New PropertyCheckboxLook()
-            Property2.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
-            Property2.Property.Comment = "Determine whether the words are visible."
+            propEnum = propGrid.AppendProperty(catParent, 2, "Show Words", Me, "ShowWords")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New PropertyCheckboxLook()
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
+            propEnum.Property.Comment = "Determine whether the words are visible."
 
             GetFinalProperties(propGrid)
         End Sub

@@ -100,44 +100,44 @@ Namespace Wordlists
         Friend Overrides Sub GetProperties(ByVal propGrid As PropertyGrid)
             If propGrid Is Nothing Then Throw New ArgumentNullException("propGrid")
 
-            Dim foo, catParent, subCatParent As PropertyEnumerator
-            foo = GetInitialProperties(propGrid)
+            Dim propEnum, catParent, subCatParent As PropertyEnumerator
+            propEnum = GetInitialProperties(propGrid)
 
             'Settings
-            catParent = foo
+            catParent = propEnum
 
             ' The string "NumberOfQuestions" binds the grid row to the property by name, so it
             ' must match the property name exactly. The 1 to 100 range in the comment is not
             ' enforced here.
-            foo = propGrid.AppendProperty(catParent, 4, "Number of Words", Me, "NumberOfQuestions", "")
-            foo.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            foo.Property.Tag = PropertyTagEnumeration.ActivityGenerate
-            foo.Property.Comment = "Set the number of questions in the activity. Range 1 to 100."
+            propEnum = propGrid.AppendProperty(catParent, 4, "Number of Words", Me, "NumberOfQuestions", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
+            propEnum.Property.Tag = PropertyTagEnumeration.ActivityGenerate
+            propEnum.Property.Comment = "Set the number of questions in the activity. Range 1 to 100."
 
-            foo = propGrid.AppendProperty(catParent, 2, "Show Duplicate Warnings", Me, "ShowDuplicateWarning", "")
-            foo.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            foo.Property.Value.Look = New PropertyCheckboxLook
-            foo.Property.Tag = PropertyTagEnumeration.DocumentRefresh
-            foo.Property.Comment = "Determine whether a duplicate warning will be shown when there are duplicate items."
+            propEnum = propGrid.AppendProperty(catParent, 2, "Show Duplicate Warnings", Me, "ShowDuplicateWarning", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New PropertyCheckboxLook
+            propEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
+            propEnum.Property.Comment = "Determine whether a duplicate warning will be shown when there are duplicate items."
 
-            foo = propGrid.AppendProperty(catParent, 2, "Randomized", Me, "Randomized", "")
-            foo.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            foo.Property.Value.Look = New PropertyCheckboxLook
-            foo.Property.Tag = PropertyTagEnumeration.ActivityGenerate
-            foo.Property.Comment = "Determine whether the words in the activity are randomized or in the original order."
+            propEnum = propGrid.AppendProperty(catParent, 2, "Randomized", Me, "Randomized", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New PropertyCheckboxLook
+            propEnum.Property.Tag = PropertyTagEnumeration.ActivityGenerate
+            propEnum.Property.Comment = "Determine whether the words in the activity are randomized or in the original order."
 
             'Letters
-            foo = propGrid.AppendSubCategory(catParent, 1, "Letters")
+            propEnum = propGrid.AppendSubCategory(catParent, 1, "Letters")
 
-            subCatParent = propGrid.AppendProperty(foo, 1, "Letters", Me, "Letters", "")
+            subCatParent = propGrid.AppendProperty(propEnum, 1, "Letters", Me, "Letters", "")
             subCatParent.Property.Tag = PropertyTagEnumeration.ActivityGenerate
             subCatParent.Property.Comment = "Specify which letters to hide."
 
-            subCatParent = propGrid.AppendProperty(foo, 1, "Custom", Me, "Custom", "")
+            subCatParent = propGrid.AppendProperty(propEnum, 1, "Custom", Me, "Custom", "")
             subCatParent.Property.Tag = PropertyTagEnumeration.ActivityGenerate
             subCatParent.Property.Comment = "Determine the letters and letter combinations to hide when Custom is selected in the Missing Letters list. Separate the letters and letter combinations with commas."
 
-            subCatParent = propGrid.AppendProperty(foo, 3, "Replacement", Me, "Replacement", "")
+            subCatParent = propGrid.AppendProperty(propEnum, 3, "Replacement", Me, "Replacement", "")
             subCatParent.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
             subCatParent.Property.Value.Look = New PropertyRadioButtonLook
             ' The height is set to the number of displayed values, so each radio button gets its
@@ -146,13 +146,13 @@ Namespace Wordlists
             subCatParent.Property.Comment = "Specify the character marker to use in place of missing letters."
             subCatParent.Property.Tag = PropertyTagEnumeration.ActivityGenerate
 
-            subCatParent = propGrid.AppendProperty(foo, 2, "Differentiated Replacement", Me, "Differentiation", "")
+            subCatParent = propGrid.AppendProperty(propEnum, 2, "Differentiated Replacement", Me, "Differentiation", "")
             subCatParent.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
             subCatParent.Property.Value.Look = New PropertyCheckboxLook
             subCatParent.Property.Tag = PropertyTagEnumeration.ActivityGenerate
             subCatParent.Property.Comment = "Determine whether a replacement marker is used for each missing letter in a group of consecutive missing letters or a single marker is used for the entire group."
 
-            subCatParent = propGrid.AppendProperty(foo, 3, "Text Case", Me, "TextCase", "")
+            subCatParent = propGrid.AppendProperty(propEnum, 3, "Text Case", Me, "TextCase", "")
             subCatParent.Property.Feel = propGrid.GetRegisteredFeel("radiobutton")
             subCatParent.Property.Value.Look = New PropertyRadioButtonLook
             subCatParent.Property.HeightMultiplier = subCatParent.Property.Value.GetDisplayedValues.Length
@@ -161,11 +161,11 @@ Namespace Wordlists
             ' reapplies it to the existing value sets without regenerating the words.
             subCatParent.Property.Tag = PropertyTagEnumeration.ActivityUpdate
 
-            foo = propGrid.AppendProperty(catParent, 2, "Concatenate", Me, "Concatenate", "")
-            foo.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
-            foo.Property.Value.Look = New PropertyCheckboxLook
-            foo.Property.Tag = PropertyTagEnumeration.ActivityGenerate
-            foo.Property.Comment = "Determine whether compound, hyphenated, and punctuated words or phrases are concatenated."
+            propEnum = propGrid.AppendProperty(catParent, 2, "Concatenate", Me, "Concatenate", "")
+            propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
+            propEnum.Property.Value.Look = New PropertyCheckboxLook
+            propEnum.Property.Tag = PropertyTagEnumeration.ActivityGenerate
+            propEnum.Property.Comment = "Determine whether compound, hyphenated, and punctuated words or phrases are concatenated."
 
             'Don't call base class because this class adds properties (above) to base class properties
 

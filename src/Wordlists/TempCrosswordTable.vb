@@ -586,7 +586,7 @@ WordsPlaced:
         MyCrossword) As Boolean
         Dim characterIndex As Integer
         Dim letterCount As Integer
-        Dim Scolumn As Integer
+        Dim startColumn As Integer
         Dim row As Integer
         Dim cellIndex As Integer
 
@@ -599,25 +599,25 @@ WordsPlaced:
         ' With 9 rows, CInt(4.5) rounds to even and gives row 4. With 22 columns and 5 letters the
         ' start column is 11 - 2 - 1 = 8, so the word fills columns 8 to 12.
         row = CInt(Rows.Count / 2)
-        Scolumn = CInt(Columns.Count / 2) - CInt(letterCount / 2) - 1
+        startColumn = CInt(Columns.Count / 2) - CInt(letterCount / 2) - 1
 
         If row < 0 Then
             row = 0
         End If
-        If Scolumn < 0 Then
-            Scolumn = 0
+        If startColumn < 0 Then
+            startColumn = 0
         End If
 
         '  Place the word in the grid, too
         For characterIndex = 0 To letterCount - 1
             If row < Rows.Count Then
-                If Scolumn + characterIndex < Rows(row).Cells.Count Then
+                If startColumn + characterIndex < Rows(row).Cells.Count Then
                     ' Save work coordinates for this character.
                     myNewCrossword.Characters(characterIndex).Row = row
                     myNewCrossword.Characters(characterIndex).Column = _
-                        Scolumn + characterIndex
+                        startColumn + characterIndex
                     ' Place character at desired coordinates. 
-                    cellIndex = Rows(row).Cells(Scolumn + _
+                    cellIndex = Rows(row).Cells(startColumn + _
                         characterIndex).BaseIndex
                     If characterIndex = 0 Then
                         ' Resets the shared counter. The first word gets number 0 and is also item

@@ -373,7 +373,7 @@ Partial Public Class WordlistEditor
             Dim currentTextBox As TextBox = CType(DataGridView1.EditingControl, TextBox)
             Thesaurus1.TextBoxBase = currentTextBox
 
-            Dim tweenNode As Object()
+            Dim caretWord As Object()
 
             'add thesaurus menu
             m_synonyms = New ToolStripMenuItem("Synonyms")
@@ -394,10 +394,10 @@ Partial Public Class WordlistEditor
             m_synonyms.DropDownItems.Add(New ToolStripSeparator)
             m_thesaurus = New ToolStripMenuItem("&Thesaurus...", Nothing, AddressOf ContextMenuThesaurusClick)
             m_thesaurus.Image = My.Resources.Thesaurus16
-            Try : tweenNode = Thesaurus1.GetWord(currentTextBox.SelectionStart, currentTextBox.Text)
+            Try : caretWord = Thesaurus1.GetWord(currentTextBox.SelectionStart, currentTextBox.Text)
                 ' An empty first element means there is no word at the caret, so the Thesaurus
                 ' item is shown disabled.
-                If tweenNode(0).ToString = String.Empty Then
+                If caretWord(0).ToString = String.Empty Then
                     m_thesaurus.Enabled = False
                 End If
             Catch ex As ArgumentOutOfRangeException
