@@ -427,7 +427,7 @@ Module ImageUtilities
             Dim cropRect As New Rectangle(cropX, 0, cropWidth, sourceBitmap.Height)
 
             'clones the rectangle specified above into a smaller image
-            croppedBitmap = CType(sourceBitmap.Clone(cropRect, sourceBitmap.PixelFormat), Bitmap)
+            croppedBitmap = sourceBitmap.Clone(cropRect, sourceBitmap.PixelFormat)
 
             clonedImage = CopyImage(croppedBitmap)
 

@@ -94,7 +94,7 @@ Public Class MyPropertyGridCollection
         ' error shown.
         Me.ValueNotValidBehaviorMode = VisualHint.SmartPropertyGrid.PropertyGrid.ValueNotValidBehaviorModes.IgnoreAndRestore
         ' Tooltips show both the value and the description.
-        Me.ToolTipMode = CType((VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes.Value Or VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes.Description), VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes)
+        Me.ToolTipMode = VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes.Value Or VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes.Description
 
         Me.BorderStyle = Windows.Forms.BorderStyle.None
 

@@ -199,7 +199,7 @@ Public Class PrintGrid
                                     e.Graphics.DrawRectangle(System.Drawing.Pens.Black, New Rectangle(myArray(count), CellTop, myWidthArray(count), CellHeight))
                                     ' Header cells take the height of the first row on the
                                     ' page, not a height of their own.
-                                    e.Graphics.DrawString(myColumn.HeaderText, myColumn.InheritedStyle.Font, ForeColorBrush, New RectangleF(CType(myArray(count), Integer), CType(CellTop, Integer), CType(myWidthArray(count), Integer), CellHeight), m_StringFormat)
+                                    e.Graphics.DrawString(myColumn.HeaderText, myColumn.InheritedStyle.Font, ForeColorBrush, New RectangleF(CType(myArray(count), Integer), CellTop, CType(myWidthArray(count), Integer), CellHeight), m_StringFormat)
                                     count += 1
                                 Catch ex As NullReferenceException
                                 End Try
@@ -244,7 +244,7 @@ Public Class PrintGrid
 
                                     'This method prints the datagrid by using a 
                                     'Rectangle drawStringFormat with max widths. 
-                                    e.Graphics.DrawString(strValue, cell.InheritedStyle.Font, ForeColorBrush, New RectangleF(CType(myArray(count), Integer), CType(CellTop, Integer), CType(myWidthArray(count), Integer), CellHeight), m_StringFormat)
+                                    e.Graphics.DrawString(strValue, cell.InheritedStyle.Font, ForeColorBrush, New RectangleF(CType(myArray(count), Integer), CellTop, CType(myWidthArray(count), Integer), CellHeight), m_StringFormat)
                                     'Draw Cell rectangles
                                     e.Graphics.DrawRectangle(System.Drawing.Pens.Black, New Rectangle(CType(myArray(count), Integer), CellTop, CType(myWidthArray(count), Integer), CellHeight))
                                     count += 1

@@ -205,18 +205,18 @@ Partial Public Class UDocument
                 If Save() Then
                     ' The tab tooltip and text change only when the save succeeded, since the path
                     ' and title may have changed.
-                    CType(FormWorkspace.TabControlDocuments.SelectedTab, TabItem).Tooltip = FilePath
+                    FormWorkspace.TabControlDocuments.SelectedTab.Tooltip = FilePath
                     FormWorkspace.TabControlDocuments.SelectedTab.Text = Title
                 End If
             Case "SaveAsToolStripMenuItem"
                 ContextMenuStripDisplay.Hide()
                 If SaveAs() Then
-                    CType(FormWorkspace.TabControlDocuments.SelectedTab, TabItem).Tooltip = FilePath
+                    FormWorkspace.TabControlDocuments.SelectedTab.Tooltip = FilePath
                     FormWorkspace.TabControlDocuments.SelectedTab.Text = Title
                 End If
             Case "SaveAsTemplateToolStripMenuItem"
                 If SaveAsTemplate() Then
-                    CType(FormWorkspace.TabControlDocuments.SelectedTab, TabItem).Tooltip = FilePath
+                    FormWorkspace.TabControlDocuments.SelectedTab.Tooltip = FilePath
                     FormWorkspace.TabControlDocuments.SelectedTab.Text = Title
                 End If
             Case "PrintToolStripMenuItem"

@@ -468,16 +468,16 @@ Namespace Components
                     ' Example: a 12-point font at zoom 1.5 becomes 18 points. This constructor
                     ' uses points, so Font is expected to be in points. Only this scaled copy is
                     ' disposed below; Me.Font is left alone.
-                    scaledFont = New Font(Me.Font.Name, CSng(Me.Font.Size * zoom), Me.Font.Style)
+                    scaledFont = New Font(Me.Font.Name, Me.Font.Size * zoom, Me.Font.Style)
 
                     Dim csRectangle As System.Drawing.RectangleF
 
-                    Dim zoomedWidth As Single = CSng(Me.Width * zoom)
-                    Dim zoomedHeight As Single = CSng(Me.Height * zoom)
+                    Dim zoomedWidth As Single = Me.Width * zoom
+                    Dim zoomedHeight As Single = Me.Height * zoom
                     ' Left and Top are in drawing units, while the offsets are already in zoomed
                     ' units. Example: Left 100, zoom 2 and offsetLeft 50 give 150.
-                    Dim zoomedLeft As Single = CSng(Me.Left * zoom - offsetLeft)
-                    Dim zoomedTop As Single = CSng(Me.Top * zoom - offsetTop)
+                    Dim zoomedLeft As Single = Me.Left * zoom - offsetLeft
+                    Dim zoomedTop As Single = Me.Top * zoom - offsetTop
 
                     csRectangle = New System.Drawing.RectangleF(zoomedLeft, zoomedTop, zoomedWidth, zoomedHeight)
 
@@ -566,10 +566,10 @@ Namespace Components
 
             Dim csRectangle As RectangleF
 
-            Dim zoomedLeft As Single = CSng(Me.Left * zoom - offsetLeft)
-            Dim zoomedTop As Single = CSng(Me.Top * zoom - offsetTop)
-            Dim zoomedWidth As Single = CSng(Me.Width * zoom)
-            Dim zoomedHeight As Single = CSng(Me.Height * zoom)
+            Dim zoomedLeft As Single = Me.Left * zoom - offsetLeft
+            Dim zoomedTop As Single = Me.Top * zoom - offsetTop
+            Dim zoomedWidth As Single = Me.Width * zoom
+            Dim zoomedHeight As Single = Me.Height * zoom
 
             csRectangle = New RectangleF(zoomedLeft, zoomedTop, zoomedWidth, zoomedHeight)
 
@@ -604,25 +604,25 @@ Namespace Components
                     myBrush = New SolidBrush(Me.Color)
                     myPen = New Pen(Me.Color)
                     ' scaledFont resizes fonts based on the zoom factor
-                    scaledFont = New Font(Me.Font.Name, CSng(Me.Font.Size * zoom), Me.Font.Style)
+                    scaledFont = New Font(Me.Font.Name, Me.Font.Size * zoom, Me.Font.Style)
 
-                    Dim zoomedLeft As Single = CSng(Me.Left * zoom - offsetLeft)
-                    Dim zoomedTop As Single = CSng(Me.Top * zoom - offsetTop)
-                    Dim zoomedWidth As Single = CSng(Me.Width * zoom)
-                    Dim zoomedHeight As Single = CSng(Me.Width * zoom)
+                    Dim zoomedLeft As Single = Me.Left * zoom - offsetLeft
+                    Dim zoomedTop As Single = Me.Top * zoom - offsetTop
+                    Dim zoomedWidth As Single = Me.Width * zoom
+                    Dim zoomedHeight As Single = Me.Width * zoom
 
                     csRectangle = New RectangleF(zoomedLeft, zoomedTop, zoomedWidth, zoomedHeight)
                     graphics.DrawEllipse(myPen, csRectangle)
 
                     ' top
-                    zoomedLeft = CSng(Me.Left * zoom - offsetLeft)
+                    zoomedLeft = Me.Left * zoom - offsetLeft
                     ' This centres the text box vertically in the circle. Example: Top 10, Width
                     ' 40, Height 20 gives a box from 20 to 40, whose centre 30 is the circle's
                     ' centre. "/" divides as Double, so odd sizes keep their half units until zoom
                     ' is applied.
                     zoomedTop = CSng((Me.Top + Me.Width / 2 - Me.Height / 2) * zoom - offsetTop)
-                    zoomedWidth = CSng(Me.Width * zoom)
-                    zoomedHeight = CSng(Me.Height * zoom)
+                    zoomedWidth = Me.Width * zoom
+                    zoomedHeight = Me.Height * zoom
 
                     csRectangle = New RectangleF(zoomedLeft, zoomedTop, zoomedWidth, zoomedHeight)
                     labelFormat = CType(myStringFormat.Clone(), StringFormat)

@@ -200,7 +200,7 @@ Public Class XLine
             Dim dashStyle2Pattern() As Single = New Single() {1, 2, 1, 2}
             Try
                 ' The pen width scales with zoom as well: Width 2 at zoom 1.5 gives a 3 pixel pen.
-                Dim w As Single = CType(Width * zoom, Single)
+                Dim w As Single = Width * zoom
                 ' CInt rounds halves to the nearest even number, so 12.5 becomes 12 and 13.5
                 ' becomes 14.
                 Dim topX As Integer = CInt(X1 * zoom - offsetLeft)

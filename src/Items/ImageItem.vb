@@ -50,7 +50,7 @@ Namespace Items
             If image Is Nothing Then
                 Picture.Image = My.Resources.Resources.BadImage
             Else
-                Picture.Image = CType(image, Image)
+                Picture.Image = image
             End If
             Select Case sizeMode
                 Case PictureSizeModeEnumeration.Normal

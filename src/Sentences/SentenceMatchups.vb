@@ -613,12 +613,12 @@ Namespace Sentences
             Dim textLeft As Integer = left + MyBase.ExerciseNumberingAreaWidth
 
             Me.m_labels("answer").Left = textLeft
-            Me.m_labels("beginning").Left = CInt(Me.m_labels("answer").Left + Me.m_answerWidth + Me.m_answerSpacing)
+            Me.m_labels("beginning").Left = Me.m_labels("answer").Left + Me.m_answerWidth + Me.m_answerSpacing
             ' The left-to-right order is answer box, beginning, gap, match letter, ending. With
             ' the widths above it adds up to 20 + 5 + 147 + 16 + 20 + 5 + 147 = 360, the inner
             ' width.
-            Me.m_labels("match").Left = CInt(Me.m_labels("beginning").Left + Me.m_labels("beginning").Width + Me.m_columnSpacing)
-            Me.m_labels("ending").Left = CInt(Me.m_labels("match").Left + Me.m_answerWidth + Me.m_answerSpacing)
+            Me.m_labels("match").Left = Me.m_labels("beginning").Left + Me.m_labels("beginning").Width + Me.m_columnSpacing
+            Me.m_labels("ending").Left = Me.m_labels("match").Left + Me.m_answerWidth + Me.m_answerSpacing
 
             ' The answer line spans only the answer box, so students write the letter above it.
             Me.m_line.X1 = Me.m_labels("answer").Left
@@ -637,8 +637,8 @@ Namespace Sentences
 
             ' One pixel above the bottom of the answer label, so the line stays within the row
             ' height.
-            Me.m_line.Y1 = CInt(top + Me.m_labels("answer").Height - 1)
-            Me.m_line.Y2 = CInt(top + Me.m_labels("answer").Height - 1)
+            Me.m_line.Y1 = top + Me.m_labels("answer").Height - 1
+            Me.m_line.Y2 = top + Me.m_labels("answer").Height - 1
 
         End Sub
 

@@ -61,9 +61,7 @@ Module TextUtilities
     ''' Fixed passage used whenever no usable file is available.
     ''' </summary>
     Public Function GetDefaultRtfText() As String
-        Dim defaultRtf As String = "{\rtf1\ansi\ansicpg1252\deff0\nouicompat\deflang4105{\fonttbl{\f0\fnil\fcharset0 Arial;}}{\*\generator Riched20 6.2.9200}\viewkind4\uc1\pard\sa200\sl276\slmult1\fs24\lang9 She had been watching him ever since he had passed her and she had her eyes on him now. Matthew was not looking at her and would not have seen what she was really like if he had been, but an ordinary observer would have seen this: A child of about eleven, garbed in a very short, very tight, very ugly dress of yellowish-gray wincey. She wore a faded brown sailor hat and beneath the hat, extending down her back, were two braids of very thick, decidedly red hair. Her face was small, white and thin, also much freckled; her mouth was large and so were her eyes, which looked green in some lights and moods and gray in others.\par}"
-
-        Return defaultRtf
+        Return "{\rtf1\ansi\ansicpg1252\deff0\nouicompat\deflang4105{\fonttbl{\f0\fnil\fcharset0 Arial;}}{\*\generator Riched20 6.2.9200}\viewkind4\uc1\pard\sa200\sl276\slmult1\fs24\lang9 She had been watching him ever since he had passed her and she had her eyes on him now. Matthew was not looking at her and would not have seen what she was really like if he had been, but an ordinary observer would have seen this: A child of about eleven, garbed in a very short, very tight, very ugly dress of yellowish-gray wincey. She wore a faded brown sailor hat and beneath the hat, extending down her back, were two braids of very thick, decidedly red hair. Her face was small, white and thin, also much freckled; her mouth was large and so were her eyes, which looked green in some lights and moods and gray in others.\par}"
     End Function
 
     Public Function MissingLettersFromEnumeration(missingLetters As Enumerations.MissingLettersEnumeration) As Int32

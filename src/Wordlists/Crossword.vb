@@ -560,8 +560,8 @@ Namespace Wordlists
                 WordBank.AddToDisplayElement(tmpDisplayElement)
                 ' Padding and the top and bottom border lines are added once, after all parts are
                 ' stacked.
-                tmpDisplayElement.Height += CInt(Appearance.Padding.Top + Appearance.Padding.Bottom +
-                                                 ((Appearance.Border.LineWidth)*2))
+                tmpDisplayElement.Height += Appearance.Padding.Top + Appearance.Padding.Bottom +
+                                            ((Appearance.Border.LineWidth)*2)
                 column.Height += tmpDisplayElement.Height
                 column.Elements.Add(tmpDisplayElement)
             Finally

@@ -233,7 +233,7 @@ Public Class FormDictionaryClues
 
         ' TextBoxSearch is multiline, so setting e.Handled stops Enter from inserting a line break
         ' while it starts a search.
-        If e.KeyChar = CType(ChrW(13), Char) Then
+        If e.KeyChar = ChrW(13) Then
             'user hit enter to search
             If TextBoxSearch.Text.Trim <> String.Empty Then
                 GetDictionaryItem()

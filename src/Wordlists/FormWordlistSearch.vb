@@ -193,12 +193,12 @@ ByVal e As System.ComponentModel.CancelEventArgs) _
                         For lngWords As Integer = 0 To colWords.Count - 1
                             ' Create a new DataRow.
                             objRow = m_wordTable.NewRow
-                            objRow.Item(0) = CStr(colWords(lngWords).Word)
-                            objRow.Item(1) = CStr(colWords(lngWords).Level)
-                            objRow.Item(2) = CStr(colWords(lngWords).Classification)
+                            objRow.Item(0) = colWords(lngWords).Word
+                            objRow.Item(1) = colWords(lngWords).Level
+                            objRow.Item(2) = colWords(lngWords).Classification
                             ' The column positions must match the order in which the columns were
                             ' added above: Word, Level, Classification, Clue.
-                            objRow.Item(3) = CStr(colWords(lngWords).Clue1)
+                            objRow.Item(3) = colWords(lngWords).Clue1
                             ' Add these to the wordlist table.
                             m_wordTable.Rows.Add(objRow)
                         Next

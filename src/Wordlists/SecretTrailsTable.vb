@@ -910,7 +910,7 @@ Namespace Wordlists
                     Dim y1 As Single
                     Dim y2 As Single
                     ' Line width is given in unzoomed units and scaled with the drawing.
-                    Dim lineWidth As Single = CSng((m_keyLineWidth * zoom))
+                    Dim lineWidth As Single = m_keyLineWidth * zoom
                     PenKey = New Pen(m_keyColor, lineWidth)
                     ' A one-letter word has no segment to draw, so a short horizontal mark 12
                     ' units wide (6 each side of the center) is drawn through its cell instead.
@@ -920,7 +920,7 @@ Namespace Wordlists
                         y1 = (m_cells(m_keyCells(0).Index).GetCenterY * zoom - offsetTop)
                         x2 = (m_cells(m_keyCells(0).Index).GetCenterX + 6) * zoom - offsetLeft
                         y2 = (m_cells(m_keyCells(0).Index).GetCenterY * zoom - offsetTop)
-                        graphics.DrawLine(PenKey, CSng(x1), CSng(y1), CSng(x2), CSng(y2))
+                        graphics.DrawLine(PenKey, x1, y1, x2, y2)
                     Else
                         ' One segment per pair of consecutive key cells, from center to center, so
                         ' the line follows the word's letter order.
@@ -929,7 +929,7 @@ Namespace Wordlists
                             y1 = (m_cells(m_keyCells(i).Index).GetCenterY * zoom - offsetTop)
                             x2 = m_cells(m_keyCells(i + 1).Index).GetCenterX * zoom - offsetLeft
                             y2 = (m_cells(m_keyCells(i + 1).Index).GetCenterY * zoom - offsetTop)
-                            graphics.DrawLine(PenKey, CSng(x1), CSng(y1), CSng(x2), CSng(y2))
+                            graphics.DrawLine(PenKey, x1, y1, x2, y2)
                         Next
                     End If
                 Finally
@@ -953,20 +953,20 @@ Namespace Wordlists
             Dim pen As Pen = Nothing
             Try
                 Dim x1, x2, y1, y2 As Single
-                Dim myWidth As Single = CSng((m_gridLineWidth * zoom))
+                Dim myWidth As Single = m_gridLineWidth * zoom
                 pen = New Pen(m_gridLineColor, myWidth)
                 pen.EndCap = LineCap.Round
                 pen.StartCap = LineCap.Round
-                x1 = (CInt((Left + Width)) * zoom) - offsetLeft
-                x2 = (CInt((Left + Width)) * zoom) - offsetLeft
+                x1 = ((Left + Width) * zoom) - offsetLeft
+                x2 = ((Left + Width) * zoom) - offsetLeft
                 y1 = (Top * zoom) - offsetTop
-                y2 = (CInt((Top + Height)) * zoom) - offsetTop
+                y2 = ((Top + Height) * zoom) - offsetTop
                 graphics.DrawLine(pen, x1, y1, x2, y2)
 
                 x1 = (Left * zoom) - offsetLeft
-                x2 = (CInt((Left + Width)) * zoom) - offsetLeft
-                y1 = (CInt((Top + Height)) * zoom) - offsetTop
-                y2 = (CInt((Top + Height)) * zoom) - offsetTop
+                x2 = ((Left + Width) * zoom) - offsetLeft
+                y1 = ((Top + Height) * zoom) - offsetTop
+                y2 = ((Top + Height) * zoom) - offsetTop
                 graphics.DrawLine(pen, x1, y1, x2, y2)
             Finally
                 If pen IsNot Nothing Then pen.Dispose()
@@ -1015,14 +1015,14 @@ Namespace Wordlists
                 Dim pen As Pen = Nothing
                 Try
                     Dim x1, x2, y1, y2 As Single
-                    Dim myWidth As Single = CSng((GridLineWidth * zoom))
+                    Dim myWidth As Single = GridLineWidth * zoom
                     pen = New Pen(GridLineColor, myWidth)
                     pen.EndCap = LineCap.Round
                     pen.StartCap = LineCap.Round
                     x1 = (Left * zoom) - offsetLeft
                     x2 = (Left * zoom) - offsetLeft
                     y1 = (Top * zoom) - offsetTop
-                    y2 = (CInt((Top + Height)) * zoom) - offsetTop
+                    y2 = ((Top + Height) * zoom) - offsetTop
                     graphics.DrawLine(pen, x1, y1, x2, y2)
                 Finally
                     If pen IsNot Nothing Then pen.Dispose()
@@ -1067,12 +1067,12 @@ Namespace Wordlists
                 Dim pen As Pen = Nothing
                 Try
                     Dim x1, x2, y1, y2 As Single
-                    Dim myWidth As Single = CSng((GridLineWidth * zoom))
+                    Dim myWidth As Single = GridLineWidth * zoom
                     pen = New Pen(GridLineColor, myWidth)
                     pen.EndCap = LineCap.Round
                     pen.StartCap = LineCap.Round
                     x1 = (Left * zoom) - offsetLeft
-                    x2 = (CInt((Left + Width)) * zoom) - offsetLeft
+                    x2 = ((Left + Width) * zoom) - offsetLeft
                     y1 = (Top * zoom) - offsetTop
                     y2 = (Top * zoom) - offsetTop
                     graphics.DrawLine(pen, x1, y1, x2, y2)

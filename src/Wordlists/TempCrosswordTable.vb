@@ -129,7 +129,7 @@ Public Class TempCrosswordTable
         'set the starting rows to one third of the word allotment
         If (myWords.Count > 18) Then
             ' Integer division: 24 words give 8 + 1 = 9 rows, and 19 words give 6 + 1 = 7.
-            m_startingRows = CInt(myWords.Count \ 3) + 1
+            m_startingRows = myWords.Count \ 3 + 1
         Else
             m_startingRows = 6
         End If
