@@ -70,7 +70,7 @@ Public Class LineProperties
     End Function
 
     Public Function ReadProperties(ByVal myIterator As XPathNodeIterator) As Boolean
-        XmlUtilities.ReadProperties(myIterator, CType(Me, Object), "Line")
+        XmlUtilities.ReadProperties(myIterator, Me, "Line")
         ' Always reports success, whatever the read found.
         Return True
     End Function
@@ -160,7 +160,7 @@ Public Class MyDocumentProperties
     Public Sub ReadProperties(ByVal myIterator As XPathNodeIterator)
         ' With no iterator nothing is read and every current setting stays as it is.
         If Not myIterator Is Nothing Then
-            XmlUtilities.ReadProperties(myIterator, CType(Me, Object), "General")
+            XmlUtilities.ReadProperties(myIterator, Me, "General")
             Header.ReadProperties(myIterator)
             Footer.ReadProperties(myIterator)
             MyBackground.ReadProperties(myIterator)

@@ -100,7 +100,7 @@ Partial Public Class FormOptions
     Private Sub ComboBoxBackground_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxBackground.SelectedIndexChanged
         ' Selection is by index, so the cases must follow the order of the items in the combo.
         ' Index 0 clears the preview.
-        Select Case CType(ComboBoxBackground, ComboBox).SelectedIndex
+        Select Case ComboBoxBackground.SelectedIndex
             Case 0
                 PictureBoxBackgroundPreview.Image = Nothing
             Case 1 'RibbonCalligraphy1
@@ -144,7 +144,7 @@ Partial Public Class FormOptions
 
         ' As with the backgrounds, the case order must match the item order. Panel 1 gets the
         ' lighter colour and panel 2 the darker accent.
-        Select Case CType(ComboBoxTheme, ComboBox).SelectedIndex
+        Select Case ComboBoxTheme.SelectedIndex
             Case 0
                 PanelThemePreview1.Style.BackColor1.Color = Color.White
                 PanelThemePreview2.Style.BackColor1.Color = Color.FromArgb(43, 87, 154)

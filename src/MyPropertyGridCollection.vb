@@ -85,7 +85,7 @@ Public Class MyPropertyGridCollection
         Me.GridBackColor = System.Drawing.Color.White
         Me.BackColor = System.Drawing.Color.White
         ' Opaque dark grey, with alpha 255 and red, green and blue each at 60.
-        Me.GridForeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(60, Byte), Integer))
+        Me.GridForeColor = System.Drawing.Color.FromArgb(255, 60, 60, 60)
         Me.GridColor = System.Drawing.Color.WhiteSmoke
         Me.SelectedBackColor = FormWorkspace.ThemeColor
         Me.SelectedNotFocusedBackColor = System.Drawing.Color.Gainsboro

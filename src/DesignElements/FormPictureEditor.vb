@@ -911,7 +911,7 @@ Public Class FormPictureEditor
             Dim newHeight As Integer = Me.PictureBoxPreview.Image.Height - CInt(Me.PictureBoxPreview.Image.Height * 0.1)
             Dim resizeImage As Bitmap = ImageUtilities.ScaleImage(OriginalImage, newWidth, newHeight, False)
 
-            Me.PictureBoxPreview.Image = CType(resizeImage, Image)
+            Me.PictureBoxPreview.Image = resizeImage
             ModifiedImage = resizeImage
         End If
 
@@ -932,7 +932,7 @@ Public Class FormPictureEditor
             Dim newHeight As Integer = Me.PictureBoxPreview.Image.Height + CInt(Me.PictureBoxPreview.Image.Height * 0.1)
             Dim resizeImage As Bitmap = ImageUtilities.ScaleImage(OriginalImage, newWidth, newHeight, False)
 
-            Me.PictureBoxPreview.Image = CType(resizeImage, Image)
+            Me.PictureBoxPreview.Image = resizeImage
             ModifiedImage = resizeImage
         End If
 

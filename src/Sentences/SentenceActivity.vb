@@ -172,7 +172,7 @@ Namespace Sentences
         Public Overloads Shared Function CloneBase(ByVal clonedObject As SentenceActivity) As Object
             If clonedObject Is Nothing Then Return Nothing
             clonedObject._sentencePool = DirectCast(clonedObject.SentencePool.Clone, TCollection(Of Sentence))
-            Return Activity.CloneBase(DirectCast(clonedObject, Activity))
+            Return Activity.CloneBase(clonedObject)
         End Function
 
         Public Overrides Function Clone() As Object

@@ -318,7 +318,7 @@ Namespace Sentences
         End Function
 
         Public Sub ReadXml(ByVal myIterator As System.Xml.XPath.XPathNodeIterator) Implements IWriteRead.ReadXml
-            If myIterator IsNot Nothing Then XmlUtilities.ReadProperties(myIterator, CObj(Me))
+            If myIterator IsNot Nothing Then XmlUtilities.ReadProperties(myIterator, Me)
         End Sub
 
         Public Function Clone() As Object Implements System.ICloneable.Clone

@@ -290,7 +290,7 @@ Namespace TextActivities
             If clonedObject Is Nothing Then Return Nothing
             If clonedObject.TextWorksheet IsNot Nothing Then clonedObject._textWorksheet = DirectCast(clonedObject.TextWorksheet.Clone, RichText)
             If clonedObject.TextAnswerKey IsNot Nothing Then clonedObject._textAnswerKey = DirectCast(clonedObject.TextAnswerKey.Clone, RichText)
-            Return Activity.CloneBase(DirectCast(clonedObject, Activity))
+            Return Activity.CloneBase(clonedObject)
         End Function
 
         Public Overrides Function Clone() As Object

@@ -326,7 +326,7 @@ Namespace Wordlists
         Public Sub ReadXml(ByVal myIterator As XPathNodeIterator) Implements IWriteRead.ReadXml
             ' Updated 4/10/09
             If Not myIterator Is Nothing Then
-                XmlUtilities.ReadProperties(myIterator, CType(Me, Object))
+                XmlUtilities.ReadProperties(myIterator, Me)
             End If
         End Sub
 #End Region

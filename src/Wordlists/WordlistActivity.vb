@@ -464,7 +464,7 @@ Namespace Wordlists
             clonedObject._cluesBankClues = New TCollection(Of String)(New List(Of String)(clonedObject.CluesBankClues))
             clonedObject._unplacedWords = New TCollection(Of String)(New List(Of String)(clonedObject.UnplacedWords))
             clonedObject._wordPool = DirectCast(clonedObject.WordPool.Clone, TCollection(Of WordItem))
-            Return Activity.CloneBase(DirectCast(clonedObject, Activity))
+            Return Activity.CloneBase(clonedObject)
         End Function
 
         Public Overrides Function Clone() As Object

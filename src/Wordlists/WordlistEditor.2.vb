@@ -662,7 +662,7 @@ Partial Public Class WordlistEditor
                         ' Before adding the dataGridView spell 
                         ' checker in the editing control showing event. 
                         RapidSpellAsYouType1.RemoveAllTextComponents()
-                        RapidSpellAsYouType1.AddTextBoxBase(DirectCast(m_currentTextBox, TextBoxBase))
+                        RapidSpellAsYouType1.AddTextBoxBase(m_currentTextBox)
                     End If
                 End If
             End If
