@@ -52,7 +52,7 @@ Public Class BadWordCheckProperties
         '
         'FILTER
         '
-        myProp = propGrid.AppendProperty(myPropEnum, 20, "Filter", Me, "BadWordEditor", "")
+        myProp = propGrid.AppendProperty(myPropEnum, Enumerations.PropertyIdEnumeration.ButtonEditBadWords, "Filter", Me, "BadWordEditor", "")
         myProp.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
         myProp.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
         myProp.Property.Comment = "Specify the list of bad words to filter. Press the ellipsis button to open the filter."
@@ -82,7 +82,7 @@ Public Class BadWordCheckProperties
         '
         'Filter
         '
-        myProp = propGrid.AppendProperty(myPropSub, 21, "Filter", Me, "BadWordEditor", "")
+        myProp = propGrid.AppendProperty(myPropSub, Enumerations.PropertyIdEnumeration.ButtonEditBadWordsWordBank, "Filter", Me, "BadWordEditor", "")
         myProp.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
         myProp.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
         myProp.Property.Comment = "Specify the list of bad words to filter. Press the ellipsis button to open the filter."

@@ -83,7 +83,7 @@ Public Class AlphabetElement
         localEnum2.Property.Comment = "Specify the case the decoder key (bottom row) is displayed in."
         localEnum2.Property.Tag = PropertyTagEnumeration.DocumentRefresh
 
-        localEnum2 = propGrid.AppendProperty(propEnum, 7, "Font", Me, "EditMyFont", "")
+        localEnum2 = propGrid.AppendProperty(propEnum, PropertyIdEnumeration.ButtonEditFont1, "Font", Me, "EditMyFont", "")
         localEnum2.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
         localEnum2.Property.Tag = PropertyTagEnumeration.DocumentRefresh
         localEnum2.Property.Comment = "The font used to display the card items. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

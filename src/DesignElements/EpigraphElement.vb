@@ -144,7 +144,7 @@ Namespace DesignElements
             Dim prop As PropertyEnumerator = Nothing
 
             'epigraph
-            prop = propGrid.AppendProperty(wordCat, 18, "Epigraph", Me, "Text", String.Empty)
+            prop = propGrid.AppendProperty(wordCat, PropertyIdEnumeration.ButtonEditElement1, "Epigraph", Me, "Text", String.Empty)
             ' Rows bind by property name strings, so renaming Text, EditMyFont, MyColor,
             ' MyBackgroundColor or TextAlignment breaks them without a compile error.
             prop.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
@@ -153,7 +153,7 @@ Namespace DesignElements
             prop.Property.Comment = "Set the epigraph text. Maximum length is 1000 characters. Press the ellipsis button to display the epigraph selector."
 
             'font
-            prop = propGrid.AppendProperty(wordCat, 7, "Font", Me, "EditMyFont", String.Empty)
+            prop = propGrid.AppendProperty(wordCat, PropertyIdEnumeration.ButtonEditFont1, "Font", Me, "EditMyFont", String.Empty)
             prop.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             prop.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             prop.Property.Comment = "The font used to display the epigraph. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

@@ -132,7 +132,7 @@ Namespace DesignElements
             Dim propEnum As PropertyEnumerator = Nothing
 
             'GENERAL
-            propEnum = propGrid.AppendProperty(root, 18, "Picture", Me, "MyPicture", "")
+            propEnum = propGrid.AppendProperty(root, PropertyIdEnumeration.ButtonEditElement1, "Picture", Me, "MyPicture", "")
             ' The editbutton feel puts the ellipsis button on the row that the row comment refers
             ' to.
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")

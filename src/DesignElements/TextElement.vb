@@ -187,7 +187,7 @@ Namespace DesignElements
             Dim mySubEnumerator As PropertyEnumerator = Nothing
             Dim myEnumerator As PropertyEnumerator = Nothing
             '--- Into Category
-            mySubEnumerator = propGrid.AppendProperty(rootEnumerator, 18, "Text", Me, "TextEditor", String.Empty)
+            mySubEnumerator = propGrid.AppendProperty(rootEnumerator, PropertyIdEnumeration.ButtonEditElement1, "Text", Me, "TextEditor", String.Empty)
             mySubEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             mySubEnumerator.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mySubEnumerator.Property.ImageIndex = 1
@@ -200,7 +200,7 @@ Namespace DesignElements
             mySubEnumerator.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mySubEnumerator.Property.Comment = "The color used to display the background. Press the ellipsis button to display the color selection dialog."
             mySubEnumerator = propGrid.AppendSubCategory(rootEnumerator, 1, "Font")
-            myEnumerator = propGrid.AppendProperty(mySubEnumerator, 7, "Font", Me, "EditMyFont", String.Empty)
+            myEnumerator = propGrid.AppendProperty(mySubEnumerator, PropertyIdEnumeration.ButtonEditFont1, "Font", Me, "EditMyFont", String.Empty)
             myEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             myEnumerator.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             myEnumerator.Property.Comment = "The font used to display the title. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

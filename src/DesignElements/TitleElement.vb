@@ -116,7 +116,7 @@ Namespace DesignElements
             myEnumerator.Property.Look = New PropertyMultilineEditLook
             myEnumerator.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             myEnumerator.Property.Comment = "Set the text for the title. Maximum length is 1000 characters."
-            myEnumerator = propGrid.AppendProperty(rootEnumerator, 7, "Font", Me, "EditMyFont", String.Empty)
+            myEnumerator = propGrid.AppendProperty(rootEnumerator, PropertyIdEnumeration.ButtonEditFont1, "Font", Me, "EditMyFont", String.Empty)
             myEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             myEnumerator.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             myEnumerator.Property.Comment = "The font used to display the card items. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

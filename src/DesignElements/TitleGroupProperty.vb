@@ -364,7 +364,7 @@ Namespace DesignElements
 
             ' The row is bound to the EditMyFont text, not to MyFont. Its edit button shows the
             ' font text, while the Font object itself is set through MyFont.
-            mainEnum = propGrid.AppendProperty(vbVenum, 13, "Font", Me, "EditMyFont", "")
+            mainEnum = propGrid.AppendProperty(vbVenum, PropertyIdEnumeration.ButtonEditFieldsFont, "Font", Me, "EditMyFont", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "The font used to display the fields. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."
@@ -506,7 +506,7 @@ Namespace DesignElements
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Set the text for the title field."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 14, "Font", Me, "EditMyFont", "")
+            mainEnum = propGrid.AppendProperty(vbVenum, PropertyIdEnumeration.ButtonEditTitleFont, "Font", Me, "EditMyFont", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "The font used to display the title. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."
@@ -740,7 +740,7 @@ Namespace DesignElements
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "Determine whether the picture is displayed in the title groupo."
 
-            mainEnum = propGrid.AppendProperty(vbVenum, 18, "Picture", Me, "MyPicture", "")
+            mainEnum = propGrid.AppendProperty(vbVenum, PropertyIdEnumeration.ButtonEditElement1, "Picture", Me, "MyPicture", "")
             mainEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             mainEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             mainEnum.Property.Comment = "To select or modify a picture, click the ellipsis button to display the Picture Editor."

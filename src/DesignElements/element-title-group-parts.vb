@@ -191,13 +191,13 @@ Namespace DesignElements
             prop.Property.Comment = "Determine whether the epigraph is displayed in the title group."
 
             'Epigraph
-            prop = propGrid.AppendProperty(topLevelCat, 19, "Epigraph", Me, "MyText", String.Empty)
+            prop = propGrid.AppendProperty(topLevelCat, PropertyIdEnumeration.ButtonEditElement2, "Epigraph", Me, "MyText", String.Empty)
             prop.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             prop.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             prop.Property.ImageIndex = 0
             prop.Property.Comment = "Set the epigraph text. Maximum length is 1000 characters. Press the ellipsis button to display the epigraph selector."
             'font
-            prop = propGrid.AppendProperty(topLevelCat, 15, "Font", Me, "EditMyFont", String.Empty)
+            prop = propGrid.AppendProperty(topLevelCat, PropertyIdEnumeration.ButtonEditEpigraphFont, "Font", Me, "EditMyFont", String.Empty)
             ' This row is bound to the string EditMyFont, so the grid shows text such as "Arial,
             ' 12, Bold" rather than a Font value.
             prop.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
@@ -383,7 +383,7 @@ Namespace DesignElements
             prop.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             prop.Property.Comment = "Set the text for the instructions. Maximum length is 1000 characters."
             'font
-            prop = propGrid.AppendProperty(topLevelCat, 8, "Font", Me, "EditMyFont", String.Empty)
+            prop = propGrid.AppendProperty(topLevelCat, PropertyIdEnumeration.ButtonEditInstructionsFont, "Font", Me, "EditMyFont", String.Empty)
             prop.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             prop.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             prop.Property.Comment = "The font used to display the instructions. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

@@ -423,7 +423,7 @@ Namespace DocData
             propEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnum.Property.Comment = "Determine whether the Down clues are hidden."
 
-            propEnum = propGrid.AppendProperty(category, 12, "Font", Me, "EditMyFont", "")
+            propEnum = propGrid.AppendProperty(category, PropertyIdEnumeration.ButtonEditCluesFont, "Font", Me, "EditMyFont", "")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             propEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnum.Property.Comment = "The font used to display the clues. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."
@@ -447,7 +447,7 @@ Namespace DocData
             propEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnum.Property.Comment = "The heading of the Down clues."
 
-            propEnum = propGrid.AppendProperty(headingsCategory, 16, "Font", Headings, "EditMyFont", "")
+            propEnum = propGrid.AppendProperty(headingsCategory, PropertyIdEnumeration.ButtonEditFont2, "Font", Headings, "EditMyFont", "")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             propEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnum.Property.Comment = "The font used to display the headings. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

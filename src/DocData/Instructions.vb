@@ -171,7 +171,7 @@ Namespace DocData
             propEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnum.Property.Comment = "Determine whether the instructions are shown."
 
-            propEnum = propGrid.AppendProperty(category, 8, "Font", Me, "EditMyFont", "")
+            propEnum = propGrid.AppendProperty(category, PropertyIdEnumeration.ButtonEditInstructionsFont, "Font", Me, "EditMyFont", "")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             propEnum.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnum.Property.Comment = "The font used to display the instructions. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

@@ -106,7 +106,7 @@ Namespace Miscellaneous
             prop.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             prop.Property.Comment = "Set the number of columns of answer lines. Valid range: 1 to 6."
 
-            prop = propGrid.AppendProperty(subEnum, 11, "Font", Me, "EditMyFont", "")
+            prop = propGrid.AppendProperty(subEnum, Enumerations.PropertyIdEnumeration.ButtonEditAnswerBankFont, "Font", Me, "EditMyFont", "")
             prop.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             prop.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             prop.Property.Comment = "The font used to display the word bank. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

@@ -126,7 +126,7 @@ Namespace Sentences
         ''' The Sentences row, which opens the sentence editor.
         ''' </summary>
         Protected Overrides Sub AppendSourceProperties(ByVal propGrid As PropertyGrid, ByVal categoryEnumerator As PropertyEnumerator)
-            Dim propEnumerator As PropertyEnumerator = propGrid.AppendProperty(categoryEnumerator, 18, "Sentences", Me, "SentenceEditor", "")
+            Dim propEnumerator As PropertyEnumerator = propGrid.AppendProperty(categoryEnumerator, PropertyIdEnumeration.ButtonEditElement1, "Sentences", Me, "SentenceEditor", "")
             propEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             propEnumerator.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnumerator.Property.Comment = "Opens the sentence editor to select and edit the sentences of the activity."

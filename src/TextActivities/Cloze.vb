@@ -80,7 +80,7 @@ Namespace TextActivities
             Dim e As PropertyEnumerator
             Dim myEnum As PropertyEnumerator = GetInitialProperties(propGrid)
 
-            e = propGrid.AppendProperty(myEnum, 19, "Cloze Editor", Me, "ClozeEditor", "")
+            e = propGrid.AppendProperty(myEnum, PropertyIdEnumeration.ButtonEditElement2, "Cloze Editor", Me, "ClozeEditor", "")
             e.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             e.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             e.Property.ImageIndex = 0

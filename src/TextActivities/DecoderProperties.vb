@@ -107,7 +107,7 @@ Namespace TextActivities
 
             ' Bound to EditDecoderFont rather than DecoderFont, so the edit button works on the
             ' text form.
-            e = propGrid.AppendProperty(decoderEnum, 16, "Decoder Font", Me, "EditDecoderFont", "")
+            e = propGrid.AppendProperty(decoderEnum, PropertyIdEnumeration.ButtonEditFont2, "Decoder Font", Me, "EditDecoderFont", "")
             e.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             e.Property.Tag = PropertyTagEnumeration.ActivityGenerate
             e.Property.Comment = "The font used to display the decoder letters. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

@@ -180,7 +180,7 @@ Namespace TextActivities
         ''' The Text row, which opens the text editor.
         ''' </summary>
         Protected Overrides Sub AppendSourceProperties(ByVal propGrid As PropertyGrid, ByVal categoryEnumerator As PropertyEnumerator)
-            Dim propEnumerator As PropertyEnumerator = propGrid.AppendProperty(categoryEnumerator, 18, "Text", Me, "TextEditor", "")
+            Dim propEnumerator As PropertyEnumerator = propGrid.AppendProperty(categoryEnumerator, PropertyIdEnumeration.ButtonEditElement1, "Text", Me, "TextEditor", "")
             propEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             propEnumerator.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnumerator.Property.Comment = "Opens the text editor to select and edit the text of the activity."

@@ -311,7 +311,7 @@ Namespace Wordlists
                 "Specify the color used for single enclosed blank squares. Press the ellipsis button to display the color selection dialog."
             ' Bound to the text form of the font. The Font object itself is changed only through
             ' the font dialog in EditMyNumberingFont.
-            currentEnumerator = propGrid.AppendProperty(tmpEnumerator, 9, "Numbering Font", Me, "EditNumberingFont",
+            currentEnumerator = propGrid.AppendProperty(tmpEnumerator, Enumerations.PropertyIdEnumeration.ButtonEditNumberingFont, "Numbering Font", Me, "EditNumberingFont",
                                                         "")
             currentEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             currentEnumerator.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh

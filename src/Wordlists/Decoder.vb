@@ -245,7 +245,7 @@ Namespace Wordlists
 
             ' This binds to the text form of the font, not to DecoderFont itself. The two stay
             ' matched only through the DecoderFont setter.
-            e2 = propGrid.AppendProperty(e1, 16, "Decoder Font", Me, "EditDecoderFont", "")
+            e2 = propGrid.AppendProperty(e1, Enumerations.PropertyIdEnumeration.ButtonEditFont2, "Decoder Font", Me, "EditDecoderFont", "")
             e2.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             e2.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
             e2.Property.Comment = _

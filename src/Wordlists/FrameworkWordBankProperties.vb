@@ -208,7 +208,7 @@ Namespace Wordlists
             property1.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
             property1.Property.Comment = "Set the number of columns in the word bank."
 
-            property1 = propGrid.AppendProperty(catParent, 11, "Font", Me, "EditMyFont")
+            property1 = propGrid.AppendProperty(catParent, Enumerations.PropertyIdEnumeration.ButtonEditAnswerBankFont, "Font", Me, "EditMyFont")
             property1.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             property1.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
             property1.Property.Comment = "The font used to display the answer bank. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

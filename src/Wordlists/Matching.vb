@@ -323,11 +323,8 @@ PropertyValueDisplayedAsAttribute(New String() {"Lowercase", "Uppercase", "Origi
     End Sub
 
     Public Overrides Function EditItem(ByVal propertyId As Enumerations.PropertyIdEnumeration) As Boolean
-        ' A constant lets the enumeration value be used as a Select Case label.
-        Const nxCluesFont As Integer = Enumerations.PropertyIdEnumeration.ButtonEditFont2
-
         Select Case propertyId
-            Case nxCluesFont
+            Case Enumerations.PropertyIdEnumeration.ButtonEditFont2
                 Return EditMyCluesFont()
 
             Case Else

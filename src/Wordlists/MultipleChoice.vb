@@ -166,7 +166,7 @@ Namespace Wordlists
                                              ActivityGenerate
       ' This row binds the string EditCluesFont and not the Font. Its button routes through
       ' EditItem to the font dialog.
-      ChildPropertyEnumerator = propGrid.AppendProperty(PropertyEnumerator, 16, _
+      ChildPropertyEnumerator = propGrid.AppendProperty(PropertyEnumerator, Enumerations.PropertyIdEnumeration.ButtonEditFont2, _
                                      "Clues Font", Me, "EditCluesFont", "")
       ChildPropertyEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
       ChildPropertyEnumerator.Property.Tag = Enumerations.PropertyTagEnumeration. _

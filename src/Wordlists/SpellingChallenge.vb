@@ -205,7 +205,7 @@ Namespace Wordlists
 
             ' The grid edits the EditCluesFont text through a button, not the CluesFont object
             ' itself.
-            subEnum = propGrid.AppendProperty(mainEnum, 16, "Clues Font", Me, "EditCluesFont", "")
+            subEnum = propGrid.AppendProperty(mainEnum, PropertyIdEnumeration.ButtonEditFont2, "Clues Font", Me, "EditCluesFont", "")
             subEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             subEnum.Property.Tag = PropertyTagEnumeration.ActivityGenerate
             subEnum.Property.Comment = "The font used to display the clues text. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."

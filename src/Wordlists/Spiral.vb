@@ -279,7 +279,7 @@ Public Class Spiral
 
       ' The grid shows the EditNumberingFont text. The font itself changes only through EditItem
       ' and the font dialog.
-      lastEnumerator = propGrid.AppendProperty(enumerator, 17, _
+      lastEnumerator = propGrid.AppendProperty(enumerator, PropertyIdEnumeration.ButtonEditTableNumberingFont, _
          "Numbering Font", Me, _
          "EditNumberingFont", "")
       lastEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")

@@ -334,7 +334,7 @@ Namespace Wordlists
         ''' The Word List row, which opens the word list editor.
         ''' </summary>
         Protected Overrides Sub AppendSourceProperties(ByVal propGrid As PropertyGrid, ByVal categoryEnumerator As PropertyEnumerator)
-            Dim propEnumerator As PropertyEnumerator = propGrid.AppendProperty(categoryEnumerator, 18, "Word List", Me, "WordListEditor", "")
+            Dim propEnumerator As PropertyEnumerator = propGrid.AppendProperty(categoryEnumerator, PropertyIdEnumeration.ButtonEditElement1, "Word List", Me, "WordListEditor", "")
             propEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             propEnumerator.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnumerator.Property.Comment = "Opens the word list editor to select and edit the words of the activity."

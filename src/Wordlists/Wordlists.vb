@@ -172,7 +172,7 @@ Namespace Wordlists
 
             ' This shows the EditCluesFont text. The font itself is changed through the ellipsis
             ' button, which opens the font dialog.
-            lastProp = propGrid.AppendProperty(propEnumerator, 16, _
+            lastProp = propGrid.AppendProperty(propEnumerator, PropertyIdEnumeration.ButtonEditFont2, _
                                                "Clues Font", Me, "EditCluesFont", "")
             lastProp.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             lastProp.Property.Tag = PropertyTagEnumeration.ActivityGenerate

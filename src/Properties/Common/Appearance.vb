@@ -417,7 +417,7 @@ Namespace Properties.Common
                 propEnum.Property.Comment = "Set the spacing between lines in 100ths of an inch (25 = 1/4 inch, 40 = 1 cm). Valid range: 0 to 300."
 
                 ' Font
-                propEnum = propGrid.AppendProperty(categoryEnum, 10, "Font", Me, "EditMyFont", "")
+                propEnum = propGrid.AppendProperty(categoryEnum, Enumerations.PropertyIdEnumeration.ButtonEditAppearanceFont, "Font", Me, "EditMyFont", "")
                 propEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
                 ' In this branch the font row is tagged ActivityGenerate, while the plain-text
                 ' branch below tags it DocumentRefresh. Keep each tag consistent with the handling
@@ -502,7 +502,7 @@ Namespace Properties.Common
                 End If
 
                 ' Font
-                propEnum = propGrid.AppendProperty(categoryEnum, 10, "Font", Me, "EditMyFont", "")
+                propEnum = propGrid.AppendProperty(categoryEnum, Enumerations.PropertyIdEnumeration.ButtonEditAppearanceFont, "Font", Me, "EditMyFont", "")
                 propEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
                 propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
                 propEnum.Property.Comment = "The font used to display the activity text. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."
@@ -737,7 +737,7 @@ Namespace Properties.Common
             propEnum.Property.Comment = "Determine whether the coordinates are visible."
 
             ' Font
-            propEnum = propGrid.AppendProperty(subEnum, 17, "Font", Me, "EditMyFont", "")
+            propEnum = propGrid.AppendProperty(subEnum, Enumerations.PropertyIdEnumeration.ButtonEditTableNumberingFont, "Font", Me, "EditMyFont", "")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             propEnum.Property.Comment = "The font used to display the coordinates. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."
