@@ -85,7 +85,7 @@ Public Class MyPropertyGridCollection
         Me.GridBackColor = System.Drawing.Color.White
         Me.BackColor = System.Drawing.Color.White
         ' Opaque dark grey, with alpha 255 and red, green and blue each at 60.
-        Me.GridForeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(60, Byte), Integer))
+        Me.GridForeColor = System.Drawing.Color.FromArgb(255, 60, 60, 60)
         Me.GridColor = System.Drawing.Color.WhiteSmoke
         Me.SelectedBackColor = FormWorkspace.ThemeColor
         Me.SelectedNotFocusedBackColor = System.Drawing.Color.Gainsboro
@@ -94,7 +94,7 @@ Public Class MyPropertyGridCollection
         ' error shown.
         Me.ValueNotValidBehaviorMode = VisualHint.SmartPropertyGrid.PropertyGrid.ValueNotValidBehaviorModes.IgnoreAndRestore
         ' Tooltips show both the value and the description.
-        Me.ToolTipMode = CType((VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes.Value Or VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes.Description), VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes)
+        Me.ToolTipMode = VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes.Value Or VisualHint.SmartPropertyGrid.PropertyGrid.ToolTipModes.Description
 
         Me.BorderStyle = Windows.Forms.BorderStyle.None
 

@@ -311,7 +311,7 @@ Namespace Wordlists
                 "Specify the color used for single enclosed blank squares. Press the ellipsis button to display the color selection dialog."
             ' Bound to the text form of the font. The Font object itself is changed only through
             ' the font dialog in EditMyNumberingFont.
-            currentEnumerator = propGrid.AppendProperty(tmpEnumerator, 9, "Numbering Font", Me, "EditNumberingFont",
+            currentEnumerator = propGrid.AppendProperty(tmpEnumerator, Enumerations.PropertyIdEnumeration.ButtonEditNumberingFont, "Numbering Font", Me, "EditNumberingFont",
                                                         "")
             currentEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             currentEnumerator.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
@@ -560,8 +560,8 @@ Namespace Wordlists
                 WordBank.AddToDisplayElement(tmpDisplayElement)
                 ' Padding and the top and bottom border lines are added once, after all parts are
                 ' stacked.
-                tmpDisplayElement.Height += CInt(Appearance.Padding.Top + Appearance.Padding.Bottom +
-                                                 ((Appearance.Border.LineWidth)*2))
+                tmpDisplayElement.Height += Appearance.Padding.Top + Appearance.Padding.Bottom +
+                                            ((Appearance.Border.LineWidth)*2)
                 column.Height += tmpDisplayElement.Height
                 column.Elements.Add(tmpDisplayElement)
             Finally

@@ -245,7 +245,7 @@ Namespace Wordlists
 
             ' This binds to the text form of the font, not to DecoderFont itself. The two stay
             ' matched only through the DecoderFont setter.
-            propEnum = propGrid.AppendProperty(decoderEnum, 16, "Decoder Font", Me, "EditDecoderFont", "")
+            propEnum = propGrid.AppendProperty(decoderEnum, Enumerations.PropertyIdEnumeration.ButtonEditFont2, "Decoder Font", Me, "EditDecoderFont", "")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
             propEnum.Property.Comment = _

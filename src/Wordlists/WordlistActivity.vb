@@ -334,7 +334,7 @@ Namespace Wordlists
         ''' The Word List row, which opens the word list editor.
         ''' </summary>
         Protected Overrides Sub AppendSourceProperties(ByVal propGrid As PropertyGrid, ByVal categoryEnumerator As PropertyEnumerator)
-            Dim propEnumerator As PropertyEnumerator = propGrid.AppendProperty(categoryEnumerator, 18, "Word List", Me, "WordListEditor", "")
+            Dim propEnumerator As PropertyEnumerator = propGrid.AppendProperty(categoryEnumerator, PropertyIdEnumeration.ButtonEditElement1, "Word List", Me, "WordListEditor", "")
             propEnumerator.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
             propEnumerator.Property.Tag = PropertyTagEnumeration.DocumentRefresh
             propEnumerator.Property.Comment = "Opens the word list editor to select and edit the words of the activity."
@@ -464,7 +464,7 @@ Namespace Wordlists
             clonedObject._cluesBankClues = New TCollection(Of String)(New List(Of String)(clonedObject.CluesBankClues))
             clonedObject._unplacedWords = New TCollection(Of String)(New List(Of String)(clonedObject.UnplacedWords))
             clonedObject._wordPool = DirectCast(clonedObject.WordPool.Clone, TCollection(Of WordItem))
-            Return Activity.CloneBase(DirectCast(clonedObject, Activity))
+            Return Activity.CloneBase(clonedObject)
         End Function
 
         Public Overrides Function Clone() As Object
