@@ -200,21 +200,21 @@ Namespace Wordlists
             property1.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
             property1.Property.Value.Look = New PropertyCheckboxLook()
             ' Most rows are tagged documentrefresh. Headings alone is tagged activitygenerate.
-            property1.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property1.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             property1.Property.Comment = "Set whether an answer bank is displayed below the exercises."
 
             property1 = propGrid.AppendProperty(catParent, 4, "Columns", Me, "Columns")
             property1.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            property1.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property1.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             property1.Property.Comment = "Set the number of columns in the word bank."
 
             property1 = propGrid.AppendProperty(catParent, Enumerations.PropertyIdEnumeration.ButtonEditAnswerBankFont, "Font", Me, "EditMyFont")
             property1.Property.Feel = propGrid.GetRegisteredFeel("editbutton")
-            property1.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property1.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             property1.Property.Comment = "The font used to display the answer bank. Press the ellipsis button to display the font selection dialog. Maximum font size is 144 points."
 
             property1 = propGrid.AppendProperty(catParent, 1, "Color", Me, "MyColor")
-            property1.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property1.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             property1.Property.Comment = "The color used to display the answer bank text. Press the ellipsis button to display the color selection dialog."
 
             property1 = propGrid.AppendProperty(catParent, 3, "Text Case", Me, "TextCase")
@@ -224,21 +224,21 @@ Namespace Wordlists
             ' three labels on TextCase give a multiplier of 3.
             property1.Property.HeightMultiplier = property1.Property.Value.GetDisplayedValues().Length
             property1.Property.Comment = "Specify the case the activity text is displayed in."
-            property1.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property1.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
 
             property1 = propGrid.AppendProperty(catParent, 4, "Vertical Spacing", Me, "VerticalSpacing")
             property1.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            property1.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property1.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             property1.Property.Comment = "Set the spacing between the rows of answers in 100ths of an inch (25 = 1/4 inch, 40 = 1 cm). Valid range is 0 to 25."
 
             property1 = propGrid.AppendProperty(catParent, 5, "Top Padding", Me, "PaddingTop")
             property1.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            property1.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property1.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             property1.Property.Comment = "Set the padding between the top edge of the answer bank and the exercises above it in 100ths of an inch (25 = 1/4 inch, 40 = 1 cm). Valid range is 0 to 100."
 
             property1 = propGrid.AppendProperty(catParent, 1, "Headings", Me, "Headings")
             ' Unlike the other rows, a change here is tagged to regenerate the activity.
-            property1.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
+            property1.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
             property1.Property.Comment = "Determine the text for the number of letters headings."
 
             Dim catParent1 As PropertyEnumerator
@@ -247,16 +247,16 @@ Namespace Wordlists
             property2 = propGrid.AppendProperty(catParent1, 2, "Visible", Me, "BorderVisible")
             property2.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
             property2.Property.Value.Look = New PropertyCheckboxLook()
-            property2.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property2.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             property2.Property.Comment = "Set whether a border is drawn around the word bank."
 
             property2 = propGrid.AppendProperty(catParent1, 1, "Color", Me, "BorderColor")
-            property2.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property2.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             property2.Property.Comment = "Specify the color used to display the border. Press the ellipsis button to display the color selection dialog."
 
             property2 = propGrid.AppendProperty(catParent1, 4, "Line Width", Me, "BorderWidth")
             property2.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            property2.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            property2.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             property2.Property.Comment = "Set the width of the border lines."
         End Sub
 

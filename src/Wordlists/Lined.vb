@@ -80,19 +80,19 @@ Namespace Wordlists
 
             propEnum = propGrid.AppendProperty(catParent, 4, "Number of Words", Me, "NumberOfQuestions")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("editupdown")
-            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
             propEnum.Property.Comment = "Set the number of questions in the activity. Range 1 to 100."
 
             propEnum = propGrid.AppendProperty(catParent, 2, "Show Duplicate Warnings", Me, "ShowDuplicateWarning")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
             propEnum.Property.Value.Look = New PropertyCheckboxLook()
-            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.documentrefresh
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.DocumentRefresh
             propEnum.Property.Comment = "Determine whether a duplicate warning will be shown when there are duplicate items."
 
             propEnum = propGrid.AppendProperty(catParent, 2, "Randomized", Me, "Randomized")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
             propEnum.Property.Value.Look = New PropertyCheckboxLook()
-            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
             propEnum.Property.Comment = "Determine whether the words in the activity are randomized or in the original order."
 
             'Add the text case option values
@@ -103,18 +103,18 @@ Namespace Wordlists
             propEnum.Property.Comment = "Specify the case the activity text is displayed in."
             ' Tagged activityupdate because RefreshStructure reapplies the case to the existing
             ' value sets without choosing new words.
-            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activityupdate
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityUpdate
 
             propEnum = propGrid.AppendProperty(catParent, 2, "Remove Punctuation", Me, "RemovePunctuation")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
             propEnum.Property.Value.Look = New PropertyCheckboxLook()
-            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
             propEnum.Property.Comment = "Determine whether any punctuation in the words is removed."
 
             propEnum = propGrid.AppendProperty(catParent, 2, "Show Words", Me, "ShowWords")
             propEnum.Property.Feel = propGrid.GetRegisteredFeel("checkbox")
             propEnum.Property.Value.Look = New PropertyCheckboxLook()
-            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.activitygenerate
+            propEnum.Property.Tag = Enumerations.PropertyTagEnumeration.ActivityGenerate
             propEnum.Property.Comment = "Determine whether the words are visible."
 
             GetFinalProperties(propGrid)
