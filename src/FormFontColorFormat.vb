@@ -83,7 +83,7 @@ Public Class FormFontColorFormat
 
             ' All is stored beside the element flags. All is saved as True only when every
             ' element box is also checked.
-            FormWorkspace.AppSettings.MyColorActivations.All = Me.CheckBoxAll.Checked AndAlso AllElementsChecked()
+            FormWorkspace.AppSettings.MyColorActivations.All = Me.CheckBoxAll.Checked AndAlso Array.TrueForAll(m_arrayCheckBoxes, Function(box) box.Checked)
 
             FormWorkspace.AppSettings.MyColorActivations.Activities = Me.CheckBoxActivities.Checked
             FormWorkspace.AppSettings.MyColorActivations.Clues = Me.CheckBoxClues.Checked
@@ -98,13 +98,6 @@ Public Class FormFontColorFormat
             FormWorkspace.AppSettings.MyColorActivations.Alphabet = Me.CheckBoxAlphabet.Checked
         End If
     End Sub
-
-    Private Function AllElementsChecked() As Boolean
-        For Each box As CheckBox In m_arrayCheckBoxes
-            If Not box.Checked Then Return False
-        Next
-        Return True
-    End Function
 
     Private Sub ColorPickerButton1_SelectedColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColorPickerButton1.SelectedColorChanged
         LabelSampleText.ForeColor = ColorPickerButton1.SelectedColor

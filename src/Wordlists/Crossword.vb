@@ -689,14 +689,8 @@ Namespace Wordlists
             ' MemberwiseClone shares references. The table, clue bank and clue lists are copied
             ' here; the word collections are replaced, not refilled, on each build.
             Dim my As Crossword = CType(MemberwiseClone(), Crossword)
-            my._cluesBankItems1 = New ZallaLor.VocabularyWF5.MyCollections.TCollection(Of CrosswordCluesItem)
-            my._cluesBankItems2 = New ZallaLor.VocabularyWF5.MyCollections.TCollection(Of CrosswordCluesItem)
-            For i As Integer = 0 To CluesBankItems1.Count - 1
-                my._cluesBankItems1.Add(CluesBankItems1(i))
-            Next
-            For i As Integer = 0 To CluesBankItems2.Count - 1
-                my._cluesBankItems2.Add(CluesBankItems2(i))
-            Next
+            my._cluesBankItems1 = CType(CluesBankItems1.Clone, TCollection(Of CrosswordCluesItem))
+            my._cluesBankItems2 = CType(CluesBankItems2.Clone, TCollection(Of CrosswordCluesItem))
             my.MyTable = CType(MyTable.Clone, CrosswordTable)
             my.CrosswordCluesBank = CType(CrosswordCluesBank.Clone, DocData.CrosswordCluesBank)
             my = CType(CloneBase(my), Crossword)
