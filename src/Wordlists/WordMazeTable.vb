@@ -129,10 +129,10 @@ Namespace Wordlists
                 If doBreak = True Then
                     Dim drops As Integer = 1
                     ' A shortfall of more than 100 letters between the trail and the longest path
-                    ' found so far drops five words at once instead of one. For example, a
-                    ' 180-letter trail whose best path reached 60 cells is 120 short, so five
-                    ' words go.
-                    If trail.Length - m_currentCellPathBest.Count > 100 Then drops = 5
+                    ' found so far drops five words at once instead of one, or all that are left
+                    ' when fewer remain. For example, a 180-letter trail whose best path reached 60
+                    ' cells is 120 short, so five words go.
+                    If trail.Length - m_currentCellPathBest.Count > 100 Then drops = Math.Min(5, index + 1)
 
                     For dropIndex As Integer = 0 To drops - 1
                         UnplacedWords.Add(activeWords(index).OriginalWord)
@@ -152,6 +152,8 @@ Namespace Wordlists
                 For i = 0 To index
                     trail += activeWords(i).Word
                 Next
+                ' With every word dropped there is no trail left to lay.
+                If index < 0 Then Exit For
 
                 ' Tries up to 501 random walks per trail length. Each walk starts on a random cell
                 ' and steps to a random free neighbor for every further letter.

@@ -384,6 +384,16 @@ Public Class WordlistActivityTests
             Assert.NotEqual(0, maze.UnplacedWords.Count)
             Assert.Equal(maze.NumberOfQuestions, maze.WordBankWords.Count + maze.UnplacedWords.Count)
         Next
+        ' Three words far too long for a 4 by 4 grid are all left unplaced.
+        Dim table As New WordMazeTable
+        table.Build(4, 4)
+        Dim words As New TCollection(Of WordItem)
+        For i As Integer = 1 To 3
+            words.Add(New WordItem With {.Word = New String("abc"(i - 1), 40)})
+        Next
+        table.PlaceWords(words, False)
+        Assert.Equal(3, table.UnplacedWords.Count)
+        Assert.Equal(0, table.PlacedWordIndexes.Count)
     End Sub
 
     ''' <summary>
