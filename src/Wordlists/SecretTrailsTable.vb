@@ -755,7 +755,6 @@ Namespace Wordlists
                 ' Text is rebuilt from OriginalText each time, so changing case repeatedly does
                 ' not lose the original letters.
                 cell.Text = StringUtilities.ChangeTextCase(cell.OriginalText, textCase)
-                cell.IsKey = False
                 cell.ShowFirstLetter = showFirstLetter
             Next
         End Sub
@@ -1184,11 +1183,9 @@ Namespace Wordlists
                     Dim customStringFormat As StringFormat = DirectCast(myStringFormat.Clone, StringFormat)
                     customStringFormat.Alignment = StringAlignment.Center
                     customStringFormat.LineAlignment = StringAlignment.Center
-                    ' A key letter is drawn only when drawKey is set, and then in the key color.
-                    If Me.IsKey Then
-                        If drawKey Then
-                            graphics.DrawString(Text, zoomedFont, keyBrush, drawingLayout, customStringFormat)
-                        End If
+                    ' A key letter is drawn in the key color when drawKey is set.
+                    If Me.IsKey AndAlso drawKey Then
+                        graphics.DrawString(Text, zoomedFont, keyBrush, drawingLayout, customStringFormat)
                     Else
                         graphics.DrawString(Text, zoomedFont, brush, drawingLayout, customStringFormat)
                     End If

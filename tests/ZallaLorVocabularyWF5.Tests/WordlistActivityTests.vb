@@ -432,6 +432,27 @@ Public Class WordlistActivityTests
                     word &= trail(i).OriginalText
                 Next
                 Assert.Equal("grasshopper", word)
+                ' Drawn after a refresh, the trail's letters are black on the worksheet and in the
+                ' key colour on the key.
+                table.Refresh(New Font("Arial", 20), Color.Black, Color.Red, 40, 0, 1, False, Color.Blue, 1)
+                table.SetLocationLeft(0)
+                table.SetLocationTop(0)
+                For Each key As Boolean In New Boolean() {False, True}
+                    Using page As New Bitmap(n * 40 + 2, n * 40 + 2), g As Graphics = Graphics.FromImage(page)
+                        g.Clear(Color.White)
+                        table.Draw(g, 0, 0, 1.0F, StringFormat.GenericDefault, key)
+                        For Each cell As SecretTrailsTable.Cell In trail
+                            Dim black As Integer = 0
+                            For y As Integer = cell.Top + 2 To cell.Top + cell.Height - 2
+                                For x As Integer = cell.Left + 2 To cell.Left + cell.Width - 2
+                                    Dim c As Color = page.GetPixel(x, y)
+                                    If c.R < 100 AndAlso c.G < 100 AndAlso c.B < 100 Then black += 1
+                                Next
+                            Next
+                            Assert.True(key = (black = 0), size & " key " & key & ": square " & cell.Index & " has " & black & " black pixels")
+                        Next
+                    End Using
+                Next
             Next
         Next
     End Sub
