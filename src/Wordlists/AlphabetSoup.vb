@@ -429,11 +429,11 @@ Public Class AlphabetSoup
     End Sub
 #End Region
     ''' <summary>
-    ''' MemberwiseClone leaves the copy sharing m_activeWords with this instance; only MyTable is
-    ''' replaced with its own clone.
+    ''' The copy gets its own clones of m_activeWords and MyTable.
     ''' </summary>
     Public Overrides Function Clone() As Object
         Dim copy As AlphabetSoup = CType(MyBase.MemberwiseClone(), AlphabetSoup)
+        copy.m_activeWords = CType(m_activeWords.Clone, TCollection(Of WordItem))
         copy.MyTable = CType(MyTable.Clone, AlphabetSoupTable)
         copy = CType(CloneBase(copy), AlphabetSoup)
         Return copy

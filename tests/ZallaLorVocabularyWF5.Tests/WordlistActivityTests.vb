@@ -147,6 +147,7 @@ Public Class WordlistActivityTests
     <InlineData("Wordlists.Crossword")>
     <InlineData("Wordlists.Framework")>
     <InlineData("Wordlists.WordMaze")>
+    <InlineData("Wordlists.AlphabetSoup")>
     Public Sub PastedCopyKeepsItsDataWhenTheOriginalIsGeneratedAgain(ByVal className As String)
         Dim doc As UDocument = TestDocument.NewDocument()
         Dim original As WordlistActivity = QuietActivity(className)
