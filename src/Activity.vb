@@ -791,7 +791,7 @@ Public MustInherit Class Activity
     ''' </summary>
     Public Overloads Shared Function CloneBase(ByVal clonedObject As Activity) As Object
         If clonedObject Is Nothing Then Return Nothing
-        clonedObject._appearance = CloneAppearance(clonedObject.Appearance)
+        clonedObject._appearance = DirectCast(clonedObject.Appearance.Clone, AppearanceProperties)
         clonedObject._instructions = DirectCast(clonedObject.Instructions.Clone, DocData.Instructions)
         clonedObject._wordBank = DirectCast(clonedObject.WordBank.Clone, DocData.WordBank)
         clonedObject._answerBank = DirectCast(clonedObject.AnswerBank.Clone, DocData.AnswerBank)
@@ -806,16 +806,6 @@ Public MustInherit Class Activity
         clonedObject._wordBankWords = New MyCollections.TCollection(Of String)(New List(Of String)(clonedObject.WordBankWords))
 
         Return Element.CloneBase(clonedObject)
-    End Function
-
-    ''' <summary>
-    ''' A copy of the appearance with its own border and padding.
-    ''' </summary>
-    Private Shared Function CloneAppearance(ByVal source As AppearanceProperties) As AppearanceProperties
-        Dim copy As AppearanceProperties = DirectCast(source.Clone, AppearanceProperties)
-        If copy.Border Is source.Border Then copy.Border = DirectCast(source.Border.Clone, BorderProperties)
-        If copy.Padding Is source.Padding Then copy.Padding = DirectCast(source.Padding.Clone, PaddingProperties)
-        Return copy
     End Function
 
     Public Overrides Function Clone() As Object

@@ -8,13 +8,15 @@ Namespace Properties.Common
 
 #Region " ICloneable "
         ''' <summary>
-        ''' MemberwiseClone copies references. The clone shares the same Padding, Border and Font
-        ''' objects with the original, so editing the clone's Border also changes the original's.
-        ''' Colors, numbers and strings are values and are copied.
+        ''' MemberwiseClone copies references, so the clone gets its own Padding and Border and
+        ''' shares only the Font with the original. Colors, numbers and strings are values and are
+        ''' copied.
         ''' </summary>
         Public Function Clone() As Object Implements System.ICloneable.Clone
             ' Shallow copy of this object.
             Dim NewAppearanceProperties As AppearanceProperties = CType(Me.MemberwiseClone, AppearanceProperties)
+            NewAppearanceProperties.Padding = CType(Me.Padding.Clone, PaddingProperties)
+            NewAppearanceProperties.Border = CType(Me.Border.Clone, BorderProperties)
 
             ' Return the new object.
             Return NewAppearanceProperties
