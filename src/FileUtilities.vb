@@ -803,6 +803,8 @@ Module FileUtilities
                             lineCount += 1
                         End If
                     Catch ex As IOException
+                        Utilities.ShowWarningMessage("File cannot be read.")
+                        Return Nothing
                     Catch ex As OutOfMemoryException
                     End Try
                 Loop Until line Is Nothing
@@ -862,6 +864,8 @@ Module FileUtilities
                             lineCount += 1
                         End If
                     Catch ex As IOException
+                        Utilities.ShowWarningMessage("File cannot be read.")
+                        Return Nothing
                     Catch ex As OutOfMemoryException
                     End Try
                 Loop Until line Is Nothing

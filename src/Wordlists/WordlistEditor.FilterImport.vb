@@ -526,7 +526,7 @@ Partial Public Class WordlistEditor
         m_blockGridEvents = True
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         Dim myWords As TCollection(Of WordItem) = ReadDelimitedTextFile(strFilePath, delimiterIndex, col1, col2, col3, col4, col5, col6)
-        ' Nothing here means the file had no non-empty lines.
+        ' Nothing here means the file could not be read or had no non-empty lines.
         If myWords Is Nothing Then
             Utilities.ShowWarningMessage("File has no readable data.")
             System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -552,7 +552,8 @@ Partial Public Class WordlistEditor
 
     ''' <summary>
     ''' Reads a delimited text file into word items, one per non-blank line, each field going where
-    ''' its column name (col1 to col6) puts it. Nothing when the file has no non-blank line.
+    ''' its column name (col1 to col6) puts it. Nothing when the file cannot be read or has no
+    ''' non-blank line.
     ''' </summary>
     Private Function ReadDelimitedTextFile(ByVal strFilePath As String, ByVal delimiterIndex As Integer, ByVal col1 As String, ByVal col2 As String, ByVal col3 As String, ByVal col4 As String, ByVal col5 As String, ByVal col6 As String) As TCollection(Of WordItem)
         Dim delimiter As String
@@ -566,6 +567,7 @@ Partial Public Class WordlistEditor
         'Open the file to read it.
         Try
             sr = FileUtilities.OpenStreamReader(strFilePath, True)
+            If sr Is Nothing Then Return Nothing
             strBuff = String.Empty
 
             Do
@@ -581,7 +583,7 @@ Partial Public Class WordlistEditor
                         lines += 1
                     End If
                 Catch et As IOException
-
+                    Return Nothing
                 Catch eo As OutOfMemoryException
 
                 Catch en As NullReferenceException
