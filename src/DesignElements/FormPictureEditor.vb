@@ -396,14 +396,16 @@ Public Class FormPictureEditor
 
                         ' if full image has been loaded then clone and dispose
                         If Not fullImage Is Nothing Then
-                            ' The clone is kept and the loaded image is disposed right away,
-                            ' because Image.FromFile holds the file open until disposal.
+                            ' The clone is kept until its thumbnail is made and the loaded image
+                            ' is disposed right away, because Image.FromFile holds the file open
+                            ' until disposal.
                             clone = CType(fullImage.Clone, Image)
                             fullImage.Dispose()
                         End If
 
                         'Create thumbnail of image
                         thumb = GetThumbnailImage(clone)
+                        clone.Dispose()
                         If Not thumb Is Nothing Then
                             thumbnails.Add(thumb)
                             Try
@@ -437,9 +439,11 @@ Public Class FormPictureEditor
                 Catch ex4 As ArgumentException
                 End Try
 
-                ' Checked once per block; OK or Cancel stops loading after the current block.
+                ' Checked once per block; OK or Cancel stops loading after the current block, and
+                ' the next opening loads the folder again.
                 If Me.DialogResult = Windows.Forms.DialogResult.Cancel Or Me.DialogResult = Windows.Forms.DialogResult.OK Then
                     'User pressed the cancel button.
+                    ImageElementUtilities.ClipartItems.Clear()
                     Exit Do
                 End If
 
@@ -543,9 +547,11 @@ Public Class FormPictureEditor
 
 
         Finally
+            If m_myGraphics IsNot Nothing Then m_myGraphics.Dispose()
             If thumbnailLargeBitmap IsNot Nothing Then
                 thumbnailLargeBitmap.Dispose()
             End If
+            thumbnailedImage.Dispose()
         End Try
 
         Return clonedImage
@@ -714,7 +720,11 @@ Public Class FormPictureEditor
                 If ImageUtilities.IsAnImageFile(filepath) Then
 
                     ' The loaded image keeps the file open until it is disposed.
-                    tempImage = Image.FromFile(filepath)
+                    Try
+                        tempImage = Image.FromFile(filepath)
+                    Catch ex As OutOfMemoryException
+                        Utilities.ShowInfoMessage(Me, "Cannot convert the current clipboard data to an image.")
+                    End Try
                 End If
             Else
 
